@@ -1,0 +1,105 @@
+Imports LibBLPP
+
+''' <summary>
+''' The main window: its menu opens every screen and runs every job on the grid, which holds the
+''' company's accounts read through the business layer.
+''' </summary>
+Public Class frmStart
+    Dim modtd As modStandard.modStandard
+    Dim clsTemplate As TemplateBuilder.clsTemplateBuilder
+
+    Public Sub New(ByVal clsMod As modStandard.modStandard)
+        InitializeComponent()
+        modtd = clsMod
+        prcFillMenu()
+        prcShowData(New clsBlTDSEntry(modtd.pbstrDataBase) With {.CompanyId = modtd.pbIntCompanyId}.fnGetAllAccounts())
+    End Sub
+
+#Region "Menu"
+    ''' <summary>
+    ''' Adds one item whose click runs act; an error goes to the standard error handler.
+    ''' </summary>
+    Private Function fnAdd(ByVal mnu As ToolStripMenuItem, ByVal strText As String, ByVal act As Action) As ToolStripMenuItem
+        Dim tsm As ToolStripMenuItem = mnu.DropDownItems.Add(strText)
+        AddHandler tsm.Click, Sub()
+                                  Try
+                                      act()
+                                  Catch ex As Exception
+                                      modtd.prcHandleErrors(ex)
+                                  End Try
+                              End Sub
+        Return tsm
+    End Function
+
+    Private Sub prcFillMenu()
+        Dim mnuGrid As ToolStripMenuItem = mnuMain.Items.Add("&Grid")
+        Dim mnuScreens As ToolStripMenuItem = mnuMain.Items.Add("&Screens")
+        Dim mnuMail As ToolStripMenuItem = mnuMain.Items.Add("&Mail")
+        Dim mnuReports As ToolStripMenuItem = mnuMain.Items.Add("&Reports")
+
+        fnAdd(mnuGrid, "Find", Sub() Call New DGV.DGVFind With {.DGVDisplayed = dgvMain}.Show(Me))
+        fnAdd(mnuGrid, "Print preview", Sub() modtd.prcPrintPreview("Accounts", dgvMain))
+        fnAdd(mnuGrid, "Panel print preview", Sub() modtd.prcPrintPanelPreview("Accounts", dgvMain))
+        fnAdd(mnuGrid, "Journal voucher print preview", Sub() modtd.prcJVPrintPreview("Accounts", dgvMain))
+        fnAdd(mnuGrid, "Ledger print preview", Sub() modtd.prcLedgerPrintPreview("Accounts", dgvMain))
+        fnAdd(mnuGrid, "Loan print preview", Sub() modtd.prcLoanPrintPreview("Accounts", "Footer", "Footer 1", dgvMain))
+        fnAdd(mnuGrid, "Two grids print preview", Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgvMain, dgvMain))
+        fnAdd(mnuGrid, "Export to Excel", Sub() modtd.prcTrfData(dgvMain, "Accounts"))
+        fnAdd(mnuGrid, "Export to Excel (report)", Sub() modtd.prcTrfDataForCrystalRep(dgvMain, "Accounts"))
+        fnAdd(mnuGrid, "Export workbook", AddressOf prcExportWorkbook)
+        fnAdd(mnuGrid, "Export to PDF", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain))
+        clsTemplate = New TemplateBuilder.clsTemplateBuilder()
+        clsTemplate.prcaddpagesToMenu("Accounts", fnAdd(mnuGrid, "Templates", Sub() Return))
+        fnAdd(mnuGrid, "Template builder", Sub() clsTemplate.prcEdit("Accounts", "Standard", dgvMain))
+
+        fnAdd(mnuScreens, "Controls", Sub() Call New frmExample(modtd).Show(Me))
+        fnAdd(mnuScreens, "Reset logged-in users", Sub() Call New RESET.frmReset().Show(Me))
+        fnAdd(mnuScreens, "Licence key maker", Sub() Call New PPLicenceGenrator.KeyGenrator().Show(Me))
+        fnAdd(mnuScreens, "Help window", AddressOf prcHelpWindow)
+        fnAdd(mnuScreens, "Help topic", Sub() modtd.showHelp("mnuAccounts", modtd.pbstrDataBase))
+        fnAdd(mnuScreens, "Amount in words", Sub() MsgBox(modtd.GetFigures(InputBox("Amount", , "1234567.50"))))
+        fnAdd(mnuScreens, "Cheque layout", Sub() Call New modStandard.frmCheque(3.5, 8, modStandard.frmCheque.units.Inches).Show(Me))
+        fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
+        fnAdd(mnuScreens, "Report set", Sub() Call New modStandard.frmReportNameDialog(modtd, "mnuAccounts", "1", New DataTable, Nothing).ShowDialog(Me))
+        fnAdd(mnuScreens, "Sheet select", Sub() Call New modStandard.frmSheetSelect().ShowDialog(Me))
+        fnAdd(mnuScreens, "Report viewer", Sub() Call New modStandard.frmRDLCViewer().Show(Me))
+        fnAdd(mnuScreens, "NAV import", Sub() modtd.prcSaveNAV())
+        fnAdd(mnuScreens, "Open backup file", Sub() MsgBox(modtd.fnGetOpenFileDigForbackup()))
+
+        fnAdd(mnuMail, "Send mail", Sub() modtd.prcLodEmail("", "Accounts"))
+        fnAdd(mnuMail, "Address book", Sub() modtd.prcLodAddressLabelBook())
+        fnAdd(mnuMail, "Send SMS", Sub() modtd.SendSMS())
+        fnAdd(mnuMail, "Scheduler mail", Sub() modtd.prcLodSchedulerEmail("", "Accounts"))
+
+        fnAdd(mnuReports, "Trial balance", Sub() prcShowData(New clsBLTBalancesheet With {.DBName = modtd.pbstrDataBase, .CompanyId = modtd.pbIntCompanyId, .AsOnDate = modtd.pbdtPeriodEndDate}.fnGetDataSourceTBls().Tables(0)))
+        fnAdd(mnuReports, "Stock statement", Sub() prcShowData(New clsBlStock With {.DBName = modtd.pbstrDataBase, .LoggedCompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate}.fnGetReportSourceForStockStatement().Tables(0)))
+        fnAdd(mnuReports, "TDS accounts", Sub() prcShowData(New clsBLTDSCertificate With {.DBName = modtd.pbstrDataBase, .LoggedInCompanyId = modtd.pbIntCompanyId}.fnGetAccountsWithTDS()))
+        fnAdd(mnuReports, "TDS entry", Sub() prcShowData(New clsBlTDSEntry(modtd.pbstrDataBase) With {.CompanyId = modtd.pbIntCompanyId, .SDate = modtd.pbdtPeriodStartDate, .Edate = modtd.pbdtPeriodEndDate}.fnFillDataForTDSEntry().Tables(0)))
+        fnAdd(mnuReports, "Tally day book", Sub() prcShowData(New clsBLTallyExport With {.DBName = modtd.pbstrDataBase, .LoggedInCompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate}.fnGetDaybookForTallyExport().Tables(0)))
+        fnAdd(mnuReports, "Tally push vouchers", Sub() prcShowData(New clsBLTallyExport With {.DBName = modtd.pbstrDataBase, .LoggedInCompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate}.fnGetTallyPushVouchers().Tables(0)))
+        fnAdd(mnuReports, "Accounts", Sub() prcShowData(New clsBlTDSEntry(modtd.pbstrDataBase) With {.CompanyId = modtd.pbIntCompanyId}.fnGetAllAccounts()))
+    End Sub
+#End Region
+
+    Private Sub prcShowData(ByVal dt As DataTable)
+        dgvMain.DataSource = dt
+    End Sub
+
+    Private Sub prcExportWorkbook()
+        Using dlg As SaveFileDialog = modtd.GetExcelSaveFileDialog()
+            If dlg.ShowDialog(Me) = DialogResult.OK Then
+                DataGridViewToExcelFile.ExcelGenerator.GenerateforNormalDgv(dgvMain, "Accounts", modtd.pbstrCompanyName).SaveAs(dlg.FileName)
+            End If
+        End Using
+    End Sub
+
+    Private Sub prcHelpWindow()
+        Dim frm As New SelviLia.frmMain(IO.Path.GetFullPath("Help/default.htm"))
+        With frm
+            .FeaturePage = IO.Path.GetFullPath("Help/features.htm")
+            .HowToUsePage = IO.Path.GetFullPath("Help/howtouse.htm")
+            .HowToStartPage = IO.Path.GetFullPath("Help/howtostart.htm")
+            .Show(Me)
+        End With
+    End Sub
+End Class

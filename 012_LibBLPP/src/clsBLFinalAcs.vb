@@ -1,0 +1,5 @@
+''' <summary>
+''' Final accounts business object; frmSendMail only declares it.
+''' </summary>
+Public Class clsBLFinalAcs
+End Class

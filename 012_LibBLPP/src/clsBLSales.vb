@@ -1,0 +1,5 @@
+''' <summary>
+''' Sales business object; modStandard only creates it.
+''' </summary>
+Public Class clsBLSales
+End Class

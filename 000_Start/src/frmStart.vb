@@ -37,7 +37,7 @@ Public Class frmStart
         Dim mnuMail As ToolStripMenuItem = mnuMain.Items.Add("&Mail")
         Dim mnuReports As ToolStripMenuItem = mnuMain.Items.Add("&Reports")
 
-        fnAdd(mnuGrid, "Find", Sub() Call New DGV.DGVFind With {.DGVDisplayed = dgvMain}.Show(Me))
+        fnAdd(mnuGrid, "Find", AddressOf prcFind)
         fnAdd(mnuGrid, "Print preview", Sub() modtd.prcPrintPreview("Accounts", dgvMain))
         fnAdd(mnuGrid, "Panel print preview", Sub() modtd.prcPrintPanelPreview("Accounts", dgvMain))
         fnAdd(mnuGrid, "Journal voucher print preview", Sub() modtd.prcJVPrintPreview("Accounts", dgvMain))
@@ -48,7 +48,7 @@ Public Class frmStart
         fnAdd(mnuGrid, "Export to Excel (report)", Sub() modtd.prcTrfDataForCrystalRep(dgvMain, "Accounts"))
         fnAdd(mnuGrid, "Export workbook", AddressOf prcExportWorkbook)
         fnAdd(mnuGrid, "Export to PDF", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain))
-        clsTemplate = New TemplateBuilder.clsTemplateBuilder()
+        clsTemplate = New TemplateBuilder.clsTemplateBuilder(modtd.pbstrDataBase)
         clsTemplate.prcaddpagesToMenu("Accounts", fnAdd(mnuGrid, "Templates", Sub() Return))
         fnAdd(mnuGrid, "Template builder", Sub() clsTemplate.prcEdit("Accounts", "Standard", dgvMain))
 
@@ -61,7 +61,7 @@ Public Class frmStart
         fnAdd(mnuScreens, "Cheque layout", Sub() Call New modStandard.frmCheque(3.5, 8, modStandard.frmCheque.units.Inches).Show(Me))
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
         fnAdd(mnuScreens, "Report set", Sub() Call New modStandard.frmReportNameDialog(modtd, "mnuAccounts", "1", New DataTable, Nothing).ShowDialog(Me))
-        fnAdd(mnuScreens, "Sheet select", Sub() Call New modStandard.frmSheetSelect().ShowDialog(Me))
+        fnAdd(mnuScreens, "Sheet select", Sub() MsgBox(modtd.fngetSheet(CType(dgvMain.DataSource, DataTable))))
         fnAdd(mnuScreens, "Report viewer", Sub() Call New modStandard.frmRDLCViewer().Show(Me))
         fnAdd(mnuScreens, "NAV import", Sub() modtd.prcSaveNAV())
         fnAdd(mnuScreens, "Open backup file", Sub() MsgBox(modtd.fnGetOpenFileDigForbackup()))
@@ -85,6 +85,12 @@ Public Class frmStart
         dgvMain.DataSource = dt
     End Sub
 
+    Private Sub prcFind()
+        Dim fnd As New DGV.DGVFind With {.DGVDisplayed = dgvMain, .Dock = DockStyle.Top}
+        Controls.Add(fnd)
+        Controls.SetChildIndex(fnd, 1)
+    End Sub
+
     Private Sub prcExportWorkbook()
         Using dlg As SaveFileDialog = modtd.GetExcelSaveFileDialog()
             If dlg.ShowDialog(Me) = DialogResult.OK Then
@@ -94,11 +100,11 @@ Public Class frmStart
     End Sub
 
     Private Sub prcHelpWindow()
-        Dim frm As New SelviLia.frmMain(IO.Path.GetFullPath("Help/default.htm"))
+        Dim frm As New SelviLia.frmMain(modtd.pbstrhelpPath & "default.htm")
         With frm
-            .FeaturePage = IO.Path.GetFullPath("Help/features.htm")
-            .HowToUsePage = IO.Path.GetFullPath("Help/howtouse.htm")
-            .HowToStartPage = IO.Path.GetFullPath("Help/howtostart.htm")
+            .FeaturePage = modtd.pbstrhelpPath & "features.htm"
+            .HowToUsePage = modtd.pbstrhelpPath & "howtouse.htm"
+            .HowToStartPage = modtd.pbstrhelpPath & "howtostart.htm"
             .Show(Me)
         End With
     End Sub

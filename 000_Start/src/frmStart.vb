@@ -49,8 +49,27 @@ Public Class frmStart
         fnAdd(mnuGrid, "Export workbook", AddressOf prcExportWorkbook)
         fnAdd(mnuGrid, "Export to PDF", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain))
         clsTemplate = New TemplateBuilder.clsTemplateBuilder(modtd.pbstrDataBase)
-        clsTemplate.prcaddpagesToMenu("Accounts", fnAdd(mnuGrid, "Templates", Sub() Return))
-        fnAdd(mnuGrid, "Template builder", Sub() clsTemplate.prcEdit("Accounts", "Standard", dgvMain))
+        With clsTemplate
+            .RepName = "Accounts" : .RepTitle = lblTitle.Text : .dgv = dgvMain
+            .LabelTitle = lblTitle : .LabelTemp = lblTemplate
+        End With
+        Dim mnuTemplates As ToolStripMenuItem = fnAdd(mnuGrid, "Templates", Sub() Return)
+        clsTemplate.prcaddpagesToMenu("Accounts", mnuTemplates)
+        fnAdd(mnuGrid, "Template save as", Sub()
+                                                clsTemplate.Edit = False
+                                                clsTemplate.prcSaveAs("Accounts", "Standard", dgvMain)
+                                                clsTemplate.prcaddpagesToMenu("Accounts", mnuTemplates)
+                                            End Sub)
+        fnAdd(mnuGrid, "Template edit", Sub()
+                                             clsTemplate.Edit = True
+                                             clsTemplate.prcEdit("Accounts", lblTemplate.Text, dgvMain)
+                                             clsTemplate.prcaddpagesToMenu("Accounts", mnuTemplates)
+                                         End Sub)
+        fnAdd(mnuGrid, "Template save layout", Sub() clsTemplate.prcsave())
+        fnAdd(mnuGrid, "Template delete", Sub()
+                                               clsTemplate.fnDelete()
+                                               clsTemplate.prcaddpagesToMenu("Accounts", mnuTemplates)
+                                           End Sub)
 
         fnAdd(mnuScreens, "Controls", Sub() Call New frmExample(modtd).Show(Me))
         fnAdd(mnuScreens, "Reset logged-in users", Sub() Call New RESET.frmReset().Show(Me))

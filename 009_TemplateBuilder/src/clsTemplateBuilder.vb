@@ -7,7 +7,7 @@ Public Class clsTemplateBuilder
 
     Dim Ml As clsMessages
     Dim Dl As clsDataLayer
-    Dim clsmod As modStandard.modStandard
+    Dim clsmod As New modStandard.modStandard
     Dim dttempDtl As DataTable
     Dim dttempHdr As DataTable
     Dim dttempSys As DataTable
@@ -595,7 +595,7 @@ Public Class clsTemplateBuilder
     ''' </summary>
     Public Sub New(ByVal strdbname As String)
         Dl = New clsDataLayer(strdbname, clsDataLayer.DataBaseType.SqlServer)
-        strDbName = strdbname
+        Me.strDbName = strdbname
     End Sub
 #End Region
 

@@ -307,7 +307,7 @@ Public Class frmTemplateBuilder
                     End If
                 Next
             Next
-            clsmod.prcFormatDgv(dgvdtl, dt, modStandard.modStandard.Allow.Yes, modStandard.modStandard.Allow.No, modStandard.modStandard.Allow.Yes, True)
+            clsmod.prcFormatDgv(dgvdtl, dt, modStandard.modStandard.Allow.AllowTrue, modStandard.modStandard.Allow.AllowFalse, modStandard.modStandard.Allow.AllowTrue, True)
             With dgvdtl
                 .Columns("Column").ReadOnly = True
                 .Columns("Width").ReadOnly = False

@@ -11,8 +11,8 @@ MISSING=$(for p in $PKGS; do dpkg -s $p >/dev/null 2>&1 || echo $p; done)
 if [ -n "$MISSING" ]; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $MISSING >/dev/null
 fi
-mkdir -p run/mail run/print run/cups/spool run/cups/state run/cups/cache run/cups/tmp
-for d in Reports Images Help Errors Backup Attachments Temp EmailLog; do mkdir -p run/$d; done
+mkdir -p run/mail/tmp run/mail/new run/mail/cur run/print run/cups/spool run/cups/state run/cups/cache run/cups/tmp
+for d in Reports Images Backup/Errors Attachments Temp EmailLog; do mkdir -p run/$d; done
 bash scripts/db.sh
 [ -x scripts/helpdb.sh ] && bash scripts/helpdb.sh
 # SMTP

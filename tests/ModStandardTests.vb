@@ -94,7 +94,7 @@ Public Class ModStandardTests
         Dim dtFields As DataTable = modtd.fnGetFields()
         modtd.FillColumnsInCriteraBuilder(cb, dtFields)
         modtd.FillColumnsInOrderBuilder(ob, dtFields)
-        Dim colFields As DataGridViewComboBoxColumn = cb.Controls.OfType(Of DataGridView).First.Columns.OfType(Of DataGridViewComboBoxColumn).First
+        Dim colFields As DataGridViewComboBoxColumn = CType(cb.Controls.Find("dgvCriteria", True)(0), DataGridView).Columns("Fields")
         Assert.Contains(CType(colFields.DataSource, DataTable).Rows.Cast(Of DataRow), Function(r) r("col").ToString = "Ac_Name")
         Assert.Equal("col", colFields.DisplayMember)
         Assert.Contains(ob.DataSource.Rows.Cast(Of DataRow), Function(r) r("col").ToString = "Ac_GpName")

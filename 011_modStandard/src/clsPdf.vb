@@ -247,7 +247,7 @@ Public Class pdf
             ' False means no page number is appended to the header. The header is assigned before
             ' doc.Open so that it also appears on the first page.
             PageHeader = New HeaderFooter(PHeader, False)
-            PageHeader.Border = Element.NO_BORDER
+            PageHeader.Border = iTextSharp.text.Rectangle.NO_BORDER
             PageHeader.Alignment = Element.ALIGN_CENTER
             doc.Header = PageHeader
 
@@ -359,7 +359,7 @@ Public Class pdf
         Next
 
         t.Widths = intWidth
-        t.WidthPercentage = 100.0F
+        t.Width = 100.0F
         t.Cellpadding = 2
         t.Cellspacing = 0
         t.BorderColor = BorderCol
@@ -492,7 +492,7 @@ Public Class pdf
 
             End If
             PageHeader = New HeaderFooter(PHeader, False)
-            PageHeader.Border = Element.NO_BORDER
+            PageHeader.Border = iTextSharp.text.Rectangle.NO_BORDER
             PageHeader.Alignment = Element.ALIGN_CENTER
             doc.Header = PageHeader
 
@@ -595,7 +595,7 @@ Public Class pdf
         Next
 
         t.Widths = intWidth
-        t.WidthPercentage = 100.0F
+        t.Width = 100.0F
         t.Cellpadding = 2
         t.Cellspacing = 0
         With DataTgv

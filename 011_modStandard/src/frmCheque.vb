@@ -434,10 +434,10 @@ Public Class frmCheque
         Me.Width = Me.Width + (Me.Width - Me.ClientSize.Width)
 
         Select Case unit
-            Case modStandard.frmCheque.units.Inches
+            Case frmCheque.units.Inches
                 RTop.ScaleMode = enumScaleMode.Inch
                 RLeft.ScaleMode = enumScaleMode.Inch
-            Case modStandard.frmCheque.units.cm
+            Case frmCheque.units.cm
                 RTop.ScaleMode = enumScaleMode.Centimeter
                 RLeft.ScaleMode = enumScaleMode.Centimeter
         End Select
@@ -449,9 +449,9 @@ Public Class frmCheque
     ''' </summary>
     Public Function Convet(ByVal dbl As Double, ByVal unit As units)
         Select Case unit
-            Case modStandard.frmCheque.units.cm
+            Case frmCheque.units.cm
                 Return (dbl * (DpiX / 3))
-            Case modStandard.frmCheque.units.Inches
+            Case frmCheque.units.Inches
                 Return dbl * DpiX
             Case Else
                 Return dbl

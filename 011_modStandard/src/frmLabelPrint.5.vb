@@ -160,7 +160,7 @@ Partial Public Class frmLabelPrint
             dblCurrentZoomValue = 1.0
             dblOldZoomValue = 0.0
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -170,7 +170,7 @@ Partial Public Class frmLabelPrint
             strlbAcName = ""
 
             If txtName.Text = "" Then
-                MessageBox.Show("Name is Compulsory Field", pbstrValidation, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Name is Compulsory Field", modtd.pbstrValidation, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             Else
                 strlbAcName = txtName.Text
@@ -180,7 +180,7 @@ Partial Public Class frmLabelPrint
             ' available after a view.
             txtImpBankHead.Enabled = True
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -189,7 +189,7 @@ Partial Public Class frmLabelPrint
         Try
             strlbAcName = ""
             If txtImpBankHead.Text = "" Then
-                MessageBox.Show("Import From is Compulsory Field", pbstrValidation, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Import From is Compulsory Field", modtd.pbstrValidation, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             Else
                 strlbAcName = txtImpBankHead.Text
@@ -199,7 +199,7 @@ Partial Public Class frmLabelPrint
             txtName.Text = strlbAcName
             prcview()
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -232,7 +232,7 @@ Partial Public Class frmLabelPrint
                 End If
             Next
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -293,7 +293,7 @@ Partial Public Class frmLabelPrint
             Next
             prcSetToolTipCreateProg(dt)
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -345,7 +345,7 @@ Partial Public Class frmLabelPrint
             prcNew(Val(txtHeight.Text), Val(txtWidth.Text), units.Inches)
 
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
     ''' <summary>
@@ -418,7 +418,7 @@ Partial Public Class frmLabelPrint
                 End If
             End If
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -481,7 +481,7 @@ Partial Public Class frmLabelPrint
             End If
             prcCreateObj(dt)
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 
@@ -527,7 +527,7 @@ Partial Public Class frmLabelPrint
                 Next
             End With
         Catch ex As Exception
-            prcHandleErrors(ex)
+            modtd.prcHandleErrors(ex)
         End Try
     End Sub
 

@@ -14,10 +14,8 @@ Imports NPOI.HSSF.Record
 Imports NPOI.HSSF.UserModel
 Imports NPOI.NPOIFS
 Imports NPOI.POIFS
-Imports NPOI.SS
 Imports NPOI.SS.Formula
 Imports NPOI.SS.Formula.PTG
-Imports NPOI.SS.Formula.Functions
 Imports NPOI.SS.UserModel
 Imports NPOI.SS.Util
 Imports NPOI.Util

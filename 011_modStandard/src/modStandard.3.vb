@@ -1,5 +1,4 @@
 Imports System.Data.OleDb.OleDbConnection
-Imports Excel = Microsoft.Office.Interop.Excel
 Imports System.Windows.Forms
 Imports System.Data.OleDb
 Imports System.Configuration

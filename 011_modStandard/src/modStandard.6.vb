@@ -61,7 +61,7 @@ Partial Public Class modStandard
             .DefaultPageSettings.Margins = Mymargin
         End With
 
-        MyTreeGridViewPrinter = New clsTreeGridViewPrinter(TGV, MyPrintDocument, True, True, strGridReportTitle, Color.Black, True, True, strGridSubHead, blnPrintCurrentDateTime, StringAlignment.Far)
+        MyTreeGridViewPrinter = New clsTreeGridViewPrinter(TGV, MyPrintDocument, True, True, strGridReportTitle, Drawing.Color.Black, True, True, strGridSubHead, blnPrintCurrentDateTime, StringAlignment.Far)
         ' The page range and range kind come from the dialog, where AllowSomePages lets the user
         ' choose a page range.
         MyTreeGridViewPrinter.FromPage = MyPrintDialog.PrinterSettings.FromPage

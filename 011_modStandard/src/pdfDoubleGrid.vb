@@ -265,7 +265,7 @@ Public Class pdfDoubleGrid
                 Dim tdoc As iTextSharp.text.Table
                 tdoc = New iTextSharp.text.Table(2, 1)
                 tdoc.Widths = TheWidths
-                tdoc.WidthPercentage = 100
+                tdoc.Width = 100
                 ' With no padding or spacing, the inner tables sit flush in their cells.
                 tdoc.Cellpadding = 0
                 tdoc.Cellspacing = 0
@@ -399,7 +399,7 @@ Public Class pdfDoubleGrid
         ' Pixel widths act only as proportions here. With WidthPercentage 100, the table spans the
         ' full width available to it.
         TheTable.Widths = TheWidths
-        TheTable.WidthPercentage = 100
+        TheTable.Width = 100
         TheTable.Cellpadding = 2
         TheTable.Cellspacing = 0
         TheTable.BorderColor = Me.BorderCol
@@ -450,7 +450,7 @@ Public Class pdfDoubleGrid
         Next
 
         TheTable.Widths = TheWidths
-        TheTable.WidthPercentage = 100
+        TheTable.Width = 100
         TheTable.Cellpadding = 2
         TheTable.Cellspacing = 0
         TheTable.BorderColor = Me.BorderCol
@@ -614,7 +614,7 @@ Public Class pdfDoubleGrid
                 Dim tdoc As iTextSharp.text.Table
                 tdoc = New iTextSharp.text.Table(2, 1)
                 tdoc.Widths = TheWidths
-                tdoc.WidthPercentage = 100
+                tdoc.Width = 100
                 tdoc.Cellpadding = 0
                 tdoc.Cellspacing = 0
                 tdoc.BorderColor = BorderCol
@@ -744,7 +744,7 @@ Public Class pdfDoubleGrid
         Next
 
         TheTable.Widths = TheWidths
-        TheTable.WidthPercentage = 100
+        TheTable.Width = 100
         TheTable.Cellpadding = 2
         TheTable.Cellspacing = 0
         TheTable.BorderColor = Me.BorderCol
@@ -793,7 +793,7 @@ Public Class pdfDoubleGrid
         Next
 
         TheTable.Widths = TheWidths
-        TheTable.WidthPercentage = 100
+        TheTable.Width = 100
         TheTable.Cellpadding = 2
         TheTable.Cellspacing = 0
         TheTable.BorderColor = Me.BorderCol

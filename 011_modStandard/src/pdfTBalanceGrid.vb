@@ -238,7 +238,7 @@ Public Class pdfTBalanceGrid
                 w(0) = PageWidth
                 w(1) = PageWidth1
                 dt.Widths = w
-                dt.WidthPercentage = 100
+                dt.Width = 100
                 dt.Cellpadding = 0
                 dt.Cellspacing = 0
                 dt.BorderColor = BorderCol
@@ -365,7 +365,7 @@ Public Class pdfTBalanceGrid
         Next
 
         Dt.Widths = Cw
-        Dt.WidthPercentage = 100
+        Dt.Width = 100
         Dt.Cellpadding = 2
         Dt.Cellspacing = 0
         Dt.BorderColor = BorderCol
@@ -408,7 +408,7 @@ Public Class pdfTBalanceGrid
         Next
 
         Dt.Widths = Cw
-        Dt.WidthPercentage = 100
+        Dt.Width = 100
         Dt.Cellpadding = 2
         Dt.Cellspacing = 0
         Dt.BorderColor = BorderCol

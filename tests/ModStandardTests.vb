@@ -139,4 +139,14 @@ Public Class ModStandardTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub J23_ProjectParameters_AreReadPerDocument()
+        Dim modtd As New modStandard.modStandard
+        modtd.prcSetPorjectParameters()
+        Assert.Equal("L", modtd.pbstrNarrMode(2))
+        Assert.True(modtd.PbCommonNar(1))
+        Assert.False(modtd.PbCommonNar(2))
+        Assert.Equal("Y", modtd.PbstrPrintLetterHead(1))
+    End Sub
+
 End Class

@@ -5,9 +5,7 @@ Partial Public Class modStandard
 #Region "Session"
     ''' <summary>
     ''' Fills the session from the program's settings, so the start's instance and every instance a
-    ''' form or library creates see the same database, company, user, period and captions. The
-    ''' program has no login screen: the session is the seeded company 1, user 1 (role "A") and
-    ''' its financial year 2024-25.
+    ''' form or library creates see the same database, company, user, period and captions.
     ''' </summary>
     Public Sub New()
         prcGetServerVariables()
@@ -24,17 +22,22 @@ Partial Public Class modStandard
         pbstrErrorCaption = "Error"
         pbstrValidation = "Validation"
 
-        pbIntCompanyId = 1
-        pbIntGrpCompanyId = 1
-        pbIntUserId = "1"
-        pbstrUserName = "admin"
-        pbstrUserRole = pbstrAdminLoginMode
-        pbstrLoginMode = pbstrAdminLoginMode
-        pbIntYrId = 2024
-        pbdtPeriodStartDate = New Date(2024, 4, 1)
-        pbdtPeriodEndDate = New Date(2025, 3, 31)
-        pbstrFinancialYear = "2024-2025"
-        pbstrLogInPeriod = "2024-2025"
+        Dim objReader As New AppSettingsReader
+        pbIntCompanyId = objReader.GetValue("CompanyId", GetType(Integer))
+        pbIntGrpCompanyId = pbIntCompanyId
+        pbstrCompanyName = objReader.GetValue("CompanyName", GetType(String))
+        pbIntUserId = objReader.GetValue("UserId", GetType(String))
+        pbstrUserName = objReader.GetValue("UserName", GetType(String))
+        pbstrLogInPersonName = pbstrUserName
+        pbstrUserRole = objReader.GetValue("UserRole", GetType(String))
+        pbstrLoginMode = pbstrUserRole
+        pbdtPeriodStartDate = objReader.GetValue("PeriodStart", GetType(Date))
+        pbdtPeriodEndDate = objReader.GetValue("PeriodEnd", GetType(Date))
+        pbIntYrId = pbdtPeriodStartDate.Year
+        pbstrFinancialYear = pbdtPeriodStartDate.Year & "-" & pbdtPeriodEndDate.Year
+        pbstrLogInPeriod = pbstrFinancialYear
+        ' The project parameters are indexed by document id (prcSetPorjectParameters).
+        ReDim pbstrNarrMode(99), PbCommonNar(99), PbAllowPost(99), PbWarnNeg(99), PbNetAmtInput(99), PbShowBal(99), PbPrintVoucher(99), PbstrPrintLetterHead(99)
 
         pbstrSendMail = "SENDMAIL"
         pbstrSendSMS = "SENDSMS"
@@ -44,6 +47,11 @@ Partial Public Class modStandard
         str2DecFormat = fnGetDecFormat(2)
         str3DecFormat = fnGetDecFormat(3)
         str4DecFormat = fnGetDecFormat(4)
+
+        ' The NAV download and SMS paths call these fields, which nothing else sets.
+        modtd = Me
+        clsm = New libMessages.Personalpack.Messages.clsMessages
+        clsDl = New LibDLPP.Personalpack.DataLayer.clsDataLayer
     End Sub
 #End Region
 

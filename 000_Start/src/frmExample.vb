@@ -48,7 +48,7 @@ Public Class frmExample
         cas.DisplayMember = "Ac_Name"
 
         Dim ds As New DataSet
-        ds.Tables.Add(dtAccounts.DefaultView.ToTable(True, "Ac_GpName"))
+        ds.Tables.Add(dtAccounts.DefaultView.ToTable("Groups", True, "Ac_GpName"))
         ds.Tables.Add(dtAccounts.Copy())
         Dim ewg As New TalvaDor.EntityWithGroup With {.Width = 500, .Height = 220}
         With ewg

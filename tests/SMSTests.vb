@@ -5,43 +5,39 @@ Imports Xunit
 
 Public Class SMSTests
 
-    ''' <summary>Address form that hands back the given list as the user's pick.</summary>
-    Private Class clsPickAddress
-        Inherits SMS.baseAddressFrom
-        Private strPick As String
-        Public Sub New(ByVal strList As String)
-            strPick = strList
-        End Sub
-        Protected Overrides Sub OnShown(ByVal e As EventArgs)
-            MyBase.OnShown(e)
-            finalResult = strPick
-            DialogResult = DialogResult.OK
-        End Sub
-    End Class
-
     ''' <summary>
-    ''' Shows the form modally; a Timer clicks Address Book, fills the named text box (if given),
-    ''' clicks Send, closes every other modal box (message boxes) and finally the form. Clicks are
-    ''' posted, as a Timer does not tick while its own handler waits in a dialog.
+    ''' Runs the entry point; a Timer clicks Address Book on the SMS form, Show then OK on the address
+    ''' book, fills the named text box (if given), clicks Send, answers message boxes OK and finally
+    ''' closes the form. Clicks are posted, as a Timer does not tick while its own handler waits in a
+    ''' dialog.
     ''' </summary>
-    Private Sub prcRun(ByVal frm As Form, Optional ByVal strTextBox As String = "", Optional ByVal strText As String = "")
+    Private Sub prcRun(ByVal act As Action, Optional ByVal strTextBox As String = "", Optional ByVal strText As String = "")
         Dim intStep As Integer = 0
         Dim tmr As New Timer With {.Interval = 300}
         AddHandler tmr.Tick, Sub()
-                                 For Each frmOpen As Form In Application.OpenForms
-                                     If frmOpen.Modal AndAlso frmOpen.Visible AndAlso frmOpen IsNot frm Then frmOpen.DialogResult = DialogResult.OK : Return
-                                 Next
-                                 intStep += 1
-                                 Select Case intStep
-                                     Case 1 : frm.BeginInvoke(New Action(AddressOf CType(frm.Controls("btnInsert"), Button).PerformClick))
-                                     Case 2
-                                         If strTextBox <> "" Then frm.Controls(strTextBox).Text = strText
-                                         frm.BeginInvoke(New Action(AddressOf CType(frm.Controls("btnSend"), Button).PerformClick))
-                                     Case Else : tmr.Stop() : frm.DialogResult = DialogResult.Cancel
-                                 End Select
+                                 Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                                 If frm Is Nothing Then Return
+                                 If TypeOf frm Is modStandard.frmAddressLabelBook Then
+                                     If frm.Controls.Find("PanData", True)(0).Visible Then
+                                         frm.BeginInvoke(New Action(AddressOf CType(frm.Controls.Find("btnOK", True)(0), Button).PerformClick))
+                                     Else
+                                         frm.BeginInvoke(New Action(AddressOf CType(frm.Controls.Find("tblAddEdit", True)(0), prjctrlToolBarControl.ToolBarAddEditDeleteSave).mnuShow.PerformClick))
+                                     End If
+                                 ElseIf TypeOf frm Is SMS.frmSendMail OrElse TypeOf frm Is SMS.frmSendSMS Then
+                                     intStep += 1
+                                     Select Case intStep
+                                         Case 1 : frm.BeginInvoke(New Action(AddressOf CType(frm.Controls("btnInsert"), Button).PerformClick))
+                                         Case 2
+                                             If strTextBox <> "" Then frm.Controls(strTextBox).Text = strText
+                                             frm.BeginInvoke(New Action(AddressOf CType(frm.Controls("btnSend"), Button).PerformClick))
+                                         Case Else : tmr.Stop() : frm.BeginInvoke(New Action(AddressOf frm.Close))
+                                     End Select
+                                 Else
+                                     frm.DialogResult = DialogResult.OK
+                                 End If
                              End Sub
         tmr.Start()
-        frm.ShowDialog()
+        act()
         tmr.Dispose()
     End Sub
 
@@ -61,23 +57,16 @@ Public Class SMSTests
             strDir = Path.GetDirectoryName(strDir.TrimEnd("/"c))
         End While
         Dim strMailDir As String = Path.Combine(strDir, "run", "mail", "new")
-        Dim strSubject As String = "SMS test " & Guid.NewGuid.ToString("N")
+        Dim strSubject As String = "SMS TEST " & Guid.NewGuid.ToString("N").ToUpper
         Dim strFile As String = Path.Combine(Path.GetTempPath(), "smsattach.txt")
         File.WriteAllText(strFile, "attached")
 
-        SMS.SMSmodStandard.pbIntUserId = 1
-        Dim frm As New SMS.frmSendMail
-        With frm
-            .Email = ""
-            .AddressForm = New clsPickAddress("one@example.com , two@example.com ")
-            .Attachment = strFile
-            .Subject = strSubject
-        End With
-        prcRun(frm)
+        Dim modtd As New modStandard.modStandard
+        prcRun(Sub() modtd.prcLodSchedulerEmail(strFile, strSubject))
 
         Dim strMail As String = Directory.GetFiles(strMailDir).Select(Function(f) File.ReadAllText(f)).Single(Function(s) s.Contains(strSubject))
-        Assert.Contains("one@example.com", strMail)
-        Assert.Contains("two@example.com", strMail)
+        Assert.Contains("sharma@example.com", strMail)
+        Assert.Contains("patel@example.com", strMail)
         Assert.Contains("smsattach.txt", strMail)
     End Sub
 
@@ -113,9 +102,8 @@ Public Class SMSTests
             objCmd.ExecuteNonQuery()
         End Using
         Try
-            Dim frm As New SMS.frmSendSMS
-            frm.AddressForm = New clsPickAddress("9800000001,9800000002")
-            prcRun(frm, "txtMessage", "Paid 50 & thanks")
+            Dim modtd As New modStandard.modStandard
+            prcRun(Sub() modtd.SendSMS(), "txtMessage", "Paid 50 & thanks")
         Finally
             objHttp.Close()
             Using objCon As New MySqlConnection(strCon)
@@ -127,6 +115,7 @@ Public Class SMSTests
         End Try
 
         Assert.Equal({"/sms?to=9800000001&text=Paid%2050%20%26%20thanks&sender=PP",
+                      "/sms?to=9800000011&text=Paid%2050%20%26%20thanks&sender=PP",
                       "/sms?to=9800000002&text=Paid%2050%20%26%20thanks&sender=PP"}, lstUrls.ToArray())
     End Sub
 

@@ -79,14 +79,30 @@ Public Class frmStart
         fnAdd(mnuScreens, "Amount in words", Sub() MsgBox(modtd.GetFigures(InputBox("Amount", , "1234567.50"))))
         fnAdd(mnuScreens, "Cheque layout", Sub() Call New modStandard.frmCheque(3.5, 8, modStandard.frmCheque.units.Inches).Show(Me))
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
-        fnAdd(mnuScreens, "Report set", Sub() Call New modStandard.frmReportNameDialog(modtd, "mnuAccounts", "1", New DataTable, Nothing).ShowDialog(Me))
+        fnAdd(mnuScreens, "Report set", AddressOf prcReportSet)
+        fnAdd(mnuScreens, "Record set name", Sub() MsgBox(modtd.fnGetRecorSetName("mnuAddressBook")))
         fnAdd(mnuScreens, "Sheet select", Sub() MsgBox(modtd.fngetSheet(CType(dgvMain.DataSource, DataTable))))
-        fnAdd(mnuScreens, "Report viewer", Sub() Call New modStandard.frmRDLCViewer().Show(Me))
+        fnAdd(mnuScreens, "Cheque report", AddressOf prcChequeReport)
+        fnAdd(mnuScreens, "Voucher report", AddressOf prcVoucherReport)
         fnAdd(mnuScreens, "NAV import", Sub() modtd.prcSaveNAV())
         fnAdd(mnuScreens, "Open backup file", Sub() MsgBox(modtd.fnGetOpenFileDigForbackup()))
 
         fnAdd(mnuMail, "Send mail", Sub() modtd.prcLodEmail("", "Accounts"))
-        fnAdd(mnuMail, "Address book", Sub() modtd.prcLodAddressLabelBook())
+        fnAdd(mnuMail, "Address book", Sub()
+                                           modtd.prcLodAddressLabelBook()
+                                           modtd.instAddressLabelBook.Show(Me)
+                                       End Sub)
+        fnAdd(mnuMail, "Send message", Sub()
+                                           modtd.MessageTo = InputBox("Mobile", , "9800000001")
+                                           modtd.Message = InputBox("Message", , "Balance reminder")
+                                           MsgBox(modtd.SendMEssage())
+                                       End Sub)
+        fnAdd(mnuMail, "Bank receipt SMS", Sub()
+                                               Dim dtItem As New DataTable
+                                               dtItem.Columns.Add("Account")
+                                               dtItem.Rows.Add(dgvMain.CurrentRow.Cells("Ac_Name").Value)
+                                               modtd.prcSendMessageForBankRecipt(dtItem, "123456", Today, 1000, modtd.pbIntCompanyId)
+                                           End Sub)
         fnAdd(mnuMail, "Send SMS", Sub() modtd.SendSMS())
         fnAdd(mnuMail, "Scheduler mail", Sub() modtd.prcLodSchedulerEmail("", "Accounts"))
 
@@ -116,6 +132,40 @@ Public Class frmStart
                 DataGridViewToExcelFile.ExcelGenerator.GenerateforNormalDgv(dgvMain, "Accounts", modtd.pbstrCompanyName).SaveAs(dlg.FileName)
             End If
         End Using
+    End Sub
+
+    Private Sub prcReportSet()
+        Dim dtSel As New DataTable
+        With dtSel.Columns
+            .Add("Control") : .Add("Value") : .Add("StartDate", GetType(Boolean)) : .Add("EndDate", GetType(Boolean)) : .Add("Order", GetType(Integer))
+        End With
+        modtd.Additem(dtSel, "CasCity", "( 'Pune' )")
+        If New modStandard.frmReportNameDialog(modtd, "mnuAddressBook", "frmAddressLabelBook", dtSel, New ToolStripMenuItem).ShowDialog(Me) = DialogResult.OK Then
+            modtd.prcLodAddressLabelBook()
+            Dim frmBook As modStandard.frmAddressLabelBook = modtd.instAddressLabelBook
+            AddHandler frmBook.Shown, Sub() modtd.PrcApplySetting(dtSel, frmBook, True)
+            frmBook.Show(Me)
+        End If
+    End Sub
+
+    Private Sub prcChequeReport()
+        Dim frmChq As New modStandard.frmCheque(3.5, 8, modStandard.frmCheque.units.Inches)
+        frmChq.ShowDialog(Me)
+        If Not frmChq.WantToSave Then Exit Sub
+        Dim strPath As String = ""
+        Call New modStandard.clsRdlcManager().prcReadXMLFile(frmChq.Position, 3.5, 8, "011_modStandard/src/Reports/Cheque.rdlc", strPath, True)
+        Dim dtChq As New DataTable("Cheque")
+        For Each strCol As String In New String() {"PAID_TO", "ChqDate", "Amount", "AmountINWords", "ACPayee", "BearerCrossline", "SignName", "SignDesig"}
+            dtChq.Columns.Add(strCol)
+        Next
+        dtChq.Rows.Add(dgvMain.CurrentRow.Cells("Ac_Name").Value, Today.ToShortDateString, "1000.00", modtd.GetFigures("1000"), "A/C Payee", "", modtd.pbstrUserName, "")
+        Call New modStandard.frmRDLCViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", dtChq)}.Show(Me)
+    End Sub
+
+    Private Sub prcVoucherReport()
+        Dim strPath As String = ""
+        Call New modStandard.clsRdlcVoucherManager().prcReadXMLFile(Nothing, 3.5, 8, "011_modStandard/src/Reports/Cheque.rdlc", strPath)
+        Call New modStandard.frmRDLCVoucherViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", dgvMain.DataSource)}.Show(Me)
     End Sub
 
     Private Sub prcHelpWindow()

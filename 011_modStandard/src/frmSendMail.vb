@@ -520,9 +520,7 @@ Public Class frmSendMail
             Dim SignBlock1 As String = fnGetSignatureBlock1()
             Dim SignBlock2 As String = fnGetSignatureBlock2()
             Dim SignBlock3 As String = fnGetSignatureBlock3()
-            ' CC here is the value set through the CC property before the form loaded, not the
-            ' current text of txtcc.
-            strResult = SendMailWithAttachment(txtToAdd.Text, txtFromAdd.Text, txtPassword.Text, txtSMTP.Text, txtSubject.Text, txtBody.Text, txtAttachment.Text, strpath, sign, SignBlock1, SignBlock2, SignBlock3, CC)
+            strResult = SendMailWithAttachment(txtToAdd.Text, txtFromAdd.Text, txtPassword.Text, txtSMTP.Text, txtSubject.Text, txtBody.Text, txtAttachment.Text, strpath, sign, SignBlock1, SignBlock2, SignBlock3, txtcc.Text)
             ' The confirmation mail goes out only when both ConfirmSubject and ConfirmBody are
             ' set. It goes to the same recipients with no attachment and no CC. Its result
             ' replaces that of the first send, so the message below reflects the confirmation

@@ -39,6 +39,14 @@ Partial Public Class modStandard
         ' The project parameters are indexed by document id (prcSetPorjectParameters).
         ReDim pbstrNarrMode(99), PbCommonNar(99), PbAllowPost(99), PbWarnNeg(99), PbNetAmtInput(99), PbShowBal(99), PbPrintVoucher(99), PbstrPrintLetterHead(99)
 
+        ' The user's mail settings, as the mail forms read them.
+        Dim dsMail As DataSet = New LibBLPP.clsBLAutoMail With {.DBName = pbstrDataBase, .UserId = pbIntUserId}.fngetFromEmailIdandSmtp()
+        If dsMail IsNot Nothing AndAlso dsMail.Tables(0).Rows.Count > 0 Then
+            With dsMail.Tables(0).Rows(0)
+                pbstrEmail = .Item("Email") : pbstrSMTP = .Item("Smtp") : pbIS_SSL = .Item("Is_SSL")
+            End With
+        End If
+
         pbstrSendMail = "SENDMAIL"
         pbstrSendSMS = "SENDSMS"
 

@@ -48,6 +48,14 @@ Public Class frmStart
         fnAdd(mnuGrid, "Export to Excel (report)", Sub() modtd.prcTrfDataForCrystalRep(dgvMain, "Accounts"))
         fnAdd(mnuGrid, "Export workbook", AddressOf prcExportWorkbook)
         fnAdd(mnuGrid, "Export to PDF", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain))
+        fnAdd(mnuGrid, "Export to PDF (two grids)", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain, dgvMain))
+        fnAdd(mnuGrid, "Graph of selected rows", Sub() modtd.prcGenGraph("Accounts", "Accounts", "Account", "Amount", "A2", "B" & (dgvMain.SelectedRows.Count + 2), dgvMain, Nothing))
+        fnAdd(mnuGrid, "Open workbook with print preview", Sub() modtd.prcOpenExcelFileWithPrintPrev(modtd.fnGetOpenFileDigForExcelFile()))
+        fnAdd(mnuGrid, "CSV to Excel", Sub()
+                                           Using dlg As New OpenFileDialog With {.Filter = "CSV (*.csv)|*.csv"}
+                                               If dlg.ShowDialog(Me) = DialogResult.OK Then MsgBox(modtd.ConvertCsvToExcel(dlg.FileName, IO.Path.ChangeExtension(dlg.FileName, ".xlsx")))
+                                           End Using
+                                       End Sub)
         clsTemplate = New TemplateBuilder.clsTemplateBuilder(modtd.pbstrDataBase)
         With clsTemplate
             .RepName = "Accounts" : .RepTitle = lblTitle.Text : .dgv = dgvMain
@@ -81,11 +89,22 @@ Public Class frmStart
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
         fnAdd(mnuScreens, "Report set", AddressOf prcReportSet)
         fnAdd(mnuScreens, "Record set name", Sub() MsgBox(modtd.fnGetRecorSetName("mnuAddressBook")))
-        fnAdd(mnuScreens, "Sheet select", Sub() MsgBox(modtd.fngetSheet(CType(dgvMain.DataSource, DataTable))))
+        fnAdd(mnuScreens, "Sheet select", Sub()
+                                              Dim dtTables As New DataTable
+                                              dtTables.Columns.Add("TABLE_NAME")
+                                              For Each dgvCol As DataGridViewColumn In dgvMain.Columns
+                                                  dtTables.Rows.Add(dgvCol.HeaderText)
+                                              Next
+                                              MsgBox(modtd.fngetSheet(dtTables))
+                                          End Sub)
+        fnAdd(mnuScreens, "Sheet select (workbook)", Sub() MsgBox(modtd.fngetSheet(New Excel.Application().Workbooks.Open(modtd.fnGetOpenFileDigForExcelFile()))))
         fnAdd(mnuScreens, "Cheque report", AddressOf prcChequeReport)
         fnAdd(mnuScreens, "Voucher report", AddressOf prcVoucherReport)
-        fnAdd(mnuScreens, "NAV import", Sub() modtd.prcSaveNAV())
+        fnAdd(mnuScreens, "NAV import", Sub() modtd.fnDownLoadFile())
         fnAdd(mnuScreens, "Open backup file", Sub() MsgBox(modtd.fnGetOpenFileDigForbackup()))
+        fnAdd(mnuScreens, "Open Excel/XML file", Sub() MsgBox(modtd.fnGetOpenFileDigForXML_XLSFile()))
+        fnAdd(mnuScreens, "Copy file to attachments", Sub() MsgBox(modtd.prcRenameFile(modtd.prcCopyFileToServer(modtd.fnGetOpenFileDigForXML_XLSFile()), InputBox("New name (blank keeps it)"))))
+        fnAdd(mnuScreens, "Save zip dialog", Sub() MsgBox(modtd.GetZipSaveFileDialog().ShowDialog(Me)))
 
         fnAdd(mnuMail, "Send mail", Sub() modtd.prcLodEmail("", "Accounts"))
         fnAdd(mnuMail, "Address book", Sub()

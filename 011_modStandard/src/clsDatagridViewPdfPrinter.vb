@@ -166,9 +166,9 @@ Public Class clsDataGridViewPdfPrinter
 
     Private Sub prcsetFontFactory()
 
-        Dim FontDirs As String = Environment.GetFolderPath(System.Environment.SpecialFolder.System)
-        ' Replaces the last folder name of the system directory with "Fonts", e.g. ...\System32
-        ' becomes ...\Fonts. The fonts there can then be found by family name.
+        Dim FontDirs As String = Environment.GetFolderPath(System.Environment.SpecialFolder.Fonts)
+        ' Replaces the last folder name of the fonts directory with "Fonts", e.g. ...\Fonts stays
+        ' ...\Fonts. The fonts there can then be found by family name.
         Dim AddPath As String = FontDirs.Substring(FontDirs.LastIndexOf("\") + 1)
         FontDirs = FontDirs.Replace(AddPath, "Fonts")
 

@@ -128,9 +128,9 @@ Public Class pdf
         Return mc
     End Function
     Private Sub prcsetFontFactory()
-        Dim WinPath As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
-        ' For a system folder such as C:\Windows\System32, the last segment "System32" is swapped
-        ' for "Fonts", giving C:\Windows\Fonts.
+        Dim WinPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Fonts)
+        ' For the fonts folder C:\Windows\Fonts, swapping the last segment for "Fonts" leaves it
+        ' unchanged.
         Dim strSub As String = WinPath.Substring(WinPath.LastIndexOf("\") + 1)
 
 

@@ -461,14 +461,16 @@ Partial Public Class modStandard
         Try
             Dim RemoteUrl
             Dim sFile As String
+            ConfigApp = New System.Configuration.AppSettingsReader
+            strFilePath = ConfigApp.GetValue("TempPath", GetType(String)) & "NAV0.txt"
 
             If System.IO.File.Exists(strFilePath) = True Then
                 System.IO.File.Delete(strFilePath)
             End If
-            RemoteUrl = "http://portal.amfiindia.com/spages/NAV0.txt"
-            ' The list is written to a fixed local path, replacing any earlier copy there. The
+            RemoteUrl = ConfigApp.GetValue("NAVUrl", GetType(String))
+            ' The list is written to the temp folder, replacing any earlier copy there. The
             ' empty first argument is not used by fnGetPackage.
-            fnImportBhavCopy = fnGetPackage("", "D:\telrelin\NAV0.txt", RemoteUrl)
+            fnImportBhavCopy = fnGetPackage("", strFilePath, RemoteUrl)
             ' On a failed download the user sees this message after the one from fnGetPackage, and
             ' nothing is saved.
             If fnImportBhavCopy = False Then

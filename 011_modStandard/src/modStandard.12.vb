@@ -572,7 +572,7 @@ Partial Public Class modStandard
         Dim strExt As String
         ConfigApp = New System.Configuration.AppSettingsReader
         Dim strFilePath As String = ConfigApp.GetValue("emailAttchmentPath", GetType(String))
-        strFileName = strSourceFullPath.Substring(strSourceFullPath.LastIndexOf("\") + 1)
+        strFileName = strSourceFullPath.Substring(strSourceFullPath.LastIndexOfAny("\/".ToCharArray) + 1)
         strExt = strFileName.Substring(strFileName.LastIndexOf("."))
         ' The name ends at the first dot and the extension starts at the last, so "a.b.pdf" copies
         ' as "a.pdf".

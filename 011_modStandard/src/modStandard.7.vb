@@ -18,8 +18,9 @@ Partial Public Class modStandard
         Try
             Dim fls As New Scripting.FileSystemObject
             Dim xlBook As Excel.Workbook
-            If Not fls.FolderExists("c:\temp_graph") Then
-                fls.CreateFolder("c:\temp_graph")
+            Dim strGraphPath As String = AppSettings("TempPath")
+            If Not fls.FolderExists(strGraphPath) Then
+                fls.CreateFolder(strGraphPath)
             End If
 
             xlRep = New Excel.Application
@@ -89,16 +90,14 @@ Partial Public Class modStandard
                 End With
                 Dim strFile As String
                 strFile = Format$(Now, "ddMMyyyyhhmmss")
-                xlBook.SaveAs("c:\temp_Graph\GR" & strFile & "_chart" & ".xls")
+                xlBook.SaveAs(strGraphPath & "GR" & strFile & "_chart" & ".xls")
                 xlBook.Close()
                 xlRep.Quit()
                 ' The workbook is saved and closed first, then reopened in a new visible instance
                 ' so the user sees the saved file.
                 xlRep = New Excel.Application
                 xlRep.Visible = True
-                ' Windows paths are case-insensitive, so this is the same folder as c:\temp_graph
-                ' created above.
-                xlRep.Workbooks.Open("c:\temp_Graph\GR" & strFile & "_chart" & ".xls")
+                xlRep.Workbooks.Open(strGraphPath & "GR" & strFile & "_chart" & ".xls")
             End With
 
         Catch ex As Exception

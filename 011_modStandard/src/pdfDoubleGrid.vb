@@ -122,12 +122,12 @@ Public Class pdfDoubleGrid
         Return newC
     End Function
     ''' <summary>
-    ''' Points FontFactory at the Windows Fonts folder, which sits beside the System folder.
-    ''' Example: "C:\Windows\System32" becomes "C:\Windows\Fonts". Replace changes every occurrence
+    ''' Points FontFactory at the Windows Fonts folder.
+    ''' Example: "C:\Windows\Fonts" stays "C:\Windows\Fonts". Replace changes every occurrence
     ''' of the last folder name anywhere in the path.
     ''' </summary>
     Private Sub prcsetFontFactory()
-        Dim fontPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
+        Dim fontPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Fonts)
         Dim windowsPath As String = fontPath.Substring(fontPath.LastIndexOf("\") + 1)
         fontPath = fontPath.Replace(windowsPath, "Fonts")
         iTextSharp.text.FontFactory.RegisterDirectory(fontPath)

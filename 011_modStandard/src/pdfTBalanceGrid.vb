@@ -108,9 +108,8 @@ Public Class pdfTBalanceGrid
     End Function
 
     Private Sub prcsetFontFactory()
-        ' The Fonts folder is a sibling of the System folder: C:\Windows\System32 becomes
-        ' C:\Windows\Fonts.
-        Dim fPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.System)
+        ' The Fonts folder: C:\Windows\Fonts stays C:\Windows\Fonts.
+        Dim fPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Fonts)
         Dim p As String = fPath.Substring(fPath.LastIndexOf("\") + 1)
         fPath = fPath.Replace(p, "Fonts")
         iTextSharp.text.FontFactory.RegisterDirectory(fPath)

@@ -40,8 +40,11 @@ Public Class frmStart
         fnAdd(mnuGrid, "Find", AddressOf prcFind)
         fnAdd(mnuGrid, "Print preview", Sub() modtd.prcPrintPreview("Accounts", dgvMain))
         fnAdd(mnuGrid, "Panel print preview", Sub() modtd.prcPrintPanelPreview("Accounts", dgvMain))
-        fnAdd(mnuGrid, "Journal voucher print preview", Sub() modtd.prcJVPrintPreview("Accounts", dgvMain))
-        fnAdd(mnuGrid, "Ledger print preview", Sub() modtd.prcLedgerPrintPreview("Accounts", dgvMain))
+        fnAdd(mnuGrid, "Journal voucher print preview", Sub() modtd.prcJVPrintPreview("Journal", fnEntriesGrid()))
+        fnAdd(mnuGrid, "Ledger print preview", Sub() modtd.prcLedgerPrintPreview("Ledger", fnEntriesGrid()))
+        fnAdd(mnuGrid, "Tree grid print preview", Sub() modtd.prcPrintPreview("Accounts", fnTree(Of AdvancedDataGridView.TreeGridView)()))
+        fnAdd(mnuGrid, "Trial balance print preview", Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedDataGridView.TreeGridView)(), fnTree(Of AdvancedDataGridView.TreeGridView)(), "AAAPL1234C"))
+        fnAdd(mnuGrid, "Trial balance print preview (tree)", Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedTreeGridView.TreeGridView)(), fnTree(Of AdvancedTreeGridView.TreeGridView)(), "AAAPL1234C"))
         fnAdd(mnuGrid, "Loan print preview", Sub() modtd.prcLoanPrintPreview("Accounts", "Footer", "Footer 1", dgvMain))
         fnAdd(mnuGrid, "Two grids print preview", Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgvMain, dgvMain))
         fnAdd(mnuGrid, "Export to Excel", Sub() modtd.prcTrfData(dgvMain, "Accounts"))
@@ -85,8 +88,13 @@ Public Class frmStart
         fnAdd(mnuScreens, "Help window", AddressOf prcHelpWindow)
         fnAdd(mnuScreens, "Help topic", Sub() modtd.showHelp("mnuAccounts", modtd.pbstrDataBase))
         fnAdd(mnuScreens, "Amount in words", Sub() MsgBox(modtd.GetFigures(InputBox("Amount", , "1234567.50"))))
-        fnAdd(mnuScreens, "Cheque layout", Sub() Call New modStandard.frmCheque(3.5, 8, modStandard.frmCheque.units.Inches).Show(Me))
+        fnAdd(mnuScreens, "Cheque layout", AddressOf prcChequeLayout)
+        fnAdd(mnuScreens, "Cheque print", AddressOf prcChequePrint)
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
+        fnAdd(mnuScreens, "Label print", Sub()
+                                             Dim ds As DataSet = New ClsBLDaybook With {.DBName = modtd.pbstrDataBase, .CompanyID = modtd.pbIntCompanyId, .Ac_Name = "Tea 250g"}.fnGetDataSourceForLabelDtl()
+                                             modtd.prcLabelPrintPreview("Labels", CType(dgvMain.DataSource, DataTable), ds.Tables(0), ds.Tables(1), 2, False, modtd:=modtd)
+                                         End Sub)
         fnAdd(mnuScreens, "Report set", AddressOf prcReportSet)
         fnAdd(mnuScreens, "Record set name", Sub() MsgBox(modtd.fnGetRecorSetName("mnuAddressBook")))
         fnAdd(mnuScreens, "Sheet select", Sub()
@@ -151,6 +159,47 @@ Public Class frmStart
                 DataGridViewToExcelFile.ExcelGenerator.GenerateforNormalDgv(dgvMain, "Accounts", modtd.pbstrCompanyName).SaveAs(dlg.FileName)
             End If
         End Using
+    End Sub
+
+    Private Function fnEntriesGrid() As DataGridView
+        Dim dt As DataTable = New clsBLTBalancesheet With {.DBName = modtd.pbstrDataBase, .CompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate, .Memo = "N"}.fnGetReportSourceForBLS().Tables(1)
+        For Each arr() As String In {({"Vc_Date", "Entry Date"}), ({"Vc_No", "Entry No"}), ({"Ac_Name", "Particulars"}), ({"Vd_Dr", "DEBIT"}), ({"Vd_Cr", "CREDIT"})}
+            dt.Columns(arr(0)).ColumnName = arr(1)
+        Next
+        prcShowData(dt)
+        Return dgvMain
+    End Function
+
+    ''' <summary>
+    ''' The grid's rows in a tree grid of type T (a Type column of 2 marks account lines).
+    ''' </summary>
+    Private Function fnTree(Of T As {DataGridView, New})() As T
+        Dim dt As DataTable = CType(dgvMain.DataSource, DataTable).Copy()
+        If Not dt.Columns.Contains("Type") Then dt.Columns.Add("Type", GetType(Integer), "2")
+        Return New T With {.AllowUserToAddRows = False, .BindingContext = New BindingContext, .DataSource = dt}
+    End Function
+
+    Private Sub prcChequeLayout()
+        Dim cls As New ClsBLDaybook With {.DBName = modtd.pbstrDataBase, .CompanyID = modtd.pbIntCompanyId, .LabelType = "C", .Ac_Name = "State Bank", .Bank_Id = 3, .ChqHeight = 3.5, .ChqWidth = 8}
+        Dim frm As New modStandard.frmCheque(3.5, 8, modStandard.frmCheque.units.Inches)
+        frm.Position = cls.fnGetDataSourceForLabelDtl().Tables(1)
+        frm.FnSetPostion()
+        frm.ShowDialog(Me)
+        If frm.WantToSave Then
+            cls.RulerWidth = frm.RulerWidth : cls.RulerHeight = frm.RulerHeight : cls.Position = frm.Position
+            cls.fnInsertOrUpdateLabelDetails()
+        End If
+    End Sub
+
+    Private Sub prcChequePrint()
+        Dim dtTemplate As DataTable = New ClsBLDaybook With {.DBName = modtd.pbstrDataBase, .CompanyID = modtd.pbIntCompanyId, .Ac_Name = "State Bank"}.fnGetDataSourceForLabelDtl().Tables(1)
+        Dim dt As New DataTable
+        For Each strCol As String In {"Paid To", "Cheque Date", "ACPayeeOnly", "SignName", "SignDesig", "RulerWidth", "RulerHeight"}
+            dt.Columns.Add(strCol)
+        Next
+        dt.Columns.Add("Amount", GetType(Decimal))
+        dt.Rows.Add(dgvMain.CurrentRow.Cells("Ac_Name").Value, Today.ToShortDateString, True, modtd.pbstrUserName, "", 23, 23, 12345.5D)
+        modtd.prcChequePrintPreview("Cheque", dt, dtTemplate, 3.5, 8, 0, 0, modStandard.frmCheque.units.Inches)
     End Sub
 
     Private Sub prcReportSet()

@@ -612,6 +612,7 @@ Partial Public Class modStandard
         MyDataGridViewPanelPrinter = Nothing
         MyPanelPrinter = Nothing
         MyLabelPrinter = Nothing
+        MyMultipleDataGridViewPrinter = Nothing
         Return True
     End Function
 
@@ -689,6 +690,7 @@ Partial Public Class modStandard
         MyDataGridViewPanelPrinter = Nothing
         MyPanelPrinter = Nothing
         MyLabelPrinter = Nothing
+        MyMultipleDataGridViewPrinter = Nothing
         Return True
     End Function
 #End Region
@@ -755,6 +757,7 @@ Partial Public Class modStandard
         MyDataGridViewPanelPrinter = Nothing
         MyPanelPrinter = Nothing
         MyLabelPrinter = Nothing
+        MyMultipleDataGridViewPrinter = Nothing
 
         Return True
     End Function

@@ -75,9 +75,11 @@ Partial Public Class modStandard
         MyJVDataGridViewPrinter = Nothing
         MyLedgerDataGridViewPrinter = Nothing
         MyLoanDataGridViewPrinter = Nothing
+        MyTBALTGVDataGridViewPrinter = Nothing
         MyDataGridViewPanelPrinter = Nothing
         MyPanelPrinter = Nothing
         MyLabelPrinter = Nothing
+        MyMultipleDataGridViewPrinter = Nothing
 
         Return True
     End Function
@@ -138,6 +140,7 @@ Partial Public Class modStandard
         MyDataGridViewPanelPrinter = Nothing
         MyPanelPrinter = Nothing
         MyLabelPrinter = Nothing
+        MyMultipleDataGridViewPrinter = Nothing
 
         Return True
     End Function
@@ -421,6 +424,19 @@ Partial Public Class modStandard
                 End If
 
             End If
+        ElseIf Not MyDataGridViewPanelPrinter Is Nothing Then
+            If MyDataGridViewPanelPrinter.proPageNumber = 0 Then
+                MyDataGridViewPanelPrinter.PrintDatetime = blnPrintCurrentDateTime
+            End If
+            HasMorePages = MyDataGridViewPanelPrinter.DrawDataGridView(e.Graphics)
+            If MyDataGridViewPanelPrinter.proPageNumber <> 0 Then
+                inttotpages = MyDataGridViewPanelPrinter.proPageNumber
+            Else
+                inttotpages = inttotpages + 1
+            End If
+            If Not MyPrintPreviewDialog Is Nothing Then
+                MyPrintPreviewDialog.lbltotpages.Text = "Total Pages : " & inttotpages
+            End If
         ElseIf Not MyPanelPrinter Is Nothing Then
             If MyPanelPrinter.proPageNumber = 0 Then
                 MyPanelPrinter.PrintDatetime = blnPrintCurrentDateTime
@@ -666,6 +682,7 @@ Partial Public Class modStandard
         MyDataGridViewPanelPrinter = Nothing
         MyDataGridViewPrinter = Nothing
         MyLabelPrinter = Nothing
+        MyMultipleDataGridViewPrinter = Nothing
         BlnWithPaging = True
         MyDataGridViewPrinter = Nothing
         Return True
@@ -728,6 +745,7 @@ Partial Public Class modStandard
             MyLoanDataGridViewPrinter = Nothing
             MyPanelPrinter = Nothing
             MyLabelPrinter = Nothing
+            MyMultipleDataGridViewPrinter = Nothing
         End If
 
 

@@ -97,7 +97,7 @@ Public Class MailJobsTests
     End Function
 
     ''' <summary>Points the stored gateway link at a local listener for act, collecting the URLs.</summary>
-    Private Shared Function fnGatewayUrls(ByVal act As Action) As List(Of String)
+    Friend Shared Function fnGatewayUrls(ByVal act As Action) As List(Of String)
         Dim lstUrls As New List(Of String)
         Dim objPort As New Sockets.TcpListener(IPAddress.Loopback, 0)
         objPort.Start()

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports MySqlConnector
 Imports Xunit
 
 Public Class SMSTests
@@ -72,47 +70,8 @@ Public Class SMSTests
 
     <Fact>
     Public Sub frmSendSMS_CallsGatewayLinkForEachPickedNumber()
-        Dim lstUrls As New List(Of String)
-        Dim objPort As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        objPort.Start()
-        Dim intPort As Integer = CType(objPort.LocalEndpoint, IPEndPoint).Port
-        objPort.Stop()
-        Dim objHttp As New HttpListener
-        objHttp.Prefixes.Add("http://127.0.0.1:" & intPort & "/")
-        objHttp.Start()
-        Dim objServe As Action = Nothing
-        objServe = Sub() objHttp.BeginGetContext(Sub(ar)
-                                                     Try
-                                                         Dim ctx As HttpListenerContext = objHttp.EndGetContext(ar)
-                                                         SyncLock lstUrls : lstUrls.Add(ctx.Request.RawUrl) : End SyncLock
-                                                         ctx.Response.Close()
-                                                         objServe()
-                                                     Catch ex As Exception
-                                                     End Try
-                                                 End Sub, Nothing)
-        objServe()
-
-        Dim strCon As String = "Server=127.0.0.1;Database=PPCompany01;User ID=pp;Password=pp"
-        Dim strOld As String
-        Using objCon As New MySqlConnection(strCon)
-            objCon.Open()
-            strOld = New MySqlCommand("SELECT Sl_Link FROM SMSLink LIMIT 1", objCon).ExecuteScalar()
-            Dim objCmd As New MySqlCommand("UPDATE SMSLink SET Sl_Link = @p0", objCon)
-            objCmd.Parameters.AddWithValue("@p0", "http://127.0.0.1:" & intPort & "/sms?to=©&text=©&sender=PP")
-            objCmd.ExecuteNonQuery()
-        End Using
-        Try
-            Dim modtd As New modStandard.modStandard
-            prcRun(Sub() modtd.SendSMS(), "txtMessage", "Paid 50 & thanks")
-        Finally
-            objHttp.Close()
-            Using objCon As New MySqlConnection(strCon)
-                objCon.Open()
-                Dim objCmd As New MySqlCommand("UPDATE SMSLink SET Sl_Link = @p0", objCon)
-                objCmd.Parameters.AddWithValue("@p0", strOld)
-                objCmd.ExecuteNonQuery()
-            End Using
-        End Try
+        Dim modtd As New modStandard.modStandard
+        Dim lstUrls As List(Of String) = MailJobsTests.fnGatewayUrls(Sub() prcRun(Sub() modtd.SendSMS(), "txtMessage", "Paid 50 & thanks"))
 
         Assert.Equal({"/sms?to=9800000001&text=Paid%2050%20%26%20thanks&sender=PP",
                       "/sms?to=9800000011&text=Paid%2050%20%26%20thanks&sender=PP",

@@ -163,7 +163,7 @@ Public Class PrintJobsTests
     End Sub
 
     ''' <summary>Answers the next modal dialog (a message box here) with dlgAnswer and keeps its strings.</summary>
-    Private Shared Function fnAnswerModal(ByVal dlgAnswer As DialogResult, ByVal lstShown As List(Of String)) As Timer
+    Private Shared Function fnAnswerModal(ByVal dlgAnswer As DialogResult, ByVal lstShown As List(Of String), Optional ByVal blnEvery As Boolean = False) As Timer
         Dim tmr As New Timer With {.Interval = 200}
         AddHandler tmr.Tick, Sub()
                                  For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
@@ -171,7 +171,7 @@ Public Class PrintJobsTests
                                          For Each fld As FieldInfo In frm.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
                                              If fld.FieldType Is GetType(String) Then lstShown.Add(CStr(fld.GetValue(frm)))
                                          Next
-                                         tmr.Stop()
+                                         If Not blnEvery Then tmr.Stop()
                                          frm.DialogResult = dlgAnswer
                                          Return
                                      End If
@@ -260,6 +260,32 @@ Public Class PrintJobsTests
             dtItems.Rows.Add("Tea " & i, "120.00", "250 g")
         Next
         Assert.True(fnPreviewPages(modtd, Sub() modtd.prcLabelPrintPreview("Labels", dtItems, ds.Tables(0), ds.Tables(1), 2, False, modtd:=modtd)) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub J26_SavedLabelLayout_OpensAgainByNameWithView()
+        Dim modtd As New modStandard.modStandard
+        Dim strName As String = "J26 " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim lstShown As New List(Of String)
+        Dim tmr As Timer = fnAnswerModal(DialogResult.OK, lstShown, True)
+        For Each blnSave As Boolean In {True, False}
+            Dim frm As New modStandard.frmLabelPrint(False, modtd)
+            frm.Show()
+            CType(frm.Controls.Find("cmbType", True)(0), ComboBox).SelectedIndex = 1
+            frm.Controls.Find("txtName", True)(0).Text = strName
+            CType(frm.Controls.Find("btnView", True)(0), Button).PerformClick()
+            If blnSave Then
+                CType(frm.Controls.Find("TabControl1", True)(0), TabControl).SelectedIndex = 1
+                frm.Controls.Find("txtWidth", True)(0).Text = "3"
+                CType(frm.Controls.Find("tblAddEdit", True)(0), ToolStrip).Items("tsbtnSave").PerformClick()
+            Else
+                Assert.Equal("3", frm.Controls.Find("txtWidth", True)(0).Text)
+            End If
+            frm.Dispose()
+        Next
+        tmr.Stop()
+        ' Only the save's own message was shown: opening the saved layout raised no error.
+        Assert.Equal(New String() {New libMessages.Personalpack.Messages.clsMessages().fnSaveTemplate()}, lstShown.Where(Function(s) s IsNot Nothing AndAlso s.Length > 3).Distinct().ToArray())
     End Sub
 
 End Class

@@ -186,8 +186,10 @@ Namespace Personalpack.DataLayer
                 "Top_Margin, Bottom_Margin, Rt_Masrgin, Lt_Margin, Sapce, Width, Height, Imported_On, Packed_On, Line1, Line2, Line3, Space_Rows) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, " &
                 "@p12, @p13, @p14, @p15, @p16, @p17, @p18, @p19, @p20, @p21, @p22, @p23, @p24); SELECT LAST_INSERT_ID()", arrHdr))
             For Each drPos As DataRow In dtPosition.Rows
-                fnExecuteNonQuery("INSERT INTO Label_Position (ID, Obj_Name, Obj_Top, Obj_Left, Obj_FontName, Obj_FontSize, Obj_FontStyle) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
-                                  intId, drPos("Obj_Name"), drPos("Obj_Top"), drPos("Obj_Left"), drPos("Obj_FontName"), drPos("Obj_FontSize"), drPos("Obj_FontStyle"))
+                ' A content the designer created (named by its caption) keeps its Col_Name and CreateObj.
+                fnExecuteNonQuery("INSERT INTO Label_Position (ID, Obj_Name, Obj_Top, Obj_Left, Obj_FontName, Obj_FontSize, Obj_FontStyle, Col_Name, Createobj) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, " &
+                                  "(SELECT Col_Name FROM Label_Contents WHERE Label_Type = @p7 AND Obj_Name = @p1), COALESCE((SELECT CreateObj FROM Label_Contents WHERE Label_Type = @p7 AND Obj_Name = @p1), 0))",
+                                  intId, drPos("Obj_Name"), drPos("Obj_Top"), drPos("Obj_Left"), drPos("Obj_FontName"), drPos("Obj_FontSize"), drPos("Obj_FontStyle"), arrHdr(0))
             Next
             Return True
         End Function

@@ -64,7 +64,7 @@ Public Class frmStart
             .RepName = "Accounts" : .RepTitle = lblTitle.Text : .dgv = dgvMain
             .LabelTitle = lblTitle : .LabelTemp = lblTemplate
         End With
-        Dim mnuTemplates As ToolStripMenuItem = fnAdd(mnuGrid, "Templates", Sub() Return)
+        Dim mnuTemplates As ToolStripMenuItem = mnuGrid.DropDownItems.Add("Templates")
         clsTemplate.prcaddpagesToMenu("Accounts", mnuTemplates)
         fnAdd(mnuGrid, "Template save as", Sub()
                                                 clsTemplate.Edit = False

@@ -45,7 +45,10 @@ Public Class LibBLPPFinalTests
     <Fact>
     Public Sub J40_TDSCertificate_SaveReceiptAndStatement()
         Dim bl As New clsBLTDSCertificate With {.DBName = strDb, .ComId = 1, .LoggedInCompanyId = 1, .Ac_Name = "Sharma Traders", .StartDate = dtStart, .EndDate = dtEnd}
-        Assert.Equal("Sharma Traders", bl.fnGetAccountsWithTDS().Rows(0)("Ac_Name"))
+        Using frm As Start.frmStart = fnStart()
+            fnClick(frm, "Reports", "TDS accounts")
+            Assert.Equal("Sharma Traders", fnGrid(frm).Rows(0).Cells("Ac_Name").Value)
+        End Using
         Dim dt As DataTable = bl.fnGetDetailsForTDSCertificateReceipt()
         dt.Rows(0)("Te_CertNo") = "CERT-1"
         dt.Rows(0)("Te_CertDate") = New Date(2024, 8, 1)
@@ -63,7 +66,13 @@ Public Class LibBLPPFinalTests
                                                    .LedAcc = "TDS Receivable", .UserId = "admin", .GrpCoId = 1, .GJV = True}
         Try
             Assert.Equal("Sharma Traders", bl.fnGetCreditAcc().Rows(0)("Ac_Name"))
-            Dim dt As DataTable = bl.fnFillDataForTDSEntry().Tables(0)
+            Dim frm As Start.frmStart = fnStart()
+            Dim dgv As DataGridView = fnGrid(frm)
+            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Ac_Name").Value = "Sharma Traders").Cells("Ac_Name")
+            fnClick(frm, "Reports", "TDS entry")
+            Dim dt As DataTable = dgv.DataSource
+            frm.Close()
+            Assert.Equal("R2", dt.Rows(0)("Vc_No"))
             Assert.Equal(500D, CDec(dt.Rows(0)("TDSAmount")))
             bl.TDSEntry = dt
             Assert.True(bl.fnSaveTDSEntry())

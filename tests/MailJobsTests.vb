@@ -130,22 +130,24 @@ Public Class MailJobsTests
 #End Region
 
     <Fact>
-    Public Sub J29_prcLodEmail_SendsWithSignatureCcAndAttachment()
-        Dim modtd As modStandard.modStandard = fnSession()
-        Dim strHead As String = "J29 " & Guid.NewGuid.ToString("N")
-        Dim strFile As String = Path.Combine(Path.GetTempPath(), "j29attach.txt")
-        File.WriteAllText(strFile, "attached")
-        prcDrive(Sub() modtd.prcLodEmail(strFile, strHead),
-                 Function(f)
-                     fnFind(f, "txtToAdd").Text = "patel@example.com"
-                     fnFind(f, "txtcc").Text = "sharma@example.com"
-                     Return fnPost(f, Sub() CType(fnFind(f, "tblAddEdit"), ToolStrip).Items("tsBtnEmail").PerformClick())
-                 End Function)
-        Dim strMail As String = fnMail(strHead.ToUpper)
-        Assert.Contains("To: patel@example.com", strMail)
-        Assert.Contains("Cc: sharma@example.com", strMail)
-        Assert.Contains("A. Kumar", strMail)
-        Assert.Contains("j29attach.txt", strMail)
+    Public Sub J29_ExportThenMail_SendsTheWorkbookWithSignatureAndCc()
+        Using frm As Start.frmStart = fnStart()
+            For Each strItem As String In {"Export to Excel and mail", "Export to Excel (report) and mail"}
+                Dim strHead As String = ("J29 " & Guid.NewGuid.ToString("N")).ToUpper
+                prcDrive(Sub() fnItem(frm, "Grid", strItem).PerformClick(),
+                         Function(f)
+                             fnFind(f, "txtToAdd").Text = "patel@example.com"
+                             fnFind(f, "txtcc").Text = "sharma@example.com"
+                             fnFind(f, "txtSubject").Text = strHead
+                             Return fnPost(f, Sub() CType(fnFind(f, "tblAddEdit"), ToolStrip).Items("tsBtnEmail").PerformClick())
+                         End Function)
+                Dim strMail As String = fnMail(strHead)
+                Assert.Contains("To: patel@example.com", strMail)
+                Assert.Contains("Cc: sharma@example.com", strMail)
+                Assert.Contains("A. Kumar", strMail)
+                Assert.Matches("File\d+\.xlsx", strMail)
+            Next
+        End Using
     End Sub
 
     <Fact>
@@ -267,6 +269,13 @@ Public Class MailJobsTests
         Assert.False(frm.IsDisposed)
         Assert.Equal(strExport, CType(fnFind(frm, "RV"), Microsoft.Reporting.WinForms.ReportViewer).LocalReport.ReportPath)
         frm.Close()
+        Using frmStart As Start.frmStart = fnStart()
+            Directory.CreateDirectory("011_modStandard/src/Reports")
+            File.Copy(strLayout, "011_modStandard/src/Reports/Cheque.rdlc", True)
+            Assert.Empty(fnClick(frmStart, "Screens", "Voucher report"))
+            Dim dtChq As DataTable = Application.OpenForms.OfType(Of modStandard.frmRDLCVoucherViewer).Last().PropMyReportDataSource.Value
+            Assert.Equal(fnGrid(frmStart).CurrentRow.Cells("Ac_Name").Value, dtChq.Rows(0)("PAID_TO"))
+        End Using
     End Sub
 
     <Fact>

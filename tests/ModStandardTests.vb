@@ -56,6 +56,9 @@ Public Class ModStandardTests
         Assert.Equal(" Three Hundred Five ", modtd.GetFigures("305"))
         Assert.Equal(" Fifteen ", modtd.GetDecimalFigures("15"))
         Assert.Equal(" Twelve Lakh Thirty Four Thousand Five Hundred Sixty Seven ", modtd.GetDecimalFigures("1234567"))
+        Using frm As Start.frmStart = fnStart()
+            Assert.Contains(" Twelve Lakh Thirty Four Thousand Five Hundred Sixty Seven rupees and Fifty paise", fnClick(frm, "Screens", "Amount in words"))
+        End Using
     End Sub
 
     <Fact>

@@ -110,20 +110,23 @@ Public Class PrintJobsTests
     End Sub
 
     <Fact>
-    Public Sub J24_PrintToPrinter_SendsTheGridToCups()
-        Dim modtd As New modStandard.modStandard
+    Public Sub J24_SendToPrinter_SendsEachGridPrintToCups()
         Dim fiOut As New FileInfo("../../../run/print/out.ps")
-        Dim dtBefore As Date = If(fiOut.Exists, fiOut.LastWriteTime, Date.MinValue)
-        fnAnswerModal(DialogResult.OK, New List(Of String))
-        modtd.prcPrintPreview("Accounts", fnAccounts(modtd), blnPrintToPrinter:=True)
-        Dim dtEnd As Date = Now.AddSeconds(30)
-        Do
-            Threading.Thread.Sleep(500)
-            fiOut.Refresh()
-        Loop Until (fiOut.Exists AndAlso fiOut.LastWriteTime > dtBefore) OrElse Now > dtEnd
-        Assert.True(fiOut.LastWriteTime > dtBefore)
-        Dim mtPages As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(File.ReadAllText(fiOut.FullName), "%%Pages: (\d+)")
-        Assert.True(mtPages.Success AndAlso CInt(mtPages.Groups(1).Value) > 0)
+        Using frm As Start.frmStart = fnStart()
+            fnItem(frm, "Grid", "Send to printer").PerformClick()
+            For Each strItem As String In {"Print preview", "Journal voucher print preview", "Ledger print preview", "Tree grid print preview",
+                                           "Trial balance print preview", "Trial balance print preview (tree)", "Loan print preview", "Two grids print preview"}
+                Dim dtBefore As Date = If(fiOut.Exists, fiOut.LastWriteTime, Date.MinValue)
+                fnClick(frm, "Grid", strItem)
+                Dim dtEnd As Date = Now.AddSeconds(30)
+                Do
+                    Threading.Thread.Sleep(200)
+                    fiOut.Refresh()
+                Loop Until (fiOut.Exists AndAlso fiOut.LastWriteTime > dtBefore) OrElse Now > dtEnd
+                Assert.True(fiOut.LastWriteTime > dtBefore, strItem)
+                Assert.Matches("%%Pages: [1-9]", File.ReadAllText(fiOut.FullName))
+            Next
+        End Using
     End Sub
 
     <Fact>

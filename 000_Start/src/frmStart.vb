@@ -38,17 +38,21 @@ Public Class frmStart
         Dim mnuReports As ToolStripMenuItem = mnuMain.Items.Add("&Reports")
 
         fnAdd(mnuGrid, "Find", AddressOf prcFind)
-        fnAdd(mnuGrid, "Print preview", Sub() modtd.prcPrintPreview("Accounts", dgvMain))
+        Dim mnuPrinter As ToolStripMenuItem = mnuGrid.DropDownItems.Add("Send to printer")
+        mnuPrinter.CheckOnClick = True
+        fnAdd(mnuGrid, "Print preview", Sub() modtd.prcPrintPreview("Accounts", dgvMain, , mnuPrinter.Checked))
         fnAdd(mnuGrid, "Panel print preview", Sub() modtd.prcPrintPanelPreview("Accounts", dgvMain))
-        fnAdd(mnuGrid, "Journal voucher print preview", Sub() modtd.prcJVPrintPreview("Journal", fnEntriesGrid()))
-        fnAdd(mnuGrid, "Ledger print preview", Sub() modtd.prcLedgerPrintPreview("Ledger", fnEntriesGrid()))
-        fnAdd(mnuGrid, "Tree grid print preview", Sub() modtd.prcPrintPreview("Accounts", fnTree(Of AdvancedDataGridView.TreeGridView)()))
-        fnAdd(mnuGrid, "Trial balance print preview", Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedDataGridView.TreeGridView)(), fnTree(Of AdvancedDataGridView.TreeGridView)(), "AAAPL1234C"))
-        fnAdd(mnuGrid, "Trial balance print preview (tree)", Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedTreeGridView.TreeGridView)(), fnTree(Of AdvancedTreeGridView.TreeGridView)(), "AAAPL1234C"))
-        fnAdd(mnuGrid, "Loan print preview", Sub() modtd.prcLoanPrintPreview("Accounts", "Footer", "Footer 1", dgvMain))
-        fnAdd(mnuGrid, "Two grids print preview", Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgvMain, dgvMain))
+        fnAdd(mnuGrid, "Journal voucher print preview", Sub() modtd.prcJVPrintPreview("Journal", fnEntriesGrid(), , mnuPrinter.Checked))
+        fnAdd(mnuGrid, "Ledger print preview", Sub() modtd.prcLedgerPrintPreview("Ledger", fnEntriesGrid(), , , mnuPrinter.Checked))
+        fnAdd(mnuGrid, "Tree grid print preview", Sub() modtd.prcPrintPreview("Accounts", fnTree(Of AdvancedDataGridView.TreeGridView)(), , mnuPrinter.Checked))
+        fnAdd(mnuGrid, "Trial balance print preview", Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedDataGridView.TreeGridView)(), fnTree(Of AdvancedDataGridView.TreeGridView)(), "AAAPL1234C", , mnuPrinter.Checked))
+        fnAdd(mnuGrid, "Trial balance print preview (tree)", Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedTreeGridView.TreeGridView)(), fnTree(Of AdvancedTreeGridView.TreeGridView)(), "AAAPL1234C", , mnuPrinter.Checked))
+        fnAdd(mnuGrid, "Loan print preview", Sub() modtd.prcLoanPrintPreview("Accounts", "Footer", "Footer 1", dgvMain, , mnuPrinter.Checked))
+        fnAdd(mnuGrid, "Two grids print preview", Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgvMain, dgvMain, , mnuPrinter.Checked))
         fnAdd(mnuGrid, "Export to Excel", Sub() modtd.prcTrfData(dgvMain, "Accounts"))
         fnAdd(mnuGrid, "Export to Excel (report)", Sub() modtd.prcTrfDataForCrystalRep(dgvMain, "Accounts"))
+        fnAdd(mnuGrid, "Export to Excel and mail", Sub() modtd.prcTrfData(dgvMain, "Accounts", True))
+        fnAdd(mnuGrid, "Export to Excel (report) and mail", Sub() modtd.prcTrfDataForCrystalRep(dgvMain, "Accounts", True))
         fnAdd(mnuGrid, "Export workbook", AddressOf prcExportWorkbook)
         fnAdd(mnuGrid, "Export to PDF", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain))
         fnAdd(mnuGrid, "Export to PDF (two grids)", Sub() modtd.ExportPdfReport("Accounts", modtd.pbstrCompanyName, dgvMain, dgvMain))
@@ -87,7 +91,10 @@ Public Class frmStart
         fnAdd(mnuScreens, "Licence key maker", Sub() Call New PPLicenceGenrator.KeyGenrator().Show(Me))
         fnAdd(mnuScreens, "Help window", AddressOf prcHelpWindow)
         fnAdd(mnuScreens, "Help topic", Sub() modtd.showHelp("mnuAccounts", modtd.pbstrDataBase))
-        fnAdd(mnuScreens, "Amount in words", Sub() MsgBox(modtd.GetFigures(InputBox("Amount", , "1234567.50"))))
+        fnAdd(mnuScreens, "Amount in words", Sub()
+                                                 Dim arrAmt() As String = Format(Val(InputBox("Amount", , "1234567.50")), "0.00").Split(".")
+                                                 MsgBox(modtd.GetFigures(arrAmt(0)) & "rupees and" & modtd.GetDecimalFigures(arrAmt(1)) & "paise")
+                                             End Sub)
         fnAdd(mnuScreens, "Cheque layout", AddressOf prcChequeLayout)
         fnAdd(mnuScreens, "Cheque print", AddressOf prcChequePrint)
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
@@ -135,8 +142,8 @@ Public Class frmStart
 
         fnAdd(mnuReports, "Trial balance", Sub() prcShowData(New clsBLTBalancesheet With {.DBName = modtd.pbstrDataBase, .CompanyId = modtd.pbIntCompanyId, .AsOnDate = modtd.pbdtPeriodEndDate}.fnGetDataSourceTBls().Tables(0)))
         fnAdd(mnuReports, "Stock statement", Sub() prcShowData(New clsBlStock With {.DBName = modtd.pbstrDataBase, .LoggedCompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate}.fnGetReportSourceForStockStatement().Tables(0)))
-        fnAdd(mnuReports, "TDS accounts", Sub() prcShowData(New clsBLTDSCertificate With {.DBName = modtd.pbstrDataBase, .LoggedInCompanyId = modtd.pbIntCompanyId}.fnGetAccountsWithTDS()))
-        fnAdd(mnuReports, "TDS entry", Sub() prcShowData(New clsBlTDSEntry(modtd.pbstrDataBase) With {.CompanyId = modtd.pbIntCompanyId, .SDate = modtd.pbdtPeriodStartDate, .Edate = modtd.pbdtPeriodEndDate}.fnFillDataForTDSEntry().Tables(0)))
+        fnAdd(mnuReports, "TDS accounts", Sub() prcShowData(New clsBLTDSCertificate With {.DBName = modtd.pbstrDataBase, .ComId = modtd.pbIntCompanyId}.fnGetAccountsWithTDS()))
+        fnAdd(mnuReports, "TDS entry", Sub() prcShowData(New clsBlTDSEntry(modtd.pbstrDataBase) With {.CompanyId = modtd.pbIntCompanyId, .Ac_Name = dgvMain.CurrentRow.Cells("Ac_Name").Value, .SDate = modtd.pbdtPeriodStartDate, .Edate = modtd.pbdtPeriodEndDate}.fnFillDataForTDSEntry().Tables(0)))
         fnAdd(mnuReports, "Tally day book", Sub() prcShowData(New clsBLTallyExport With {.DBName = modtd.pbstrDataBase, .LoggedInCompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate}.fnGetDaybookForTallyExport().Tables(0)))
         fnAdd(mnuReports, "Tally push vouchers", Sub() prcShowData(New clsBLTallyExport With {.DBName = modtd.pbstrDataBase, .LoggedInCompanyId = modtd.pbIntCompanyId, .StartDate = modtd.pbdtPeriodStartDate, .EndDate = modtd.pbdtPeriodEndDate}.fnGetTallyPushVouchers().Tables(0)))
         fnAdd(mnuReports, "Accounts", Sub() prcShowData(New clsBlTDSEntry(modtd.pbstrDataBase) With {.CompanyId = modtd.pbIntCompanyId}.fnGetAllAccounts()))
@@ -222,18 +229,25 @@ Public Class frmStart
         If Not frmChq.WantToSave Then Exit Sub
         Dim strPath As String = ""
         Call New modStandard.clsRdlcManager().prcReadXMLFile(frmChq.Position, 3.5, 8, "011_modStandard/src/Reports/Cheque.rdlc", strPath, True)
+        Call New modStandard.frmRDLCViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", fnChequeTable())}.Show(Me)
+    End Sub
+
+    ''' <summary>
+    ''' One cheque row for the grid's current account, with the fields the cheque layouts name.
+    ''' </summary>
+    Private Function fnChequeTable() As DataTable
         Dim dtChq As New DataTable("Cheque")
         For Each strCol As String In New String() {"PAID_TO", "ChqDate", "Amount", "AmountINWords", "ACPayee", "BearerCrossline", "SignName", "SignDesig"}
             dtChq.Columns.Add(strCol)
         Next
         dtChq.Rows.Add(dgvMain.CurrentRow.Cells("Ac_Name").Value, Today.ToShortDateString, "1000.00", modtd.GetFigures("1000"), "A/C Payee", "", modtd.pbstrUserName, "")
-        Call New modStandard.frmRDLCViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", dtChq)}.Show(Me)
-    End Sub
+        Return dtChq
+    End Function
 
     Private Sub prcVoucherReport()
         Dim strPath As String = ""
         Call New modStandard.clsRdlcVoucherManager().prcReadXMLFile(Nothing, 3.5, 8, "011_modStandard/src/Reports/Cheque.rdlc", strPath)
-        Call New modStandard.frmRDLCVoucherViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", dgvMain.DataSource)}.Show(Me)
+        Call New modStandard.frmRDLCVoucherViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", fnChequeTable())}.Show(Me)
     End Sub
 
     Private Sub prcHelpWindow()
@@ -242,6 +256,7 @@ Public Class frmStart
             .FeaturePage = modtd.pbstrhelpPath & "features.htm"
             .HowToUsePage = modtd.pbstrhelpPath & "howtouse.htm"
             .HowToStartPage = modtd.pbstrhelpPath & "howtostart.htm"
+            .showPage(.DefaultPage, "default")
             .Show(Me)
         End With
     End Sub

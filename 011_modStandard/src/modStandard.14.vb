@@ -13,7 +13,7 @@ Partial Public Class modStandard
         pbstrDBServer = Server
         pbstrDBUserName = User
         pbstrDBPassword = ConfigurationManager.AppSettings("Password")
-        pbstrhelpPath = HelpPath
+        pbstrhelpPath = IO.Path.GetFullPath(HelpPath)
         backuppath = ConfigurationManager.AppSettings("BackupPath")
 
         pbstrCaption = System.Windows.Forms.Application.ProductName

@@ -298,7 +298,7 @@ Partial Public Class modStandard
                 End If
                 ' The folder comes from the EmailFileLogPath app setting, and it is created if it
                 ' does not exist yet.
-                strFileName = strPath & "\" & "File" & Format(DateAndTime.Now, "yyyyMMddhhmmss")
+                strFileName = IO.Path.Combine(strPath, "File" & Format(DateAndTime.Now, "yyyyMMddhhmmss"))
                 strSaveFileName = strFileName & strExt
                 Dim N As Integer = 0
                 ' This avoids overwriting an earlier export with the same timestamp. If

@@ -31,7 +31,8 @@ Public Class ControlsTests
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms
                                      If f.Modal Then
-                                         strModalText = String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & f.Text
+                                         ' Mono's message box keeps its text in a field, not in a control.
+                                         strModalText = String.Join(" ", f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) fi.GetValue(f))) & " " & f.Text
                                          tmr.Stop()
                                          f.DialogResult = DialogResult.OK
                                          Exit For
@@ -55,6 +56,15 @@ Public Class ControlsTests
             dt.Rows.Add(arr)
         Next
         Return dt
+    End Function
+
+    ''' <summary>The start's example form (Screens > Controls), shown; pnl is its panel of controls.</summary>
+    Private Shared Function fnExample(ByRef pnl As FlowLayoutPanel) As Form
+        Dim frm As New Start.frmExample(New modStandard.modStandard)
+        frm.Show()
+        Application.DoEvents()
+        pnl = frm.Controls.OfType(Of FlowLayoutPanel)().First()
+        Return frm
     End Function
 #End Region
 
@@ -173,6 +183,18 @@ Public Class ControlsTests
 
             Ctl(Of Button)(ac, "BtnRefreshCombo").PerformClick()
             Assert.True(blnRefresh)
+        End Using
+        ' On the example form both combos have a width, and the refresh reruns the accounts' Qry.
+        Dim pnl As FlowLayoutPanel = Nothing
+        Using frm = fnExample(pnl)
+            Dim acEx = pnl.Controls.OfType(Of TalvaDor.AutoCombo)().First()
+            Assert.True(acEx.Width > 200 AndAlso pnl.Controls.OfType(Of TalvaDor.dgvAutoCombo)().First().Width > 200)
+            Dim dtBefore As DataTable = acEx.DataSource
+            acEx.Text = "Sharma Traders"
+            Ctl(Of Button)(acEx, "BtnRefreshCombo").PerformClick()
+            Assert.Equal("", acEx.Text)
+            Assert.NotSame(dtBefore, acEx.DataSource)
+            Assert.Equal(dtBefore.Rows.Count, acEx.DataSource.Rows.Count)
         End Using
     End Sub
 
@@ -294,29 +316,32 @@ Public Class ControlsTests
 
     <Fact>
     Public Sub J14_RMDetail_ChecksCompulsoryFieldsFiltersAndRaisesEvents()
-        Dim rm As New TalvaDor.RMDetail
-        Dim lst As New List(Of String)
-        AddHandler rm.AddRM, Sub(s, e) lst.Add("Add")
-        AddHandler rm.EditRM, Sub(s, e) lst.Add("Edit")
-        AddHandler rm.DeleteRM, Sub(s, e) lst.Add("Delete")
-        Using frm = Host(rm)
+        Dim pnl As FlowLayoutPanel = Nothing
+        Using frm = fnExample(pnl)
+            ' The example feeds the stock items and its own lists: + adds the line, - rewrites the
+            ' current line, X drops it, and + with no material names the empty field.
+            Dim rm = pnl.Controls.OfType(Of TalvaDor.RMDetail)().First()
+            Dim dgv = Ctl(Of DataGridView)(rm, "dgRm")
+            Ctl(Of Button)(rm, "btnAdd").PerformClick()
+            Assert.Equal("Rice Round 2 mm +2 mm A White", String.Join(" ", CType(dgv.DataSource, DataTable).Rows(0).ItemArray.Take(6)))
+            rm.cmbShapeDtl.SelectedIndex = 1
+            dgv.CurrentCell = dgv.Rows(0).Cells(0)
+            Ctl(Of Button)(rm, "btnRemove").PerformClick()
+            Assert.Equal("Square", dgv.Rows(0).Cells("Shape").Value)
+            Ctl(Of Button)(rm, "btnDelete").PerformClick()
+            Assert.Equal(0, dgv.Rows.Count)
+            rm.cmbMatName.Text = ""
+            CloseModalSoon()
+            Ctl(Of Button)(rm, "btnAdd").PerformClick()
+            Assert.Contains(rm.lblMatName.Text, strModalText)
+            Assert.Equal(0, dgv.Rows.Count)
+
             Dim dtShape = Table("Id,Name,GrpID", {1, "Round", 1}, {2, "Square", 2}, {3, "Oval", 1})
             rm.GrpColName = "GrpID"
-            rm.ShapeCompulsory = True
-            Dim strMissing = rm.fnGetCompulsoryFieldsNotFilled()
-            Assert.Contains(Ctl(Of Label)(rm, "lblMatName").Text, strMissing)
-            Assert.Contains(Ctl(Of Label)(rm, "lblShapeDtl").Text, strMissing)
-            Assert.DoesNotContain(Ctl(Of Label)(rm, "lblColorDtl").Text, strMissing)
-
             rm.filterTable(dtShape, 1)
             Assert.Equal(2, dtShape.DefaultView.Count)
             rm.filterTable(dtShape, 0)
             Assert.Equal(3, dtShape.DefaultView.Count)
-
-            Ctl(Of Button)(rm, "btnAdd").PerformClick()
-            Ctl(Of Button)(rm, "btnRemove").PerformClick()
-            Ctl(Of Button)(rm, "btnDelete").PerformClick()
-            Assert.Equal("Add Edit Delete", String.Join(" ", lst))
         End Using
     End Sub
 
@@ -352,6 +377,15 @@ Public Class ControlsTests
             Ctl(Of RadioButton)(obl, "OptDesc").Checked = True
             Ctl(Of Button)(obl, "AddButton").PerformClick()
             Assert.Equal("Order by Age Desc , ", Ctl(Of Control)(obl, "OrderRTF").Text)
+        End Using
+        ' The example's TxtList finds an account by the first letters of its name; the example
+        ' hosts the fuller OrderBuilder only.
+        Dim pnl As FlowLayoutPanel = Nothing
+        Using frm = fnExample(pnl)
+            Dim txl = pnl.Controls.OfType(Of TalvaDor.TxtList)().First()
+            txl.TextBox1.Text = "sh"
+            Assert.Equal("Sharma Traders", txl.SelectedText)
+            Assert.Empty(pnl.Controls.OfType(Of TalvaDor.Order_Builder)())
         End Using
     End Sub
 

@@ -260,6 +260,19 @@ Public Class PrintJobsTests
             dtItems.Rows.Add("Tea " & i, "120.00", "250 g")
         Next
         Assert.True(fnPreviewPages(modtd, Sub() modtd.prcLabelPrintPreview("Labels", dtItems, ds.Tables(0), ds.Tables(1), 2, False, modtd:=modtd)) > 0)
+
+        ' Screens > Label print: the seeded Account layout over the accounts grid, with no error; the
+        ' printer's label template, filled as for each label, holds the account's name, city and mobile.
+        Dim lstErrors As New List(Of String)
+        Using frmMain As New Start.frmStart(modtd)
+            Dim mnuScreens = frmMain.Controls.OfType(Of MenuStrip)().First().Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = "&Screens")
+            Assert.True(fnPreviewPages(modtd, Sub() mnuScreens.DropDownItems.Cast(Of ToolStripItem)().First(Function(m) m.Text = "Label print").PerformClick(), lstErrors) > 0)
+        End Using
+        Assert.Empty(lstErrors)
+        Dim objPrinter As Object = GetType(modStandard.modStandard).GetField("MyLabelPrinter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(modtd)
+        Dim frmLabel As modStandard.frmLabelPrint = GetType(modStandard.clsLabelPrinter).GetField("frmStonePrint", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objPrinter)
+        frmLabel.prcFillTemplate(CType(fnAccounts(modtd).DataSource, DataTable).Select("Ac_Name = 'Sharma Traders'")(0), Nothing)
+        Assert.Equal({"Sharma Traders", "Pune", "9800000001"}, {"Ac_Name", "Ac_City", "Ac_Mobile"}.Select(Function(s) frmLabel.Controls.Find(s, True)(0).Text).ToArray())
     End Sub
 
     <Fact>
@@ -283,8 +296,17 @@ Public Class PrintJobsTests
             End If
             frm.Dispose()
         Next
+        ' The seeded item and Account layouts open too: their positions name the designer's objects.
+        For Each kv As KeyValuePair(Of Integer, String) In {New KeyValuePair(Of Integer, String)(1, "Tea 250g"), New KeyValuePair(Of Integer, String)(0, "Accounts")}
+            Using frm As New modStandard.frmLabelPrint(False, modtd)
+                frm.Show()
+                CType(frm.Controls.Find("cmbType", True)(0), ComboBox).SelectedIndex = kv.Key
+                frm.Controls.Find("txtName", True)(0).Text = kv.Value
+                CType(frm.Controls.Find("btnView", True)(0), Button).PerformClick()
+            End Using
+        Next
         tmr.Stop()
-        ' Only the save's own message was shown: opening the saved layout raised no error.
+        ' Only the save's own message was shown: opening the saved layouts raised no error.
         Assert.Equal(New String() {New libMessages.Personalpack.Messages.clsMessages().fnSaveTemplate()}, lstShown.Where(Function(s) s IsNot Nothing AndAlso s.Length > 3).Distinct().ToArray())
     End Sub
 

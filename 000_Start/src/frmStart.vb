@@ -92,7 +92,7 @@ Public Class frmStart
         fnAdd(mnuScreens, "Cheque print", AddressOf prcChequePrint)
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
         fnAdd(mnuScreens, "Label print", Sub()
-                                             Dim ds As DataSet = New ClsBLDaybook With {.DBName = modtd.pbstrDataBase, .CompanyID = modtd.pbIntCompanyId, .Ac_Name = "Tea 250g"}.fnGetDataSourceForLabelDtl()
+                                             Dim ds As DataSet = New ClsBLDaybook With {.DBName = modtd.pbstrDataBase, .CompanyID = modtd.pbIntCompanyId, .Ac_Name = "Accounts"}.fnGetDataSourceForLabelDtl()
                                              modtd.prcLabelPrintPreview("Labels", CType(dgvMain.DataSource, DataTable), ds.Tables(0), ds.Tables(1), 2, False, modtd:=modtd)
                                          End Sub)
         fnAdd(mnuScreens, "Report set", AddressOf prcReportSet)

@@ -193,12 +193,21 @@ CREATE TABLE Label_Contents (
   CreateObj TINYINT(1) NOT NULL DEFAULT 1
 );
 INSERT INTO Label_Contents VALUES
-  ('A', 'Account Name', 'Ac_Name', 1), ('A', 'City', 'City', 1), ('A', 'Mobile', 'Mobile', 1),
+  ('A', 'Account Name', 'Ac_Name', 1), ('A', 'City', 'Ac_City', 1), ('A', 'Mobile', 'Ac_Mobile', 1),
   ('I', 'Item Name', 'It_Name', 1), ('I', 'MRP', 'MRP', 1), ('I', 'Size', 'Size', 1);
 INSERT INTO Label_Hdr (ID, Label_Type, Company_Id, IM_Name, Bank_Id, Ruler_Width, Ruler_Height, Sign_Name, Sign_Desig,
   Address, Co_Name, CCare_TelNo, CCare_Email, Top_Margin, Bottom_Margin, Rt_Masrgin, Lt_Margin, Sapce,
   Width, Height, Imported_On, Packed_On, Line1, Line2, Line3, Space_Rows) VALUES
   (1, 'I', 1, 'Tea 250g', 0, 20, 20, '', '', '12 MG Road, Pune', 'Demo Company Pvt Ltd', '020-5550100',
-   'care@example.com', 0.5, 0.5, 0.3, 0.3, 0.2, 8, 3.6, 'Imported on', 'Packed on', 'Net wt 250 g', '', '', 0.1);
+   'care@example.com', 0.5, 0.5, 0.3, 0.3, 0.2, 8, 3.6, 'Imported on', 'Packed on', 'Net wt 250 g', '', '', 0.1),
+  (2, 'A', 1, 'Accounts', 0, 20, 20, '', '', '', '', '', '', 0.5, 0.5, 0.3, 0.3, 0.2, 3, 1, '', '', '', '', '', 0.1);
+-- Positions name the designer's objects (Company, Address, ...) or, for a content, its column;
+-- the Account layout keeps the designer's fixed objects below its 1-inch label.
 INSERT INTO Label_Position (ID, Obj_Name, Obj_Top, Obj_Left, Obj_FontName, Obj_FontSize, Obj_FontStyle) VALUES
-  (1, 'Demo Company Pvt Ltd', 10, 10, 'Arial', 10, 1), (1, '12 MG Road, Pune', 30, 10, 'Arial', 8, 0);
+  (1, 'Company', 10, 10, 'Arial', 10, 1), (1, 'Address', 30, 10, 'Arial', 8, 0),
+  (2, 'Company', 100, 5, 'Arial', 8, 0), (2, 'Address', 100, 5, 'Arial', 8, 0), (2, 'Tel', 100, 5, 'Arial', 8, 0),
+  (2, 'Email', 100, 5, 'Arial', 8, 0), (2, 'ImportedOn', 100, 5, 'Arial', 8, 0), (2, 'PkdOn', 100, 5, 'Arial', 8, 0),
+  (2, 'Line1', 100, 5, 'Arial', 8, 0), (2, 'Line2', 100, 5, 'Arial', 8, 0), (2, 'Line3', 100, 5, 'Arial', 8, 0);
+INSERT INTO Label_Position (ID, Obj_Name, Obj_Top, Obj_Left, Obj_FontName, Obj_FontSize, Obj_FontStyle, Col_Name, Createobj) VALUES
+  (2, 'Account Name', 5, 5, 'Arial', 10, 1, 'Ac_Name', 1), (2, 'City', 30, 5, 'Arial', 9, 0, 'Ac_City', 1),
+  (2, 'Mobile', 55, 5, 'Arial', 9, 0, 'Ac_Mobile', 1);

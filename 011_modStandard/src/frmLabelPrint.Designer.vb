@@ -787,7 +787,6 @@ Partial Class frmLabelPrint
         Me.ChqDate.Name = "ChqDate"
         Me.ChqDate.Size = New System.Drawing.Size(88, 20)
         Me.ChqDate.TabIndex = 3
-        Me.ChqDate.Text = "ChqDate"
         '
         'Company
         '

@@ -41,7 +41,8 @@ Public Class ModStandardTests
         Assert.Contains(lstShown, Function(s) s IsNot Nothing AndAlso s.Contains("Ledger file locked"))
         Assert.Contains(modtd.pbstrErrorCaption, lstShown)
 
-        Dim strLog As String = ConfigurationManager.AppSettings("BackupPath") & "\Errors\errlog.txt"
+        Dim strLog As String = Path.Combine(ConfigurationManager.AppSettings("BackupPath"), "Errors", "errlog.txt")
+        If Directory.Exists(Path.GetDirectoryName(strLog)) Then Directory.Delete(Path.GetDirectoryName(strLog), True)
         Dim strTitle As String = "J20 " & Guid.NewGuid.ToString("N")
         modtd.WriteToErrorLog("Disk full", "at Save()", strTitle)
         Dim strText As String = File.ReadAllText(strLog)

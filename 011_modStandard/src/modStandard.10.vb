@@ -149,17 +149,17 @@ Partial Public Class modStandard
         strPath = ConfigurationManager.AppSettings.Get("BackupPath")
 
         ' CreateDirectory also creates any missing parent folders.
-        If Not (Directory.Exists(strPath + "\Errors\")) Then
-            Directory.CreateDirectory(strPath + "\Errors\")
+        If Not (Directory.Exists(IO.Path.Combine(strPath, "Errors"))) Then
+            Directory.CreateDirectory(IO.Path.Combine(strPath, "Errors"))
         End If
 
-        Dim fs As New FileStream(strPath + "\Errors\errlog.txt", FileMode.OpenOrCreate, FileAccess.ReadWrite)
+        Dim fs As New FileStream(IO.Path.Combine(strPath, "Errors", "errlog.txt"), FileMode.OpenOrCreate, FileAccess.ReadWrite)
         Dim s As New StreamWriter(fs)
         s.Close()
         fs.Close()
 
         'log it
-        Dim fs1 As New FileStream(strPath + "\Errors\errlog.txt", FileMode.Append, FileAccess.Write)
+        Dim fs1 As New FileStream(IO.Path.Combine(strPath, "Errors", "errlog.txt"), FileMode.Append, FileAccess.Write)
         Dim s1 As New StreamWriter(fs1)
         ' Each entry is a block of five lines. The line of equals signs marks the end of the
         ' block.

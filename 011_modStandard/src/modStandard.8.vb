@@ -44,7 +44,7 @@ Partial Public Class modStandard
                 End If
                 ' Builds a unique name from a timestamp. If File<stamp>.xlsx exists,
                 ' File<stamp>1.xlsx, File<stamp>2.xlsx and so on are tried until one is free.
-                Dim strCheckName As String = emailFileLogPath + "\File" + Format(Now, "yyyyMMddhhmmss")
+                Dim strCheckName As String = IO.Path.Combine(emailFileLogPath, "File" + Format(Now, "yyyyMMddhhmmss"))
                 strPath = strCheckName + strExt
                 Dim count As Integer = 0
                 While (System.IO.File.Exists(strPath))

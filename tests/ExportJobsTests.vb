@@ -268,6 +268,8 @@ Public Class ExportJobsTests
     Public Sub J36_NAVImport_WithNoListAtTheSetting_SaysSoAndSavesNothing()
         fnNAVRows()
         Dim modtd As New modStandard.modStandard
+        ' An export to PDF earlier in the session leaves the messages object unset.
+        modtd.ExportPdfReport(New CrystalDecisions.CrystalReports.Engine.ReportDocument, "Accounts", "Demo", fnFolder() & "nav.pdf", False)
         Dim blnResult As Boolean = True
         Dim lstShown As List(Of String) = fnRunModal(Sub() blnResult = modtd.fnDownLoadFile())
         Dim clsm As New libMessages.Personalpack.Messages.clsMessages

@@ -468,6 +468,7 @@ Partial Public Class modStandard
                 System.IO.File.Delete(strFilePath)
             End If
             RemoteUrl = ConfigApp.GetValue("NAVUrl", GetType(String))
+            clsm = New libMessages.Personalpack.Messages.clsMessages
             ' The list is written to the temp folder, replacing any earlier copy there. The
             ' empty first argument is not used by fnGetPackage.
             fnImportBhavCopy = fnGetPackage("", strFilePath, RemoteUrl)
@@ -499,6 +500,7 @@ Partial Public Class modStandard
             blnFilenotdwnld = True
         Catch
             blnFilenotdwnld = False
+            clsm = New libMessages.Personalpack.Messages.clsMessages
             MessageBox.Show(clsm.fnFileDownLoadFail(), modtd.pbstrNotification, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
         fnGetPackage = blnFilenotdwnld

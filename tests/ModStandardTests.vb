@@ -114,24 +114,17 @@ Public Class ModStandardTests
         Next
         frm.Controls.Add(tlb) : frm.Controls.Add(ts)
         frm.Show()
+        ' The session holds the user's rights from User_ActRights: user 1 (app.config) may not
+        ' delete accounts (mnuAccounts).
         modtd.pbstrUserRole = "U"
-        modtd.pbDtUserActRights = New DataTable
-        For Each strCol As String In {"Menu_Tag", "Menu_GrpId"}
-            modtd.pbDtUserActRights.Columns.Add(strCol, GetType(String))
-        Next
-        For Each strCol As String In {"For_Add", "For_Edit", "For_Delete", "For_Report"}
-            modtd.pbDtUserActRights.Columns.Add(strCol, GetType(Boolean))
-        Next
-        modtd.pbDtUserActRights.Rows.Add("mnuLedger", "1", False, True, False, True)
-
-        modtd.prcAssignActivityRights("mnuLedger", tlb)
-        Assert.False(tlb.mnuAddVisible)
+        modtd.prcAssignActivityRights("mnuAccounts", tlb)
+        Assert.True(tlb.mnuAddVisible)
         Assert.True(tlb.mnuEditVisible)
         Assert.False(tlb.mnuDeleteVisible)
         Assert.True(tlb.mnuShowVisible)
 
         modtd.pbblnDatabaselocked = True
-        modtd.prcAssignActivityRights("mnuLedger", ts)
+        modtd.prcAssignActivityRights("mnuAccounts", ts)
         Assert.False(ts.Items("tsbtnAdd").Visible)
         Assert.True(ts.Items("tsbtnEdit").Visible)
         Assert.False(ts.Items("tsbtnDelete").Visible)

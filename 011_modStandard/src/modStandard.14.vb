@@ -47,6 +47,9 @@ Partial Public Class modStandard
             End With
         End If
 
+        ' The user's rights per menu, which prcAssignActivityRights applies for UserRole "U".
+        pbDtUserActRights = New LibDLPP.Personalpack.DataLayer.clsDataLayer With {.DBName = pbstrDataBase, .UserId = pbIntUserId}.fnGetUserActRights()
+
         pbstrSendMail = "SENDMAIL"
         pbstrSendSMS = "SENDSMS"
 

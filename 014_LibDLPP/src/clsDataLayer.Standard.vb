@@ -21,6 +21,11 @@ Namespace Personalpack.DataLayer
             Return True
         End Function
 
+        ''' <summary>Rights of UserId per menu: Menu_Tag, Menu_GrpId, For_Add, For_Edit, For_Delete, For_Report.</summary>
+        Public Function fnGetUserActRights() As DataTable
+            Return fnGetDataSet("SELECT Menu_Tag, Menu_GrpId, For_Add, For_Edit, For_Delete, For_Report FROM User_ActRights WHERE User_Id = @p0", UserId).Tables(0)
+        End Function
+
         ''' <summary>The SMS gateway link stored in the company database.</summary>
         Public Function fnGetSMSLink() As String
             Return fnExecuteScalar("SELECT Sl_Link FROM SMSLink LIMIT 1")

@@ -104,7 +104,7 @@ Public Class ModStandardTests
     End Sub
 
     <Fact>
-    Public Sub J23_ActivityRights_HideWhatTheUserMayNotDo_OnToolbarAndToolStrip()
+    Public Sub J23_ActivityRights_HideWhatTheUserMayNotDo_OnToolbarAndToolStrip_AndColoursComeFromSettings()
         Dim modtd As New modStandard.modStandard
         Dim frm As New Form
         Dim tlb As New prjctrlToolBarControl.ToolBarAddEditDeleteSave
@@ -130,6 +130,15 @@ Public Class ModStandardTests
         Assert.False(ts.Items("tsbtnDelete").Visible)
         Assert.True(ts.Items("tsbtnshow").Visible)
         Assert.False(ts.Items("tsbtnSave").Visible)
+
+        ' Settings BigFont and FlatStyle are the fore and back colours; no error message is shown.
+        Dim lstShown As New List(Of String)
+        Dim tmr As Timer = fnCloseModal(lstShown)
+        modtd.prcAssignColors(frm)
+        tmr.Stop()
+        Assert.Empty(lstShown)
+        Assert.Equal(Color.Black, frm.ForeColor)
+        Assert.Equal(Color.WhiteSmoke, frm.BackColor)
         frm.Close()
     End Sub
 

@@ -19,19 +19,19 @@ Namespace My
         
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Flat")>  _
-        Public ReadOnly Property FlatStyle() As Global.System.Windows.Forms.FlatStyle
+         Global.System.Configuration.DefaultSettingValueAttribute("WhiteSmoke")>  _
+        Public ReadOnly Property FlatStyle() As Global.System.Drawing.Color
             Get
-                Return CType(Me("FlatStyle"),Global.System.Windows.Forms.FlatStyle)
+                Return CType(Me("FlatStyle"),Global.System.Drawing.Color)
             End Get
         End Property
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Arial, 9.75pt, style=Bold")>  _
-        Public Property BigFont() As Global.System.Drawing.Font
+         Global.System.Configuration.DefaultSettingValueAttribute("Black")>  _
+        Public Property BigFont() As Global.System.Drawing.Color
             Get
-                Return CType(Me("BigFont"),Global.System.Drawing.Font)
+                Return CType(Me("BigFont"),Global.System.Drawing.Color)
             End Get
             Set
                 Me("BigFont") = value

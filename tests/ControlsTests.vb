@@ -207,6 +207,22 @@ Public Class ControlsTests
             GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(vt, New Object() {EventArgs.Empty})
             Assert.Equal("Hello world. Foo bar. ", vt.Text)
         End Using
+
+        ' ValidatedTextbox1: keys typed in its inner box go through the same numeric filter.
+        Dim vt1 As New TalvaDor.ValidatedTextbox1 With {.OnlyNumeric = True, .DecimalPalces = 2}
+        Using frm = Host(vt1)
+            Dim tb1 = Ctl(Of TextBox)(vt1, "TextBox")
+            Dim fnKey1 = Function(ch As Char) As Boolean
+                             Dim e As New KeyPressEventArgs(ch)
+                             Fire(tb1, "OnKeyPress", e)
+                             Return Not e.Handled
+                         End Function
+            Assert.False(fnKey1("a"c))
+            Assert.True(fnKey1("1"c))
+            tb1.Text = "12.34"
+            Assert.False(fnKey1("5"c))                ' third decimal place
+            Assert.False(fnKey1("."c))                ' second point
+        End Using
     End Sub
 
     <Fact>

@@ -66,7 +66,7 @@ Public Class frmExample
         Dim tlt As New TalvaDor.ucTxtLstTrv With {.DataSource = dtAccounts, .DisplayMember = "Ac_Name", .ValueMember = "Ac_Id"}
         Dim tpc As New TalvaDor.TemplateCombo With {.DataSource = dtAccounts, .DisplayMember = "Ac_Name", .ValueMember = "Ac_Id"}
 
-        pnl.Controls.AddRange(New Control() {ccName, ob, cb, acAccount, cas, ewg, isl, vt, New TalvaDor.ValidatedTextbox1,
+        pnl.Controls.AddRange(New Control() {ccName, ob, cb, acAccount, cas, ewg, isl, vt, New TalvaDor.ValidatedTextbox1 With {.OnlyNumeric = True, .DecimalPalces = 2},
             New TalvaDor.Rotating_Label With {.Text = "Accounts", .rotationAngle = 45, .AutoSize = False, .Size = New Size(100, 100)},
             New TalvaDor.RMDetail, New TalvaDor.ImagePicker, New TalvaDor.OptionalDate, tpc, lst,
             New TalvaDor.Traverse_H With {.Lst = lst}, New TalvaDor.Traverse_V With {.Lst = lst}, txl, tlt, urRate,

@@ -15,6 +15,10 @@ Public Class ValidatedTextbox1
 #End Region
     Dim decMsg As String
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
 #Region "Properties"
 
     Property Locked() As Boolean
@@ -113,15 +117,15 @@ Public Class ValidatedTextbox1
                 End If
                 ' InStr is 1-based and returns 0 when there is no period, so a second period is
                 ' refused once one exists.
-                ln = InStr(1, Me.Text, ".")
+                ln = InStr(1, TextBox.Text, ".")
                 If ln <> 0 Then
                     If Asc(e.KeyChar) = 46 Then
                         e.Handled = True
                         Exit Sub
                     End If
-                    ar = Split(Text, ".")
+                    ar = Split(TextBox.Text, ".")
                     If UBound(ar) > 0 Then
-                        i = Split(Me.Text, ".")
+                        i = Split(TextBox.Text, ".")
                         ' Example: with DecimalPalces = 2 and text "3.14", the part after the
                         ' period has length 2, so every further key except Enter is refused.
                         If Len(i(1)) >= IntDecimalplaces Then
@@ -178,6 +182,11 @@ Public Class ValidatedTextbox1
     End Sub
 
     Public Event KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+
+    ''' <summary>Keys go to the inner text box; the filter above decides through e.Handled.</summary>
+    Private Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox.KeyPress
+        OnKeyPress(e)
+    End Sub
 #Region " Properties "
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         If BlnLock Then

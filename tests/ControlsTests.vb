@@ -337,14 +337,15 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub J15_UnitRateTraverseOptionalDateOrderBuilder_DoTheirWork()
+    Public Sub J15_UnitRateTraverseOptionalDateOrderBuilderTemplateCombo_DoTheirWork()
         Dim ur As New TalvaDor.UnitRate With {.Top = 0}
         Dim lst As New ListBox With {.Top = 60}
         lst.Items.AddRange(New Object() {"a", "b", "c"})
         Dim trv As New TalvaDor.Traverse_H With {.Top = 160, .Lst = lst}
         Dim od As New TalvaDor.OptionalDate With {.Top = 200}
         Dim obl As New TalvaDor.Order_Builder With {.Top = 260}
-        Using frm = Host(ur, lst, trv, od, obl)
+        Dim tpc As New TalvaDor.TemplateCombo With {.Top = 420}
+        Using frm = Host(ur, lst, trv, od, obl, tpc)
             ur.UnitText = "3" : ur.RateText = "0.835"
             Assert.Equal(2.51D, CDec(ur.AmountText))
             ur.IsRatePerThousand = True
@@ -368,6 +369,11 @@ Public Class ControlsTests
             Ctl(Of RadioButton)(obl, "OptDesc").Checked = True
             Ctl(Of Button)(obl, "AddButton").PerformClick()
             Assert.Equal("Order by Age Desc , ", Ctl(Of Control)(obl, "OrderRTF").Text)
+
+            tpc.DataSource = Table("Id,Name", {1, "Standard"}, {2, "Wide"})
+            tpc.DisplayMember = "Name" : tpc.ValueMember = "Id"
+            tpc.SelectedIndex = 1
+            Assert.Equal(2, tpc.SelectedValue)
         End Using
     End Sub
 

@@ -1,5 +1,8 @@
 Partial Public Class TemplateCombo
     Dim objSelectedItem As Object
+    Private Sub cmbTemplate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbTemplate.SelectedIndexChanged
+        objSelectedItem = cmbTemplate.SelectedItem
+    End Sub
     Private Sub TemplateCombo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
 

@@ -142,6 +142,8 @@ Public Class TemplateTests
 
                 ' prcsave stores the grid as it now stands under the template, titled by the label's first line.
                 dgv.Columns("Ac_Name").Width = 333
+                dgv.Columns("Ac_Name").DefaultCellStyle.WrapMode = DataGridViewTriState.False
+                dgv.Columns("Ac_City").DefaultCellStyle.WrapMode = DataGridViewTriState.True
                 With clsTemp
                     .RepName = strRep
                     .Template = "Ours"
@@ -150,6 +152,7 @@ Public Class TemplateTests
                     Assert.True(.prcsave())
                 End With
                 Assert.Equal("Parties:333", fnQuery("SELECT CONCAT(Tmp_Title, ':', Td_Width) FROM TemplateHdr JOIN TemplateDtl ON Td_RepName = Tmp_RepName AND Td_TmpName = Tmp_Name WHERE Tmp_RepName = @p0 AND Tmp_Name = 'Ours' AND Td_Column = 'Ac_Name'", strRep).Rows(0)(0))
+                Assert.Equal({"Ac_City:1", "Ac_Name:0"}, fnQuery("SELECT CONCAT(Td_Column, ':', Td_Wrap) FROM TemplateDtl WHERE Td_RepName = @p0 AND Td_TmpName = 'Ours' AND Td_Column IN ('Ac_Name', 'Ac_City') ORDER BY Td_Column", strRep).Rows.Cast(Of DataRow)().Select(Function(dr) CStr(dr(0))).ToArray())
 
                 Assert.True(clsTemp.fnDelete())
                 Assert.Equal({"Standard"}, fnQuery("SELECT Tmp_Name FROM TemplateHdr WHERE Tmp_RepName = @p0", strRep).Rows.Cast(Of DataRow)().Select(Function(dr) CStr(dr(0))).ToArray())

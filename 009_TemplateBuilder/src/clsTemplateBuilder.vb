@@ -265,7 +265,7 @@ Public Class clsTemplateBuilder
                 With drrow
                     .Item("Column") = dgv.Columns.Item(intCnt).DataPropertyName
                     .Item("Width") = dgv.Columns.Item(intCnt).Width
-                    .Item("Wrap") = dgv.Columns.Item(intCnt).DefaultCellStyle.WrapMode
+                    .Item("Wrap") = dgv.Columns.Item(intCnt).DefaultCellStyle.WrapMode = DataGridViewTriState.True
                     .Item("index") = dgv.Columns.Item(intCnt).DisplayIndex
                     .Item("Visible") = dgv.Columns.Item(intCnt).Visible
                     .Item("Caption") = dgv.Columns.Item(intCnt).HeaderText

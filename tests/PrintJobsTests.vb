@@ -218,7 +218,7 @@ Public Class PrintJobsTests
         Next
         dtData.Columns.Add("Amount", GetType(Decimal))
         dtData.Rows.Add("Patel Suppliers", "02/04/2024", False, "A. Rao", "Director", frm.RulerWidth, frm.RulerHeight, 800D)
-        dtData.Rows.Add("Sharma Traders", "01/04/2024", True, "A. Rao", "Director", frm.RulerWidth, frm.RulerHeight, Decimal.Parse("12345.50"))
+        dtData.Rows.Add("Sharma Traders", "01/04/2024", True, "A. Rao", "Director", frm.RulerWidth, frm.RulerHeight, 12345.5D)
         Assert.Equal(2, fnPreviewPages(modtd, Sub() modtd.prcChequePrintPreview("Cheque", dtData, dtTemplate, 3.5, 8, 0, 0, modStandard.frmCheque.units.Inches)))
         ' The panel form keeps the last cheque drawn.
         Dim frmPanel As Form = Application.OpenForms.OfType(Of modStandard.FrmPanel).Last()

@@ -296,13 +296,14 @@ Public Class FrmPanel
             Dim stramt1 As String
             ' Rounds to two places and splits the text at a period, which assumes the current
             ' culture writes the decimal point as '.'. For example 1234.5 gives amt1 "1234" and
-            ' amt2 "5". A whole amount such as 1250 has no point and takes the rupees-only branch.
+            ' amt2 "50", the paise as two digits. A whole amount such as 1250 has no point and takes
+            ' the rupees-only branch.
             Dim amt As String = Math.Round(.Item("Amount"), 2)
             Dim amt1 As String
             Dim amt2 As String
             If amt.ToString.IndexOf(".") <> -1 Then
                 amt1 = amt.ToString.Substring(0, amt.ToString.IndexOf("."))
-                amt2 = amt.ToString.Substring(amt.ToString.IndexOf(".") + 1)
+                amt2 = amt.ToString.Substring(amt.ToString.IndexOf(".") + 1).PadRight(2, "0"c)
             Else
                 amt1 = amt
                 amt2 = ""

@@ -127,10 +127,17 @@ Public Class PrintJobsTests
     End Sub
 
     <Fact>
-    Public Sub J24_AfterTheTwoGridPreview_OtherPreviewsDrawTheirOwnGrid()
+    Public Sub J24_AfterTheTwoGridPreview_ItsJobPagesAlikeAgain_AndOtherPreviewsDrawTheirOwnGrid()
         Dim modtd As New modStandard.modStandard
         Dim dgv As DataGridView = fnAccounts(modtd)
-        Assert.True(fnPreviewPages(modtd, Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgv, dgv)) > 1)
+        Dim intPages As Integer = fnPreviewPages(modtd, Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgv, dgv))
+        Assert.True(intPages > 1)
+        ' The same document again (a re-render of the preview, a print after it) starts at page 1.
+        Dim ppc As New Drawing.Printing.PreviewPrintController
+        modtd.MyPrintDocument.PrintController = ppc
+        modtd.MyPrintDocument.Print()
+        Assert.Equal(intPages, ppc.GetPreviewPageInfo().Length)
+        Assert.Equal(intPages, modtd.inttotpages)
         Assert.Equal(1, fnPreviewPages(modtd, Sub() modtd.prcJVPrintPreview("Journal", fnJournal())))
         Assert.Equal(1, fnPreviewPages(modtd, Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedDataGridView.TreeGridView)(), fnTree(Of AdvancedDataGridView.TreeGridView)(), "AAAPL1234C")))
         ' A tree of 80 rows takes more than the one page of the tree grids above.

@@ -1050,6 +1050,20 @@ ContinueNextRow:
                 Dim TheOneStartingRow = DrawRowsDGV2(g, dt1)
             End If
 
+            ' The job ends: the lists are recreated so the next job (a re-render or a print after
+            ' the preview) measures again, and PageNumber 0 makes Calculate run.
+            If MoreRows = False Then
+                PageNumber = 0
+                CurrentRow = 0
+                RowsHeightDGV1 = New List(Of Single)()
+                RowsHeightDGV2 = New List(Of Single)()
+                ColumnsWidthDGV1 = New List(Of Single)()
+                ColumnsWidthDGV2 = New List(Of Single)()
+                mColumnPointsDGV1 = New List(Of Integer())()
+                mColumnPointsWidthDGV1 = New List(Of Single)()
+                mColumnPointsDGV2 = New List(Of Integer())()
+                mColumnPointsWidthDGV2 = New List(Of Single)()
+            End If
             Return MoreRows
 
         Catch ex As Exception

@@ -229,6 +229,22 @@ Public Class ControlsTests
             GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(vt, New Object() {EventArgs.Empty})
             Assert.Equal("Hello world. Foo bar. ", vt.Text)
         End Using
+
+        ' ValidatedTextbox1: keys typed in its inner box go through the same numeric filter.
+        Dim vt1 As New TalvaDor.ValidatedTextbox1 With {.OnlyNumeric = True, .DecimalPalces = 2}
+        Using frm = Host(vt1)
+            Dim tb1 = Ctl(Of TextBox)(vt1, "TextBox")
+            Dim fnKey1 = Function(ch As Char) As Boolean
+                             Dim e As New KeyPressEventArgs(ch)
+                             Fire(tb1, "OnKeyPress", e)
+                             Return Not e.Handled
+                         End Function
+            Assert.False(fnKey1("a"c))
+            Assert.True(fnKey1("1"c))
+            tb1.Text = "12.34"
+            Assert.False(fnKey1("5"c))                ' third decimal place
+            Assert.False(fnKey1("."c))                ' second point
+        End Using
     End Sub
 
     <Fact>
@@ -346,14 +362,15 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub J15_UnitRateTraverseOptionalDateOrderBuilder_DoTheirWork()
+    Public Sub J15_UnitRateTraverseOptionalDateOrderBuilderTemplateCombo_DoTheirWork()
         Dim ur As New TalvaDor.UnitRate With {.Top = 0}
         Dim lst As New ListBox With {.Top = 60}
         lst.Items.AddRange(New Object() {"a", "b", "c"})
         Dim trv As New TalvaDor.Traverse_H With {.Top = 160, .Lst = lst}
         Dim od As New TalvaDor.OptionalDate With {.Top = 200}
         Dim obl As New TalvaDor.Order_Builder With {.Top = 260}
-        Using frm = Host(ur, lst, trv, od, obl)
+        Dim tpc As New TalvaDor.TemplateCombo With {.Top = 420}
+        Using frm = Host(ur, lst, trv, od, obl, tpc)
             ur.UnitText = "3" : ur.RateText = "0.835"
             Assert.Equal(2.51D, CDec(ur.AmountText))
             ur.IsRatePerThousand = True
@@ -377,6 +394,11 @@ Public Class ControlsTests
             Ctl(Of RadioButton)(obl, "OptDesc").Checked = True
             Ctl(Of Button)(obl, "AddButton").PerformClick()
             Assert.Equal("Order by Age Desc , ", Ctl(Of Control)(obl, "OrderRTF").Text)
+
+            tpc.DataSource = Table("Id,Name", {1, "Standard"}, {2, "Wide"})
+            tpc.DisplayMember = "Name" : tpc.ValueMember = "Id"
+            tpc.SelectedIndex = 1
+            Assert.Equal(2, tpc.SelectedValue)
         End Using
         ' The example's TxtList finds an account by the first letters of its name; the example
         ' hosts the fuller OrderBuilder only.

@@ -41,7 +41,8 @@ Public Class ModStandardTests
         Assert.Contains(lstShown, Function(s) s IsNot Nothing AndAlso s.Contains("Ledger file locked"))
         Assert.Contains(modtd.pbstrErrorCaption, lstShown)
 
-        Dim strLog As String = ConfigurationManager.AppSettings("BackupPath") & "\Errors\errlog.txt"
+        Dim strLog As String = Path.Combine(ConfigurationManager.AppSettings("BackupPath"), "Errors", "errlog.txt")
+        If Directory.Exists(Path.GetDirectoryName(strLog)) Then Directory.Delete(Path.GetDirectoryName(strLog), True)
         Dim strTitle As String = "J20 " & Guid.NewGuid.ToString("N")
         modtd.WriteToErrorLog("Disk full", "at Save()", strTitle)
         Dim strText As String = File.ReadAllText(strLog)
@@ -106,7 +107,7 @@ Public Class ModStandardTests
     End Sub
 
     <Fact>
-    Public Sub J23_ActivityRights_HideWhatTheUserMayNotDo_OnToolbarAndToolStrip()
+    Public Sub J23_ActivityRights_HideWhatTheUserMayNotDo_OnToolbarAndToolStrip_AndColoursComeFromSettings()
         Dim modtd As New modStandard.modStandard
         Dim frm As New Form
         Dim tlb As New prjctrlToolBarControl.ToolBarAddEditDeleteSave
@@ -116,29 +117,31 @@ Public Class ModStandardTests
         Next
         frm.Controls.Add(tlb) : frm.Controls.Add(ts)
         frm.Show()
+        ' The session holds the user's rights from User_ActRights: user 1 (app.config) may not
+        ' delete accounts (mnuAccounts).
         modtd.pbstrUserRole = "U"
-        modtd.pbDtUserActRights = New DataTable
-        For Each strCol As String In {"Menu_Tag", "Menu_GrpId"}
-            modtd.pbDtUserActRights.Columns.Add(strCol, GetType(String))
-        Next
-        For Each strCol As String In {"For_Add", "For_Edit", "For_Delete", "For_Report"}
-            modtd.pbDtUserActRights.Columns.Add(strCol, GetType(Boolean))
-        Next
-        modtd.pbDtUserActRights.Rows.Add("mnuLedger", "1", False, True, False, True)
-
-        modtd.prcAssignActivityRights("mnuLedger", tlb)
-        Assert.False(tlb.mnuAddVisible)
+        modtd.prcAssignActivityRights("mnuAccounts", tlb)
+        Assert.True(tlb.mnuAddVisible)
         Assert.True(tlb.mnuEditVisible)
         Assert.False(tlb.mnuDeleteVisible)
         Assert.True(tlb.mnuShowVisible)
 
         modtd.pbblnDatabaselocked = True
-        modtd.prcAssignActivityRights("mnuLedger", ts)
+        modtd.prcAssignActivityRights("mnuAccounts", ts)
         Assert.False(ts.Items("tsbtnAdd").Visible)
         Assert.True(ts.Items("tsbtnEdit").Visible)
         Assert.False(ts.Items("tsbtnDelete").Visible)
         Assert.True(ts.Items("tsbtnshow").Visible)
         Assert.False(ts.Items("tsbtnSave").Visible)
+
+        ' Settings BigFont and FlatStyle are the fore and back colours; no error message is shown.
+        Dim lstShown As New List(Of String)
+        Dim tmr As Timer = fnCloseModal(lstShown)
+        modtd.prcAssignColors(frm)
+        tmr.Stop()
+        Assert.Empty(lstShown)
+        Assert.Equal(Color.Black, frm.ForeColor)
+        Assert.Equal(Color.WhiteSmoke, frm.BackColor)
         frm.Close()
     End Sub
 

@@ -130,10 +130,17 @@ Public Class PrintJobsTests
     End Sub
 
     <Fact>
-    Public Sub J24_AfterTheTwoGridPreview_OtherPreviewsDrawTheirOwnGrid()
+    Public Sub J24_AfterTheTwoGridPreview_ItsJobPagesAlikeAgain_AndOtherPreviewsDrawTheirOwnGrid()
         Dim modtd As New modStandard.modStandard
         Dim dgv As DataGridView = fnAccounts(modtd)
-        Assert.True(fnPreviewPages(modtd, Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgv, dgv)) > 1)
+        Dim intPages As Integer = fnPreviewPages(modtd, Sub() modtd.prcPrintPreviewMultipleDgv("Accounts", "Accounts", dgv, dgv))
+        Assert.True(intPages > 1)
+        ' The same document again (a re-render of the preview, a print after it) starts at page 1.
+        Dim ppc As New Drawing.Printing.PreviewPrintController
+        modtd.MyPrintDocument.PrintController = ppc
+        modtd.MyPrintDocument.Print()
+        Assert.Equal(intPages, ppc.GetPreviewPageInfo().Length)
+        Assert.Equal(intPages, modtd.inttotpages)
         Assert.Equal(1, fnPreviewPages(modtd, Sub() modtd.prcJVPrintPreview("Journal", fnJournal())))
         Assert.Equal(1, fnPreviewPages(modtd, Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedDataGridView.TreeGridView)(), fnTree(Of AdvancedDataGridView.TreeGridView)(), "AAAPL1234C")))
         ' A tree of 80 rows takes more than the one page of the tree grids above.
@@ -221,7 +228,7 @@ Public Class PrintJobsTests
         Next
         dtData.Columns.Add("Amount", GetType(Decimal))
         dtData.Rows.Add("Patel Suppliers", "02/04/2024", False, "A. Rao", "Director", frm.RulerWidth, frm.RulerHeight, 800D)
-        dtData.Rows.Add("Sharma Traders", "01/04/2024", True, "A. Rao", "Director", frm.RulerWidth, frm.RulerHeight, Decimal.Parse("12345.50"))
+        dtData.Rows.Add("Sharma Traders", "01/04/2024", True, "A. Rao", "Director", frm.RulerWidth, frm.RulerHeight, 12345.5D)
         Assert.Equal(2, fnPreviewPages(modtd, Sub() modtd.prcChequePrintPreview("Cheque", dtData, dtTemplate, 3.5, 8, 0, 0, modStandard.frmCheque.units.Inches)))
         ' The panel form keeps the last cheque drawn.
         Dim frmPanel As Form = Application.OpenForms.OfType(Of modStandard.FrmPanel).Last()

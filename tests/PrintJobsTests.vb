@@ -275,8 +275,7 @@ Public Class PrintJobsTests
         ' printer's label template, filled as for each label, holds the account's name, city and mobile.
         Dim lstErrors As New List(Of String)
         Using frmMain As New Start.frmStart(modtd)
-            Dim mnuScreens = frmMain.Controls.OfType(Of MenuStrip)().First().Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = "&Screens")
-            Assert.True(fnPreviewPages(modtd, Sub() mnuScreens.DropDownItems.Cast(Of ToolStripItem)().First(Function(m) m.Text = "Label print").PerformClick(), lstErrors) > 0)
+            Assert.True(fnPreviewPages(modtd, Sub() fnItem(frmMain, "Screens", "Label print").PerformClick(), lstErrors) > 0)
         End Using
         Assert.Empty(lstErrors)
         Dim objPrinter As Object = GetType(modStandard.modStandard).GetField("MyLabelPrinter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(modtd)

@@ -46,6 +46,13 @@ Public Class ControlsTests
         GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
     End Sub
 
+    ''' <summary>Sends c a key message as the message loop does: the command keys see it first.</summary>
+    Private Shared Sub Key(ByVal c As Control, ByVal intMsg As Integer, ByVal intKey As Integer)
+        Dim m As Message = Message.Create(c.Handle, intMsg, New IntPtr(intKey), IntPtr.Zero)
+        If Not c.PreProcessMessage(m) Then GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {m})
+        Application.DoEvents()
+    End Sub
+
     Private Shared Function Table(ByVal strCols As String, ByVal ParamArray arrRows()() As Object) As DataTable
         Dim dt As New DataTable
         Dim arrCols = strCols.Split(","c)
@@ -195,6 +202,19 @@ Public Class ControlsTests
             Assert.Equal("", acEx.Text)
             Assert.NotSame(dtBefore, acEx.DataSource)
             Assert.Equal(dtBefore.Rows.Count, acEx.DataSource.Rows.Count)
+            ' The grid combo holds the accounts: "sh" completes to Sharma Traders, Tab moves on, Up back.
+            Dim dac = pnl.Controls.OfType(Of TalvaDor.dgvAutoCombo)().First()
+            Dim cmb = Ctl(Of ComboBox)(dac, "cmb")
+            Dim tb As TextBox = GetType(ComboBox).GetField("textbox_ctrl", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cmb)
+            cmb.Focus() : cmb.Text = ""
+            Key(tb, &H102, AscW("s"c)) : Key(tb, &H102, AscW("h"c))
+            Key(tb, &H100, Keys.Tab)
+            Assert.Equal("Sharma Traders", dac.Text)
+            Assert.Equal(7, dac.SelectedValue)
+            Assert.False(dac.ContainsFocus)
+            cmb.Focus()
+            Key(tb, &H100, Keys.Up)
+            Assert.True(pnl.Controls.OfType(Of TalvaDor.UnitRate)().First().ContainsFocus)
         End Using
     End Sub
 
@@ -351,6 +371,13 @@ Public Class ControlsTests
             Ctl(Of Button)(rm, "btnAdd").PerformClick()
             Assert.Contains(rm.lblMatName.Text, strModalText)
             Assert.Equal(0, dgv.Rows.Count)
+            ' Each other material picked stays chosen, with one "dec" box, and + adds its line.
+            For intMat As Integer = 1 To 2
+                Assert.Equal({"dec : 3"}, fnAnswering(Sub() rm.cmbMatName.SelectedIndex = intMat).Where(Function(str) str Like "dec*").ToArray())
+                Assert.Equal(3, rm.txtWeightDtl.DecimalPalces)
+                Ctl(Of Button)(rm, "btnAdd").PerformClick()
+            Next
+            Assert.Equal({"Sugar", "Wheat"}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).ToArray())
 
             Dim dtShape = Table("Id,Name,GrpID", {1, "Round", 1}, {2, "Square", 2}, {3, "Oval", 1})
             rm.GrpColName = "GrpID"

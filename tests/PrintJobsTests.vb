@@ -110,14 +110,14 @@ Public Class PrintJobsTests
     End Sub
 
     <Fact>
-    Public Sub J24_SendToPrinter_SendsEachGridPrintToCups()
+    Public Sub J24_SendToPrinter_SendsEachGridAndLabelPrintToCups()
         Dim fiOut As New FileInfo("../../../run/print/out.ps")
         Using frm As Start.frmStart = fnStart()
             fnItem(frm, "Grid", "Send to printer").PerformClick()
             For Each strItem As String In {"Print preview", "Journal voucher print preview", "Ledger print preview", "Tree grid print preview",
-                                           "Trial balance print preview", "Trial balance print preview (tree)", "Loan print preview", "Two grids print preview"}
+                                           "Trial balance print preview", "Trial balance print preview (tree)", "Loan print preview", "Two grids print preview", "Label print"}
                 Dim dtBefore As Date = If(fiOut.Exists, fiOut.LastWriteTime, Date.MinValue)
-                fnClick(frm, "Grid", strItem)
+                fnClick(frm, If(strItem = "Label print", "Screens", "Grid"), strItem)
                 Dim dtEnd As Date = Now.AddSeconds(30)
                 Do
                     Threading.Thread.Sleep(200)

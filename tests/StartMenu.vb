@@ -26,6 +26,11 @@ Friend Module StartMenu
 
     ''' <summary>Clicks strMenu > strItem, answering each modal box with OK; returns their texts.</summary>
     Friend Function fnClick(ByVal frm As Form, ByVal strMenu As String, ByVal strItem As String) As List(Of String)
+        Return fnAnswering(Sub() fnItem(frm, strMenu, strItem).PerformClick())
+    End Function
+
+    ''' <summary>Runs act, answering each modal box it opens with OK; returns their texts.</summary>
+    Friend Function fnAnswering(ByVal act As Action) As List(Of String)
         Dim lstShown As New List(Of String)
         Using tmr As New Timer With {.Interval = 200}
             AddHandler tmr.Tick, Sub()
@@ -37,7 +42,7 @@ Friend Module StartMenu
                                      Next
                                  End Sub
             tmr.Start()
-            fnItem(frm, strMenu, strItem).PerformClick()
+            act()
         End Using
         Return lstShown
     End Function

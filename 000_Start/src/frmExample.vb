@@ -12,6 +12,7 @@ Public Class frmExample
     Dim WithEvents tlbAddEdit As New prjctrlToolBarControl.ToolBarAddEditDeleteSave With {.Dock = DockStyle.Top}
     Dim WithEvents urRate As New TalvaDor.UnitRate
     Dim WithEvents rmDetail As New TalvaDor.RMDetail
+    Dim WithEvents dacAccount As New TalvaDor.dgvAutoCombo With {.AutoSize = False, .Width = 320}
 
     Public Sub New(ByVal clsMod As modStandard.modStandard)
         modtd = clsMod
@@ -42,6 +43,9 @@ Public Class frmExample
             .ValueMember = "Ac_Id"
             .BtnRefreshVisible = True
             .AutoSize = False : .Width = 250
+        End With
+        With dacAccount
+            .DataSource = dtAccounts : .DisplayMember = "Ac_Name" : .ValueMember = "Ac_Id"
         End With
 
         Dim cas As New TalvaDor.CheckedAllSelective With {.Height = 160}
@@ -92,8 +96,7 @@ Public Class frmExample
         pnl.Controls.AddRange(New Control() {ccName, ob, cb, acAccount, cas, ewg, isl, vt, New TalvaDor.ValidatedTextbox1 With {.OnlyNumeric = True, .DecimalPalces = 2},
             New TalvaDor.Rotating_Label With {.Text = "Accounts", .rotationAngle = 45, .AutoSize = False, .Size = New Size(100, 100)},
             rmDetail, New TalvaDor.ImagePicker, New TalvaDor.OptionalDate, tpc, lst,
-            New TalvaDor.Traverse_H With {.Lst = lst}, New TalvaDor.Traverse_V With {.Lst = lst}, txl, tlt, urRate,
-            New TalvaDor.dgvAutoCombo With {.AutoSize = False, .Width = 320}})
+            New TalvaDor.Traverse_H With {.Lst = lst}, New TalvaDor.Traverse_V With {.Lst = lst}, txl, tlt, urRate, dacAccount})
     End Sub
 
     Private Sub acAccount_BtnRefreshComboClick(ByVal sender As Object, ByVal e As EventArgs) Handles acAccount.BtnRefreshComboClick
@@ -135,6 +138,11 @@ Public Class frmExample
 
     Private Sub rmDetail_DeleteRM(ByVal sender As Object, ByVal e As EventArgs) Handles rmDetail.DeleteRM
         If rmDetail.dgRm.CurrentRow IsNot Nothing Then CType(rmDetail.dgRm.CurrentRow.DataBoundItem, DataRowView).Delete()
+    End Sub
+
+    ''' <summary>The combo hands Tab and the arrow keys on, as to a grid host.</summary>
+    Private Sub dacAccount_LoseFocus(ByVal sender As Object, ByVal keyData As Keys) Handles dacAccount.LoseFocus
+        SelectNextControl(dacAccount, keyData = Keys.Tab Or keyData = Keys.Down Or keyData = Keys.Right, True, True, True)
     End Sub
 
     Private Sub tlbAddEdit_mnuSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tlbAddEdit.mnuSave_Click

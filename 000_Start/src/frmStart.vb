@@ -100,7 +100,7 @@ Public Class frmStart
         fnAdd(mnuScreens, "Label layout", Sub() Call New modStandard.frmLabelPrint(False, modtd).Show(Me))
         fnAdd(mnuScreens, "Label print", Sub()
                                              Dim ds As DataSet = New ClsBLDaybook With {.DBName = modtd.pbstrDataBase, .CompanyID = modtd.pbIntCompanyId, .Ac_Name = "Accounts"}.fnGetDataSourceForLabelDtl()
-                                             modtd.prcLabelPrintPreview("Labels", CType(dgvMain.DataSource, DataTable), ds.Tables(0), ds.Tables(1), 2, False, modtd:=modtd)
+                                             modtd.prcLabelPrintPreview("Labels", CType(dgvMain.DataSource, DataTable), ds.Tables(0), ds.Tables(1), 2, False, blnPrinttoprinter:=mnuPrinter.Checked, modtd:=modtd)
                                          End Sub)
         fnAdd(mnuScreens, "Report set", AddressOf prcReportSet)
         fnAdd(mnuScreens, "Record set name", Sub() MsgBox(modtd.fnGetRecorSetName("mnuAddressBook")))

@@ -362,12 +362,13 @@ Public Class RMDetail
 
     End Sub
 
+    Dim blnFiltering As Boolean
     ''' <summary>
     ''' prcFillCmb sets DataSource before DisplayMember and ValueMember, so a change raised while
     ''' binding is still incomplete is ignored here.
     ''' </summary>
     Private Sub cmbMatName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbMatName.SelectedIndexChanged
-        If cmbMatName.DataSource Is Nothing Or cmbMatName.DisplayMember = "" Or cmbMatName.ValueMember = "" Then Exit Sub
+        If blnFiltering Or cmbMatName.DataSource Is Nothing Or cmbMatName.DisplayMember = "" Or cmbMatName.ValueMember = "" Then Exit Sub
         Dim intDec, intGrp As Integer
         ' With no material selected, decimals and group fall back to 0, and the 0 group removes
         ' every filter. The decimal and group columns must hold values convertible to Integer, or
@@ -382,8 +383,13 @@ Public Class RMDetail
         MessageBox.Show("dec : " & intDec)
         txtWeightDtl.DecimalPalces = intDec
         ' Filtering runs before rebinding, so the combos show only the chosen material's group.
+        ' Filtering blanks the material too; it is chosen again without re-entering here.
+        Dim intMat As Integer = cmbMatName.SelectedIndex
+        blnFiltering = True
         prcFilterTables(intGrp)
         prcFillParams()
+        cmbMatName.SelectedIndex = intMat
+        blnFiltering = False
     End Sub
 
     ''' <summary>

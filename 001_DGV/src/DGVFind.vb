@@ -43,6 +43,7 @@ Public Class DGVFind
             ' ActiveControl can be Nothing, which would throw on reading Name.
             ProcessCmdKey = False
         End Try
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
 
@@ -132,11 +133,11 @@ Public Class DGVFind
     Sub prcFindClick(ByVal dg As DataGrid)
         If txtFind.Text = "" Then Exit Sub
         If dg Is Nothing Then Exit Sub
-        For i As Integer = 0 To dg.VisibleRowCount - 1
+        For i As Integer = 0 To dg.BindingContext(dg.DataSource, dg.DataMember).Count - 1
             For j As Integer = 0 To dg.VisibleColumnCount - 1
                 If chkExact.Checked = True Then
                     If UCase(txtFind.Text) = UCase(dg(i, j).ToString) Then
-                        dg.SelectionBackColor = Color.LightGray
+                        dg.Select(i)
                         currentRow = i + 1
                         prcDisabledFind()
                         Exit Sub
@@ -189,11 +190,11 @@ Public Class DGVFind
     Sub prcNextClick(ByVal dg As DataGrid)
         If txtFind.Text = "" Then Exit Sub
 
-        For i As Integer = currentRow To dg.VisibleRowCount - 1
+        For i As Integer = currentRow To dg.BindingContext(dg.DataSource, dg.DataMember).Count - 1
             For j As Integer = 0 To dg.VisibleColumnCount - 1
                 If chkExact.Checked = True Then
                     If UCase(txtFind.Text) = UCase(dg(i, j).ToString) Then
-                        dg.SelectionBackColor = Color.LightGray
+                        dg.Select(i)
                         currentRow = i + 1
                         prcDisabledFind()
                         Exit Sub
@@ -236,7 +237,7 @@ Public Class DGVFind
         Next
     End Sub
     Sub prcClearSelection(ByVal dg As DataGrid)
-        For i As Integer = 0 To dg.VisibleRowCount - 1
+        For i As Integer = 0 To dg.BindingContext(dg.DataSource, dg.DataMember).Count - 1
             dg.UnSelect(i)
         Next
     End Sub

@@ -164,6 +164,7 @@ Public Class frmReset
                 dtlogedInuser = dsLoggedInUser.Tables(0)
             Catch ex As Exception
                 dtlogedInuser = Nothing
+                MsgBox("problem in loading users " & ex.Message, MsgBoxStyle.Information, "BuildPack")
             End Try
 
             conn.Close()
@@ -236,6 +237,7 @@ Public Class frmReset
             btnOK.Visible = False
             btnReset.Visible = True
             btnCancel.Visible = True
+            Call prcLoadDataBase()
 
         Else
             MsgBox("Wrong Password")

@@ -56,12 +56,14 @@ Public Class CompletionCombo
         Else
             e.Handled = False
         End If
+        MyBase.OnKeyPress(e)
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
 
         ' index is negative only when the last lookup matched no item.
         If index < 0 Then ResetText()
+        MyBase.OnLostFocus(e)
 
     End Sub
 End Class

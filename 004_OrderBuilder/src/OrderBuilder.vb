@@ -221,6 +221,8 @@ Partial Public Class OrderBuilder
         Dim strSel2 As String
         Dim str8 As String
 
+        strOrderByClause = ""
+        strOrderOnlyItems = ""
         tabOrderList = CType(lstOrderedFields.DataSource, DataTable)
         If tabOrderList Is Nothing Then
             Exit Sub
@@ -228,8 +230,8 @@ Partial Public Class OrderBuilder
         If tabOrderList.Rows.Count = 0 Then
             Exit Sub
         End If
-        ' With no sort table or no rows this method exits earlier and leaves the previous results
-        ' unchanged.
+        ' With no sort table or no rows this method exits earlier and leaves both results
+        ' empty.
         strOrderByClause = ""
         strSel2 = " Order By "
         strSel1 = " "
@@ -277,6 +279,7 @@ Partial Public Class OrderBuilder
         Dim rwvOrderList As DataRowView
         Dim rwTmp As DataRow
         Dim tabOrderList As DataTable
+        Dim ndx As Int32
 
 
         If lstOrderedFields Is Nothing Then
@@ -290,12 +293,13 @@ Partial Public Class OrderBuilder
             Exit Sub
         End If
         rwvOrderList = CType(lstOrderedFields.SelectedItem, DataRowView)
-        ' The row is kept so that, once removed from the table, the same row can be inserted one
-        ' place higher.
-        rwTmp = rwvOrderList.Row
+        ' The row's values are copied, as removing a row clears it, and inserted one place higher.
         tabOrderList = CType(lstOrderedFields.DataSource, DataTable)
-        tabOrderList.Rows.RemoveAt(lstOrderedFields.SelectedIndex)
-        tabOrderList.Rows.InsertAt(rwTmp, lstOrderedFields.SelectedIndex - 1)
+        rwTmp = tabOrderList.NewRow()
+        rwTmp.ItemArray = rwvOrderList.Row.ItemArray
+        ndx = lstOrderedFields.SelectedIndex
+        tabOrderList.Rows.RemoveAt(ndx)
+        tabOrderList.Rows.InsertAt(rwTmp, ndx - 1)
 
     End Sub
 

@@ -272,7 +272,8 @@ Public Class ToolBarAddEditDeleteSave
                 End If
             Next
         Else
-            dt = dg.DataSource
+            dt = TryCast(dg.DataSource, DataTable)
+            If dt Is Nothing Then Exit Sub
             For j = 0 To dt.Rows.Count - 1
                 For i = 0 To dt.Columns.Count - 1
                 Next

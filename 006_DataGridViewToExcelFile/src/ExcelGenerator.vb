@@ -382,7 +382,7 @@ Public Class ExcelGenerator
                 wbs.SetColumnWidth(nextCellIndex, CInt(colWidth * 37))
                 c = r.CreateCell(nextCellIndex)
                 c.SetCellValue(col.HeaderText)
-                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s28, ns.s281)
+                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s281, ns.s28)
                 nextCellIndex = nextCellIndex + 1
             End If
         Next
@@ -458,7 +458,7 @@ Public Class ExcelGenerator
                 wbs.SetColumnWidth(nextCellIndex, CInt(Math.Max(1, (col.Width - 15)) * 37))
                 c = r.CreateCell(nextCellIndex)
                 c.SetCellValue(col.HeaderText)
-                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s28, ns.s281)
+                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s281, ns.s28)
                 nextCellIndex = nextCellIndex + 1
             End If
         Next
@@ -547,7 +547,7 @@ Public Class ExcelGenerator
                 ' sections.
                 c = r.CreateCell(nextCellIndex)
                 c.SetCellValue(col.HeaderText)
-                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s28, ns.s281)
+                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s281, ns.s28)
                 nextCellIndex = nextCellIndex + 1
             End If
         Next
@@ -615,7 +615,7 @@ Public Class ExcelGenerator
                 wbs.SetColumnWidth(nextCellIndex, CInt(Math.Max(1, (col.Width - 15)) * 37))
                 c = r.CreateCell(nextCellIndex)
                 c.SetCellValue(col.HeaderText)
-                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s28, ns.s281)
+                c.CellStyle = If(col.DefaultCellStyle.WrapMode = DataGridViewTriState.True, ns.s281, ns.s28)
                 nextCellIndex = nextCellIndex + 1
             End If
         Next
@@ -663,6 +663,7 @@ Public Class ExcelGenerator
     Public Shared Function GenerateforCrysReport(dataGridView As DataGridView, strheader As String, strsubhead As String, Optional ByVal objOri As PaperOrientation = PaperOrientation.Portrait) As NpoiExcelWorkbook
         Dim wb As New XSSFWorkbook
         Dim hs As HdStyles = BuildHdStyles(wb)
+        Dim crysStyles As New Dictionary(Of String, ICellStyle)
 
         Dim wbs As ISheet = wb.CreateSheet("Sheet 1")
 
@@ -750,10 +751,15 @@ Public Class ExcelGenerator
                         With dataGridView.Item(nc, nrr)
                             ' style built from the cell's inherited style
                             Dim diCellStyle As DataGridViewCellStyle = .InheritedStyle
-                            ' A new style is created for every exported cell, which is what allows
-                            ' WriteDgvCell to change it directly with privateStyle True and no
-                            ' cache.
-                            Dim xlStyle As ICellStyle = CreateCrysStyle(wb, dataGridView, diCellStyle, strTag, hdrText, strhead, hasBorder)
+                            ' Cells with the same look and format share one style; since the
+                            ' format is part of the key, WriteDgvCell may set it directly with
+                            ' privateStyle True.
+                            Dim styleKey As String = diCellStyle.BackColor.ToArgb() & "|" & diCellStyle.ForeColor.ToArgb() & "|" & If(diCellStyle.Font Is Nothing, "", diCellStyle.Font.Name & "/" & diCellStyle.Font.Size & "/" & CInt(diCellStyle.Font.Style)) & "|" & CInt(diCellStyle.WrapMode) & "|" & strTag & "|" & hdrText & "|" & diCellStyle.Format
+                            Dim xlStyle As ICellStyle = Nothing
+                            If Not crysStyles.TryGetValue(styleKey, xlStyle) Then
+                                xlStyle = CreateCrysStyle(wb, dataGridView, diCellStyle, strTag, hdrText, strhead, hasBorder)
+                                crysStyles.Add(styleKey, xlStyle)
+                            End If
 
                             ' Get the cell value type (Single, Double, Date, String...)
                             Dim tp As Type = .ValueType

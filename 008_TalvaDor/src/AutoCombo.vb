@@ -281,7 +281,7 @@ Public Class AutoCombo
                         With Dt
                             For intI = 0 To Dt.Rows.Count - 1
 
-                                If Dt.Rows.Item(0).Item("Qry") <> "" Then
+                                If Dt.Rows.Item(intI).Item("Qry") <> "" Then
                                     strQry1 = Dt.Rows.Item(intI).Item("Qry")
                                     Exit For
                                 End If
@@ -379,8 +379,8 @@ Public Class AutoCombo
     Dim ct As New Object
     Dim e As New System.EventArgs
     ''' <summary>
-    ''' Runs before the inner combo sees the key. Returning True consumes the key; returning False
-    ''' lets normal handling go on, and any error inside also falls back to False.
+    ''' Runs before the inner combo sees the key. Returning True consumes the key; other keys go on
+    ''' to the base handling, which passes form shortcuts up, and any error inside returns False.
     ''' </summary>
     Protected Overloads Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
         Try
@@ -430,7 +430,7 @@ Public Class AutoCombo
                 End If
 
             End If
-            Return False
+            Return MyBase.ProcessCmdKey(msg, keyData)
         Catch
             Return False
         End Try

@@ -126,10 +126,15 @@ Public Class CriteriaBuilder
     Public Sub MakeQuery()
         Dim strClause As String = BuildCriteria()
         If strClause <> "" Then
-            ' Any "WHERE" in the base query, in any case, makes the clause join with AND in
-            ' parentheses. Example: "SELECT * FROM T WHERE X=1" becomes "... WHERE X=1 AND
-            ' ((...))". Without one, " where " plus the clause is appended.
-            strBuiltQuery = strBasicQuery & IIf(InStr(UCase(strBasicQuery), "WHERE") > 0, " AND (" & strClause & ")", "  where " & strClause)
+            ' Any "WHERE" in the base query, in any case, puts the existing condition and the
+            ' clause each in parentheses, joined with AND. Example: "SELECT * FROM T WHERE X=1"
+            ' becomes "... WHERE (X=1) AND ((...))". Without one, " where " plus the clause is appended.
+            Dim intWhere As Integer = InStr(UCase(strBasicQuery), "WHERE")
+            If intWhere > 0 Then
+                strBuiltQuery = strBasicQuery.Substring(0, intWhere + 4) & " (" & strBasicQuery.Substring(intWhere + 4) & ") AND (" & strClause & ")"
+            Else
+                strBuiltQuery = strBasicQuery & "  where " & strClause
+            End If
         Else
             strBuiltQuery = strBasicQuery
         End If
@@ -309,7 +314,7 @@ Public Class CriteriaBuilder
         For i As Integer = 0 To dgvCriteria.Rows.Count - 1
             strFields = IIf(IsDBNull(dgvCriteria("Fields", i).Value), "", dgvCriteria("Fields", i).Value)
             strOp = IIf(IsDBNull(dgvCriteria("Op", i).Value), "", dgvCriteria("Op", i).Value)
-            strValue = IIf(IsDBNull(Trim(dgvCriteria("Value", i).Value)), "", Trim(dgvCriteria("Value", i).Value))
+            strValue = If(IsDBNull(dgvCriteria("Value", i).Value), "", Trim(dgvCriteria("Value", i).Value))
             strAOE = IIf(IsDBNull(dgvCriteria("AOE", i).Value), "", dgvCriteria("AOE", i).Value)
             Dim dr As DataRow = dt.NewRow
             dr.Item("Fields") = strFields
@@ -418,10 +423,12 @@ Public Class CriteriaBuilder
 
     Public Sub prcSetCriBuilder(ByVal dt As DataTable)
         If Not dt Is Nothing Then
-            Dim dgv As New DataGridView
-            dgv.DataSource = dt
-            For i As Integer = 0 To dgv.Rows.Count - 1
-                Me.dgvCriteria.Rows.Insert(i, dgv.Rows(i))
+            For i As Integer = 0 To dt.Rows.Count - 1
+                Me.dgvCriteria.Rows.Insert(i, 1)
+                Me.dgvCriteria("Fields", i).Value = dt.Rows(i)("Fields")
+                Me.dgvCriteria("Op", i).Value = dt.Rows(i)("Op")
+                Me.dgvCriteria("Value", i).Value = dt.Rows(i)("Value")
+                Me.dgvCriteria("AOE", i).Value = dt.Rows(i)("AOE")
             Next
 
         End If

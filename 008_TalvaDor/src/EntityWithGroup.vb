@@ -252,7 +252,7 @@ Public Class EntityWithGroup
                     SelectedEntityIDsToFilterInSqlOrCrystal = SelIds
                 Else
 
-                    If ChkLst.SelectedItems.Count > 0 Then
+                    If ChkLst.CheckedItems.Count > 0 Then
                         strTemp = "("
                         Dim values As DataRowView
                         Dim intloopCount As Integer
@@ -309,7 +309,8 @@ Public Class EntityWithGroup
         ' The format is chosen by CrystalField (strNameId), not CrystalGroupField, so group and
         ' item strings always use the same style.
         Dim values As DataRowView
-        If ChkLstGroup.SelectedItems.Count > 0 Then
+        strSelected = ""
+        If ChkLstGroup.CheckedItems.Count > 0 Then
             strSelected = "("
             Dim intloopCount As Integer
             For intloopCount = 0 To ChkLstGroup.CheckedItems.Count - 1
@@ -317,7 +318,7 @@ Public Class EntityWithGroup
 
                 ''code added for selecting strValueMember correctly if strValueMember column name in table is compund name
                 If strNameId = "" Then
-                    strSelected = strSelected & "'" & Replace(Replace(CStr(values(strGrpValueMember)), "'", "''").ToString, ",", "''") & "' ,"
+                    strSelected = strSelected & "'" & Replace(CStr(values(strGrpValueMember)), "'", "''") & "' ,"
                 Else
                     strSelected = strSelected & strGroupId & " = '" & Replace(values(strGrpValueMember).ToString, "'", "''") & "' or "
                 End If
@@ -327,7 +328,7 @@ Public Class EntityWithGroup
             End If
         End If
         If strSelected <> "" Then
-            If strNameId = "" And strRelatedField <> "" Then
+            If strNameId = "" Then
                 strSelected = Mid(Trim(strSelected), 1, Len(strSelected) - 2)
             ElseIf strNameId <> "" Then
                 strSelected = Mid(Trim(strSelected), 1, Len(strSelected) - 3)
@@ -368,8 +369,8 @@ Public Class EntityWithGroup
                 End If
             End If
         End If
-        ' Nothing converts to False, so the key still goes on to normal processing.
-        Return Nothing
+        ' The key still goes on to normal processing.
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
     Private Sub CmbGroup_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbGroup.SelectedIndexChanged
@@ -460,7 +461,7 @@ Public Class EntityWithGroup
             ' DataSource drops all check marks.
             For intindex = 0 To ChkLst.Items.Count - 1
                 Dim varId As String = CType(ChkLst.Items(intindex), DataRowView)(strValueMember).ToString
-                If SelectedEntityIDsToFilterInSqlOrCrystal.Contains(varId) Then
+                If ChkLst.GetItemChecked(intindex) Then
                     strSeletedValMember += "," & varId
                 End If
             Next
@@ -476,7 +477,7 @@ Public Class EntityWithGroup
             Next
             '// re-checking the entities that were checked before the list was reloaded
             For intGrpEntityCnt = 0 To dt.Rows.Count - 1
-                If strSeletedValMember.Contains(dt.Rows(intGrpEntityCnt).Item(strValueMember).ToString) Then
+                If (strSeletedValMember & ",").Contains("," & dt.Rows(intGrpEntityCnt).Item(strValueMember).ToString & ",") Then
                     ChkLst.SetItemChecked(intGrpEntityCnt, True)
                 End If
             Next
@@ -486,7 +487,7 @@ Public Class EntityWithGroup
     Private Sub txtInput_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.TextChanged
         If ChkLst.Items.Count <> 0 Then
             ' FindString matches by prefix and ignores case.
-            If ChkLst.FindString(txtInput.Text) > 0 Then  '//checking for the matching string in listbox
+            If ChkLst.FindString(txtInput.Text) >= 0 Then  '//checking for the matching string in listbox
                 ChkLst.SetSelected(ChkLst.FindString(txtInput.Text), 1) '//setting selected index equal to the cirrent index of matching string in listbox
             End If
         End If
@@ -505,7 +506,7 @@ Public Class EntityWithGroup
 
     Private Sub txtInputGrp_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInputGrp.TextChanged
         If ChkLstGroup.Items.Count <> 0 Then
-            If ChkLstGroup.FindString(txtInputGrp.Text) > 0 Then  '//checking for the matching string in listbox
+            If ChkLstGroup.FindString(txtInputGrp.Text) >= 0 Then  '//checking for the matching string in listbox
                 ChkLstGroup.SetSelected(ChkLstGroup.FindString(txtInputGrp.Text), 1) '//setting selected index equal to the cirrent index of matching string in listbox
             End If
         End If
@@ -587,9 +588,8 @@ Public Class EntityWithGroup
         CmbGroup.SelectedIndex = 1
         Dim intCount As Integer
         For intCount = 0 To UBound(strValues)
-            ' Matched against display text (case-insensitive), so a value is rechecked only when
-            ' it equals an item's displayed text.
-            intGroupIndex = ChkLstGroup.FindStringExact(strValues(intCount).ToString)
+            ' Matched against each item's group value member, as written by getSelectedGrpIds.
+            intGroupIndex = FindGroupIndexByValue(Replace(strValues(intCount).ToString, "''", "'"))
             If intGroupIndex >= 0 Then
                 ' Each check raises ItemCheck, which updates strSelectedGroups and reloads the
                 ' item list if it is on Selective.
@@ -597,6 +597,15 @@ Public Class EntityWithGroup
             End If
         Next
     End Sub
+    Private Function FindGroupIndexByValue(ByVal strId As String) As Integer
+        Dim intIdx As Integer
+        For intIdx = 0 To ChkLstGroup.Items.Count - 1
+            If CType(ChkLstGroup.Items(intIdx), DataRowView)(strGrpValueMember).ToString = strId Then
+                Return intIdx
+            End If
+        Next
+        Return -1
+    End Function
     Public Sub prcSetChkAllNames(ByVal strvalue As String)
         Dim intGroupIndex As Integer
         Dim strValues

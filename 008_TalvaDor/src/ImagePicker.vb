@@ -38,7 +38,9 @@ Public Class ImagePicker
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
 
-        OFDPic.ShowDialog()
+        If OFDPic.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            Exit Sub
+        End If
         ' Re-read from the preview so the replace prompt reflects what is actually shown.
         strimagePath = Img.ImageLocation
 
@@ -78,8 +80,10 @@ Public Class ImagePicker
             strarr = Split(cmbZoom.Text, "%")
             ' Sizes scale from the designer size of 126 by 97, so "200" gives 252 by 194.
             ' Splitting on "%" lets a typed "150%" read as 150.
-            Img.Height = 97 * (strarr(LBound(strarr)) / 100)
-            Img.Width = 126 * (strarr(LBound(strarr)) / 100)
+            If IsNumeric(strarr(LBound(strarr))) Then
+                Img.Height = 97 * (strarr(LBound(strarr)) / 100)
+                Img.Width = 126 * (strarr(LBound(strarr)) / 100)
+            End If
         End If
     End Sub
 

@@ -11,12 +11,16 @@ Public Class OptionalDate
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        dtpFrom.Enabled = chkDate.Checked
+        dtpTo.Enabled = chkDate.Checked
+        dtFromValue = dtpFrom.Value
+        dtToValue = dtpTo.Value
 
     End Sub
 
     ''' <summary>
-    ''' These fields change only through FromValue and ToValue and are never copied from dtpFrom or
-    ''' dtpTo in this class.
+    ''' These fields change through FromValue and ToValue and are copied from dtpFrom and dtpTo
+    ''' whenever the pickers change.
     ''' </summary>
     Dim dtFromValue As Date
     Dim dtToValue As Date
@@ -73,5 +77,13 @@ Public Class OptionalDate
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+
+    Private Sub dtpFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpFrom.ValueChanged
+        dtFromValue = dtpFrom.Value
+    End Sub
+
+    Private Sub dtpTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpTo.ValueChanged
+        dtToValue = dtpTo.Value
     End Sub
 End Class

@@ -52,8 +52,8 @@ Public Class Order_Builder
         AddButton.Enabled = False
         OkButton.Enabled = False
         ClearButton.Enabled = True
-        ' Drops only the final character. On empty text the length is -1 and Mid throws.
-        OrderRTF.Text = Mid(OrderRTF.Text, 1, Len(OrderRTF.Text) - 1)
+        ' Drops the trailing " , " separator left by the last added clause; other text is left as is.
+        If OrderRTF.Text.EndsWith(" , ") Then OrderRTF.Text = Mid(OrderRTF.Text, 1, Len(OrderRTF.Text) - 3)
 
     End Sub
 End Class

@@ -181,6 +181,7 @@ Public Class CheckedAllSelective
                     txtInput.Text = ""
             End Select
         End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
     Private Sub CheckedAllSelective_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -418,7 +419,7 @@ Public Class CheckedAllSelective
             ' FindStringExact loop. Names not found in the list are skipped.
             Cmb.SelectedIndex = 1
             For j = 0 To UBound(arr)
-                i = chkLst.FindStringExact(arr(j).ToString())
+                i = chkLst.FindStringExact(Replace(arr(j).ToString(), "''", "'"))
                 If i >= 0 Then
                     chkLst.SetItemChecked(i, True)
                 End If
@@ -479,10 +480,12 @@ Public Class CompletionCombo
         ' While locked, every key press is swallowed, so typed characters never reach the text.
         If BlnLock Then
             e.Handled = True
+            MyBase.OnKeyPress(e)
             Exit Sub
         Else
             e.Handled = False
         End If
+        MyBase.OnKeyPress(e)
     End Sub
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
         ' index keeps the result of the last lookup. If the last typed text matched no item, the
@@ -490,5 +493,6 @@ Public Class CompletionCombo
         If (index < 0) Then
             Me.ResetText()
         End If
+        MyBase.OnLostFocus(e)
     End Sub
 End Class

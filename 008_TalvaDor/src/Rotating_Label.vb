@@ -81,6 +81,7 @@ Public Class Rotating_Label
         ' The translate comes before the rotate, so the text turns about the shifted origin drawn
         ' at 0,0.
         e.Graphics.DrawString(Me.Text, Me.Font, sb, 0, 0)
+        sb.Dispose()
         ' Clears the shift and rotation from this Graphics once the text is drawn.
         e.Graphics.ResetTransform()
     End Sub

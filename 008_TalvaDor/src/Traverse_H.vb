@@ -44,16 +44,16 @@ Public Class Traverse_H
         If LstCnt > 0 Then
             LstTo.SelectedIndex = 0
         End If
-        txtDisp.Text = 1 & "/" & LstCnt
+        txtDisp.Text = Math.Min(1, LstCnt) & "/" & LstCnt
 
     End Sub
     Private Sub ButtonUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUp.Click
         LstCnt = LstTo.Items.Count
         CurIndex = LstTo.SelectedIndex
-        ' At the first item, CurIndex becomes 1 so the selection stays at 0. The display then
-        ' shows CurIndex, which is the new 1-based position. For example, selected 3 selects 2 and
-        ' shows 3.
-        If CurIndex = 0 Then
+        ' At the first item, or with nothing selected, CurIndex becomes 1 so the selection goes to 0.
+        ' The display then shows CurIndex, which is the new 1-based position. For example,
+        ' selected 3 selects 2 and shows 3.
+        If CurIndex <= 0 AndAlso LstCnt > 0 Then
             CurIndex = 1
         End If
         If LstCnt > 0 Then

@@ -50,7 +50,7 @@ Public Class Traverse_V
         LstCnt = LstTo.Items.Count
         CurIndex = LstTo.SelectedIndex
         ' At the first item, CurIndex becomes 1, so Prev keeps the selection at 0.
-        If CurIndex = 0 Then
+        If CurIndex <= 0 Then
             CurIndex = 1
         End If
         If LstCnt > 0 Then

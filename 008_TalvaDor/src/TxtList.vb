@@ -149,7 +149,7 @@ Partial Public Class TxtList
                 Me.SelectedText = ""
             Else
                 ' Display text is always taken from column 1, whatever DisplayMember names.
-                Me.SelectedText = drv.Item(1)
+                Me.SelectedText = drv.Item(1).ToString
             End If
             ' The sender passed on is the inner ListBox, not this control.
             RaiseEvent SelectedIndexChanged(sender, e)

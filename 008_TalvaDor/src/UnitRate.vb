@@ -130,8 +130,8 @@ Public Class UnitRate
                             i = Split(txtUnit.Text, ".")
                             ' Counts the digits after the dot in the whole text, not at the caret,
                             ' so once the fraction is full every further digit is refused wherever
-                            ' it is typed.
-                            If Len(i(1)) >= intUnitDec Then
+                            ' it is typed, unless it replaces selected text.
+                            If Len(i(1)) >= intUnitDec And txtUnit.SelectionLength = 0 Then
                                 If Asc(e.KeyChar) <> 8 And Asc(e.KeyChar) <> 13 Then
                                     e.Handled = True
                                     Exit Sub
@@ -146,7 +146,7 @@ Public Class UnitRate
                     e.Handled = False
                 Else
                     ' A minus sign is always refused, so typed values cannot be negative.
-                    If txtUnit.TextLength <> 0 Or Asc(e.KeyChar) = 45 Then
+                    If txtUnit.TextLength <> 0 Or Asc(e.KeyChar) = 45 Or Asc(e.KeyChar) = 47 Then
                         e.Handled = True
                         Exit Sub
                     End If
@@ -213,7 +213,7 @@ Public Class UnitRate
                         ar = Split(txtRate.Text, ".")
                         If UBound(ar) > 0 Then
                             i = Split(txtRate.Text, ".")
-                            If Len(i(1)) >= intRateDec Then
+                            If Len(i(1)) >= intRateDec And txtRate.SelectionLength = 0 Then
                                 If Asc(e.KeyChar) <> 8 And Asc(e.KeyChar) <> 13 Then
                                     e.Handled = True
                                     Exit Sub
@@ -227,7 +227,7 @@ Public Class UnitRate
                 If (Asc(e.KeyChar) >= 48 And Asc(e.KeyChar) <= 57) Or (Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122) Or (Asc(e.KeyChar) = 46) Or (Asc(e.KeyChar) = 39) Then
                     e.Handled = False
                 Else
-                    If txtRate.TextLength <> 0 Or Asc(e.KeyChar) = 45 Then
+                    If txtRate.TextLength <> 0 Or Asc(e.KeyChar) = 45 Or Asc(e.KeyChar) = 47 Then
                         e.Handled = True
                         Exit Sub
                     End If
@@ -258,9 +258,9 @@ Public Class UnitRate
     'intDecPoint: optional parameter. Decimal point to be use. Default value = 0
     'midPoint: 'defalult value awayFromZero 
     Public Function SelsaraRound(ByVal dblNumber As Double, Optional ByVal intDecimalPoint As Integer = 0, Optional ByVal abc As MidpointRounding = MidpointRounding.AwayFromZero) As Double
-        ' Rounding the Decimal value keeps midpoints such as 2.505 exact, so they go away from
-        ' zero rather than depending on the binary Double.
-        Return Math.Round(CDec(dblNumber), intDecimalPoint, MidpointRounding.AwayFromZero)
+        ' Rounding the Decimal value keeps midpoints such as 2.505 exact, so they follow the given
+        ' mode rather than depending on the binary Double.
+        Return Math.Round(CDec(dblNumber), intDecimalPoint, abc)
     End Function
     'to be used for altering the default float length in multiplication/division
     'A: number to be multiplied/divided
@@ -270,13 +270,13 @@ Public Class UnitRate
         Dim DA As String
         ' Always ten decimals, so the string holds at least D digits after the dot for any D up to
         ' 10.
-        SA = Format(A, fnGetDecFormat(10))
+        SA = A.ToString(fnGetDecFormat(10), Globalization.CultureInfo.InvariantCulture)
         If InStr(SA, ".") > 0 Then
             ' Keeps the whole part, the dot and D digits, so the value is cut, not rounded:
             ' 2.34567 with D = 2 gives 2.34.
             DA = Mid(SA, 1, InStr(SA, ".") - 1) + Mid(SA, InStr(SA, "."), D + 1)
         End If
-        Return DA
+        Return Val(DA)
     End Function
     ''' <summary>
     ''' Builds "0", then a dot and i zeros when i &gt; 0: 3 gives "0.000", 0 gives "0".

@@ -11,6 +11,8 @@ Public Class VTextBox
     Dim msg As String
     Dim decMsg As String
     Dim blnHasNegativeSign As Boolean
+    Dim IntMaxLimit As Integer
+    Dim IntMinLimit As Integer
 
     Public Delegate Sub TextBoxTextChangedEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub TextBoxLeaveEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -72,7 +74,7 @@ Public Class VTextBox
             If BlnNumeric = True Then
                 TextBox.TextAlign = HorizontalAlignment.Right
             Else
-                TextBox.TextAlign = HorizontalAlignment.Right
+                TextBox.TextAlign = HorizontalAlignment.Left
             End If
         End Set
     End Property
@@ -115,19 +117,19 @@ Public Class VTextBox
 
     Property MaxLimit() As Integer
         Get
-            Return IntCaseCon
+            Return IntMaxLimit
         End Get
         Set(ByVal Value As Integer)
-            IntCaseCon = Value
+            IntMaxLimit = Value
         End Set
     End Property
 
     Property MinLimit() As Integer
         Get
-            Return IntCaseCon
+            Return IntMinLimit
         End Get
         Set(ByVal Value As Integer)
-            IntCaseCon = Value
+            IntMinLimit = Value
         End Set
     End Property
 
@@ -248,7 +250,7 @@ Public Class VTextBox
         If Not (Asc(e.KeyChar) = 8) And Not (Asc(e.KeyChar) = 3) And Not (Asc(e.KeyChar) = 22) And Not (Asc(e.KeyChar) = 24) And Not (Asc(e.KeyChar) = 26) Then
 
             If BlnNumeric = True Then
-                blnHasNegativeSign = TextBox.Text.Contains("-")
+                blnHasNegativeSign = TextBox.Text.Contains("-") And Not (Me.TextBox.SelectionStart = 0 And Me.TextBox.SelectionLength > 0)
                 ' Once the text holds a minus, any key with the caret at position 0 is rejected,
                 ' so nothing can be typed in front of the sign.
                 If blnHasNegativeSign = True And Me.TextBox.SelectionStart = 0 Then
@@ -344,14 +346,13 @@ Public Class VTextBox
         ' The control's own key-down processing runs before the lock test, so it sees keys that
         ' Locked then blocks.
         OnKeyDown(e)
+        RaiseEvent KeyDown(Me, e)
         ' KeyPress never sees navigation keys or Delete, so Locked blocks them here: PageUp
         ' through the arrow keys (33 to 40), Insert and Delete. Blocked keys return without
         ' raising TextBoxKeyDown.
         If BlnLock = True And ((e.KeyCode >= 33 And e.KeyCode <= 40) Or e.KeyCode = Keys.Insert Or e.KeyCode = Keys.Delete) Then
             e.Handled = True
             Exit Sub
-        Else
-            e.Handled = False
         End If
         RaiseEvent TextBoxKeyDown(sender, e)
     End Sub
@@ -360,6 +361,8 @@ Public Class VTextBox
         ' The filter runs first, so TextBoxKeyPress subscribers see e.Handled as the filter left
         ' it.
         OnKeyPress(e)
+        MyBase.OnKeyPress(e)
+        RaiseEvent KeyPress(Me, e)
         RaiseEvent TextBoxKeyPress(sender, e)
     End Sub
 
@@ -495,7 +498,7 @@ Public Class VTextBox
                                 End If
                             Else
                                 If ch = "." Then
-                                    str = str & UCase(Mid(Trim(ar(i)), 1, 1)) & Mid(Trim(ar(i)), 2)
+                                    str = str & UCase(Mid(Trim(ar(i)), 1, 1)) & Mid(Trim(ar(i)), 2) & "."
                                 Else
                                     str = str & UCase(Mid(Trim(ar(i)), 1, 1)) & Mid(Trim(ar(i)), 2) & ". "
                                 End If

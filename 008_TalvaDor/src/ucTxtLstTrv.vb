@@ -41,6 +41,7 @@ Partial Public Class ucTxtLstTrv
         Set(ByVal Value As Boolean)
             blnIsTraverseRequired = Value
             If blnIsTraverseRequired Then
+                Lst = lsbListItem
                 fnSetTraverseVisibleTrue()
                 fnSetListHeightWidth()
             Else
@@ -247,8 +248,8 @@ Partial Public Class ucTxtLstTrv
     End Sub
 
     Private Sub btnBottom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBottom.Click
-        ' The navigation buttons use LstTo, which the DataSource setter assigns only while
-        ' IsTraverseRequired is True.
+        ' The navigation buttons use LstTo, which is assigned when IsTraverseRequired is set to
+        ' True or when the DataSource setter runs while it is True.
         LstCnt = LstTo.Items.Count
         If LstCnt > 0 Then
             LstTo.SelectedIndex = LstCnt - 1
@@ -261,9 +262,9 @@ Partial Public Class ucTxtLstTrv
         LstCnt = LstTo.Items.Count
         If LstCnt > 0 Then
             CurIndex = LstTo.SelectedIndex
-            ' When the first row is already selected, the index is bumped to 1 so the selection
-            ' stays at row 0 and the counter shows "1/n".
-            If CurIndex = 0 Then CurIndex = 1
+            ' When the first row is already selected, or none is, the index is bumped to 1 so the
+            ' selection goes to row 0 and the counter shows "1/n".
+            If CurIndex <= 0 Then CurIndex = 1
             LstTo.SelectedIndex = CurIndex - 1
         End If
         txtDisp.Text = CurIndex & "/" & LstCnt
@@ -288,7 +289,7 @@ Partial Public Class ucTxtLstTrv
         If LstCnt > 0 Then
             LstTo.SelectedIndex = 0
         End If
-        txtDisp.Text = 1 & "/" & LstCnt
+        txtDisp.Text = Math.Min(1, LstCnt) & "/" & LstCnt
     End Sub
 
     Private Sub ucTxtLstTrv_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
@@ -321,9 +322,9 @@ Partial Public Class ucTxtLstTrv
             SelectedValue = lsbListItem.SelectedValue
             rwView = lsbListItem.SelectedItem
             If rwView IsNot Nothing Then
-                ' This takes the row's second column by position, not the DisplayMember column, so
-                ' the column order of the table matters.
-                SelectedText = rwView(1)
+                ' This takes the row's DisplayMember column, so the column order of the table
+                ' does not matter.
+                SelectedText = rwView(lsbListItem.DisplayMember).ToString()
             End If
             RaiseEvent SelectedIndexChanged(sender, e)
         End If

@@ -509,6 +509,7 @@ Public Class clsTemplateBuilder
                 ' Blocks until the dialog closes; the name is read only afterwards.
                 .ShowDialog()
                 strTemplate = .txtName.Text
+                .Dispose()
             End With
         Catch ex As Exception
             instTemplate = Nothing

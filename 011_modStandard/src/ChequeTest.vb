@@ -1,7 +1,7 @@
 Public Class ChequeTest
     Private f As frmCheque
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        If (f Is Nothing) Then f = New frmCheque(4, 12, frmCheque.units.Inches)
+        If (f Is Nothing OrElse f.IsDisposed) Then f = New frmCheque(4, 12, frmCheque.units.Inches)
 
         If dgvData.DataSource IsNot Nothing Then
             f.Position = dgvData.DataSource
@@ -14,6 +14,7 @@ Public Class ChequeTest
 
         ' Closing and dropping the editor makes the next open rebuild it and reload these
         ' positions.
+        If f Is Nothing Then Return
         dgvData.DataSource = f.FnGetPostions
         f.Close()
         f = Nothing

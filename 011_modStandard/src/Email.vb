@@ -218,6 +218,7 @@ Public Class Email
             nameSP.Logon(, , True, True)
             With mail
                 .CC = strCC
+                .BCC = strBcc
                 .To = strTo
                 .BodyFormat = OlBodyFormat.olFormatHTML 'help you already create HTML editor or you have some content on "HTML" format.
                 .Subject = strSubject
@@ -242,7 +243,7 @@ Public Class Email
 
 
                 strEmailTemplate += "<P>" & strSignText & "</P>"
-                strEmailTemplate += "<P><b><u>" & strSignTextBlock1 & "</b></u>" & "<b><u>" & strSignTextBlock2 & "<b><u></b></u>" & strSignTextBlock3 & "</P>"
+                strEmailTemplate += "<P><b><u>" & strSignTextBlock1 & "</u></b>" & "<b><u>" & strSignTextBlock2 & "</u></b>" & strSignTextBlock3 & "</P>"
                 If strSignImgPath <> "" Then
                     myAttach1 = mail.Attachments.Add(strSignImgPath)
                     myAttachProperty = myAttach1.PropertyAccessor
@@ -301,6 +302,7 @@ Public Class Email
                 .BodyFormat = 2
                 .To = strTo
                 .CC = strCC
+                .BCC = strBcc
                 .Subject = strSubject
                 .Importance = 1
 
@@ -368,10 +370,11 @@ Public Class Email
             myItem = myFolder.Items
             With myItem
                 For RecCount As Integer = 1 To .Count
-                    ' Outlook collections are 1-based. An item that cannot be cast to ContactItem,
-                    ' or any other error, ends the loop. The rows read so far are returned and
+                    ' Outlook collections are 1-based. An item that is not a ContactItem is skipped.
+                    ' Any other error ends the loop. The rows read so far are returned and
                     ' nothing is thrown.
-                    myemailid = CType(.Item(RecCount), Outlook.ContactItem)
+                    myemailid = TryCast(.Item(RecCount), Outlook.ContactItem)
+                    If myemailid Is Nothing Then Continue For
                     Dim mynewrow As DataRow
                     mynewrow = dtContact.NewRow
 

@@ -91,6 +91,7 @@ End Class
 Public Class _MailItem
     Public Property [To] As String
     Public Property CC As String
+    Public Property BCC As String
     Public Property Subject As String
     Public Property BodyFormat As OlBodyFormat
     Public Property Importance As OlImportance

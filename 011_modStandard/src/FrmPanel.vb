@@ -208,7 +208,7 @@ Public Class FrmPanel
                         End If
 
                         Fnt = New Font(FntName, FntSize, FntStyle)
-                        txtAcOnly.Font = Fnt
+                        prcSetFont(txtAcOnly, Fnt)
                         txtAcOnly.Top = FntTop
                         txtAcOnly.Left = FntLeft
                     Else
@@ -244,7 +244,7 @@ Public Class FrmPanel
                         End If
 
                         Fnt = New Font(FntName, FntSize, FntStyle)
-                        txtBarer.Font = Fnt
+                        prcSetFont(txtBarer, Fnt)
                         txtBarer.Top = FntTop
                         txtBarer.Left = FntLeft
                     Else
@@ -284,7 +284,7 @@ Public Class FrmPanel
                     End If
 
                     Fnt = New Font(FntName, FntSize, FntStyle)
-                    txtAmount.Font = Fnt
+                    prcSetFont(txtAmount, Fnt)
                     txtAmount.Top = FntTop
                     txtAmount.Left = FntLeft
                 Else
@@ -346,7 +346,7 @@ Public Class FrmPanel
                     End If
 
                     Fnt = New Font(FntName, FntSize, FntStyle)
-                    txtAmounttext.Font = Fnt
+                    prcSetFont(txtAmounttext, Fnt)
                     txtAmounttext.Top = FntTop
                     txtAmounttext.Left = FntLeft
                 Else
@@ -379,7 +379,7 @@ Public Class FrmPanel
                         FntStyle = FontStyle.Underline
                     End If
                     Fnt = New Font(FntName, FntSize, FntStyle)
-                    txtDate.Font = Fnt
+                    prcSetFont(txtDate, Fnt)
                     txtDate.Top = FntTop
                     txtDate.Left = FntLeft
                 Else
@@ -412,7 +412,7 @@ Public Class FrmPanel
                         FntStyle = FontStyle.Underline
                     End If
                     Fnt = New Font(FntName, FntSize, FntStyle)
-                    txtPaidTo.Font = Fnt
+                    prcSetFont(txtPaidTo, Fnt)
                     txtPaidTo.Top = FntTop
                     txtPaidTo.Left = FntLeft
                 Else
@@ -444,7 +444,7 @@ Public Class FrmPanel
                         FntStyle = FontStyle.Underline
                     End If
                     Fnt = New Font(FntName, FntSize, FntStyle)
-                    txtSignDesig.Font = Fnt
+                    prcSetFont(txtSignDesig, Fnt)
                     txtSignDesig.Top = FntTop
                     txtSignDesig.Left = FntLeft
                 Else
@@ -477,7 +477,7 @@ Public Class FrmPanel
                     End If
 
                     Fnt = New Font(FntName, FntSize, FntStyle)
-                    txtSignName.Font = Fnt
+                    prcSetFont(txtSignName, Fnt)
                     txtSignName.Top = FntTop
                     txtSignName.Left = FntLeft
                 Else
@@ -554,19 +554,19 @@ Public Class FrmPanel
             lngRem = lngTemp - (lngTe * 10)
             ' The fraction is scaled to hundredths. For example 0.25 becomes 25, and that value is
             ' what is appended after "AND Paise".
-            decTemp = (dblRem - Int(dblRem)) * 100
+            decTemp = Math.Round((dblRem - Int(dblRem)) * 100)
             lngPaise = Int(decTemp / 10)
             lngTemp2 = decTemp - (Int(lngPaise * 10))
 
             strAmount = ""
             If lngCr > 0 And lngLk = 0 Then
-                strAmount = strAmount & " " & (lngCr * 10).ToString().Chars("") & " Crore"
+                strAmount = strAmount & " " & (lngCr * 10).ToString() & " Crore"
             End If
             If lngLk > 0 And lngCr = 0 Then
                 strAmount = strAmount & " " & lngLk.ToString() & " Crore"
             End If
             If lngCr > 0 And lngLk > 0 Then
-                strAmount = strAmount & " " & (lngCr * 10).ToString() & " " & lngLk.ToString() & " Crore"
+                strAmount = strAmount & " " & (lngCr * 10 + lngLk).ToString() & " Crore"
             End If
             If lngTenLakh > 0 And lngLakh = 0 Then
                 strAmount = strAmount & " " & (lngTenLakh * 10).ToString() & " Lakh"
@@ -580,7 +580,7 @@ Public Class FrmPanel
                 strAmount = strAmount & " " & (lngTenLakh * 10 + lngLakh).ToString() & " Lakh"
             End If
             If lngTenLakh > 1 And lngLakh > 0 Then
-                strAmount = strAmount & " " & (lngTenLakh * 10).ToString() & " " & lngLakh.ToString() & " Lakh"
+                strAmount = strAmount & " " & (lngTenLakh * 10 + lngLakh).ToString() & " Lakh"
             End If
 
             If lngTenThousand = 1 And lngThousand >= 0 Then
@@ -593,7 +593,7 @@ Public Class FrmPanel
                 strAmount = strAmount & " " & lngThousand.ToString() & " Thousand"
             End If
             If lngTenThousand > 1 And lngThousand > 0 Then
-                strAmount = strAmount & " " & (lngTenThousand * 10).ToString() & " " & lngThousand.ToString() & " Thousand"
+                strAmount = strAmount & " " & (lngTenThousand * 10 + lngThousand).ToString() & " Thousand"
             End If
 
             ' The last three digits are joined into one number. For 1234567 this gives 567.
@@ -612,6 +612,12 @@ Public Class FrmPanel
             Return ""
         End Try
     End Function
+
+    Private Sub prcSetFont(ByVal ctl As Control, ByVal fnt As Font)
+        Dim fntOld As Font = ctl.Font
+        ctl.Font = fnt
+        If fntOld IsNot fnt AndAlso ctl.Parent IsNot Nothing AndAlso fntOld IsNot ctl.Parent.Font Then fntOld.Dispose()
+    End Sub
 
     Private Sub SetUpDetails(ByVal dr As DataRow)
 
@@ -835,6 +841,7 @@ Public Class FrmPanel
         ' The horizontal DPI is stored as an Integer, so a fractional DPI is rounded. Height uses
         ' the horizontal DPI too.
         DpiX = g.DpiX
+        g.Dispose()
 
         dblClientheight = Convet(Height, unit)
         dblClientWidth = Convet(width, unit)
@@ -848,12 +855,12 @@ Public Class FrmPanel
 
     ''' <summary>
     ''' Converts a length to pixels. At 96 DPI, 3 inches gives 288. The cm branch multiplies by DpiX
-    ''' / 3, so 6 cm gives 192 at 96 DPI. Any other unit is returned unchanged.
+    ''' / 2.54, so 2.54 cm gives 96 at 96 DPI. Any other unit is returned unchanged.
     ''' </summary>
     Public Function Convet(ByVal dbl As Double, ByVal unit As units)
         Select Case unit
             Case units.cm
-                Convet = dbl * (DpiX / 3)
+                Convet = dbl * (DpiX / 2.54)
             Case units.Inches
                 Convet = dbl * DpiX
             Case Else

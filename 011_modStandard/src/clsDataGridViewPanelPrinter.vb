@@ -223,8 +223,8 @@ Public Class clsDataGridViewPanelPrinter
 	End Sub
 
 	Private Sub Calculate(ByVal g As Graphics)
-		' The layout is built only while PageNumber is 0. PageNumber is advanced in DrawHeader,
-		' and only when paging is on.
+		' The layout is built only while PageNumber is 0. PageNumber is advanced in DrawHeader
+		' on every page.
 		If PageNumber = 0 Then
 			Dim TempSize As SizeF = New SizeF
 			'Set up the graph formatting facilities
@@ -263,15 +263,16 @@ Public Class clsDataGridViewPanelPrinter
 			'Divide the page into multi-pages
 
 			Dim mFromColIndex As Integer = 0
+			Dim dtOrder As DataTable = prcFillColOrder()
 			For n As Integer = 0 To TheDataGridView.Columns.Count - 1
-				If TheDataGridView.Columns(n).Visible = True Then
+				If TheDataGridView.Columns(CStr(dtOrder.Rows(n).Item("ColName"))).Visible = True Then
 					mFromColIndex = n
 					Exit For
 				End If
 			Next
 			Dim mToColIndex As Integer = TheDataGridView.Columns.Count
 			For Index As Integer = TheDataGridView.Columns.Count - 1 To 0 Step -1
-				If TheDataGridView.Columns(Index).Visible = True Then
+				If TheDataGridView.Columns(CStr(dtOrder.Rows(Index).Item("ColName"))).Visible = True Then
 					mToColIndex = Index + 1
 					Exit For
 				End If
@@ -285,14 +286,15 @@ Public Class clsDataGridViewPanelPrinter
 				' width. Example: printable width 650 and visible widths 300, 300, 300 give {0,2}
 				' at 600 and then {2,3} at 300.
 				For i As Integer = 0 To TheDataGridView.Columns.Count - 1
-					If TheDataGridView.Columns(i).Visible = True Then
-						mRowWidth += ColumnsWidth(i)
+					Dim tmpColAtPos As DataGridViewColumn = TheDataGridView.Columns(CStr(dtOrder.Rows(i).Item("ColName")))
+					If tmpColAtPos.Visible = True Then
+						mRowWidth += ColumnsWidth(tmpColAtPos.Index)
 						If mRowWidth > mPageWidth Then
-							mRowWidth -= ColumnsWidth(i)
+							mRowWidth -= ColumnsWidth(tmpColAtPos.Index)
 							mColumnPoints.Add(New Integer() {mFromColIndex, mToColIndex})
 							mColumnPointsWidth.Add(mRowWidth)
 							mFromColIndex = i
-							mRowWidth = ColumnsWidth(i)
+							mRowWidth = ColumnsWidth(tmpColAtPos.Index)
 						End If
 					End If
 					' mToColIndex trails the loop, so when a column overflows, the range being
@@ -371,7 +373,7 @@ Public Class clsDataGridViewPanelPrinter
 							Case "Button"
 								Dim mbtn As Button = cTemp
 								ControlPaint.DrawButton(g, CType(cTemp, Button).Left + LeftMargin, CType(cTemp, Button).Top + TopMargin, CType(cTemp, Button).Width, CType(cTemp, Button).Height, ButtonState.Normal)
-								g.DrawString(mbtn.Text, mbtn.Font, New SolidBrush(mbtn.ForeColor), CType(mbtn.Left + mbtn.Width / 2 - g.MeasureString(mbtn.Text, mbtn.Font).Width / 2, Single), CType(mbtn.Top + mbtn.Height / 2 - g.MeasureString("a", mbtn.Font).Height / 2, Single), New StringFormat)
+								g.DrawString(mbtn.Text, mbtn.Font, New SolidBrush(mbtn.ForeColor), CType(mbtn.Left + mbtn.Width / 2 - g.MeasureString(mbtn.Text, mbtn.Font).Width / 2 + LeftMargin, Single), CType(mbtn.Top + mbtn.Height / 2 - g.MeasureString("a", mbtn.Font).Height / 2 + TopMargin, Single), New StringFormat)
 
 								''New lines added
 								HdrBtnTopPostn = CType(mbtn.Top + mbtn.Height / 2 - g.MeasureString("a", mbtn.Font).Height / 2 + TopMargin, Single)
@@ -449,8 +451,8 @@ Public Class clsDataGridViewPanelPrinter
 
 
 		'Draw the page number
+		PageNumber += 1
 		If IsWithPaging Then
-			PageNumber += 1
 			PageNumberDisplay += 1
 			Dim tmpPageString As String
 			tmpPageString = "Page " & PageNumberDisplay.ToString()
@@ -534,7 +536,7 @@ Public Class clsDataGridViewPanelPrinter
 			'Draw the string in header cell
 			tmpRowHeaderRect = New RectangleF(JustPositive, CurrentY, tmpColWidthRH, RowHeaderHeight)
 			g.DrawString(TheDataGridView.Columns(ColName).HeaderText, tmpRowHeaderFont, tmpRowHeaderBrush, tmpRowHeaderRect, tmpStringFormat)
-			If TheDataGridView.RowHeadersBorderStyle = DataGridViewHeaderBorderStyle.None Then
+			If TheDataGridView.ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.None Then
 			Else
 				g.DrawRectangle(tmpRowsHeaderPen, JustPositive, CurrentY, tmpColWidthRH, RowHeaderHeight)
 			End If
@@ -550,6 +552,9 @@ Public Class clsDataGridViewPanelPrinter
 
 		Next
 
+		tmpRowHeaderBrush.Dispose()
+		tmpRowHeaderBackBrush.Dispose()
+		tmpRowsHeaderPen.Dispose()
 		CurrentY += RowHeaderHeight
 	End Sub
 
@@ -566,6 +571,7 @@ Public Class clsDataGridViewPanelPrinter
 		' Set when the footer did not fit under the last rows. This extra page, already headed by
 		' DrawHeader, carries only the footer and ends the job by returning False.
 		If blnPrintFooterOnNew Then
+			blnPrintFooterOnNew = False
 			prcPrintFooter(g)
 			Return False
 		End If
@@ -650,6 +656,9 @@ Public Class clsDataGridViewPanelPrinter
 					End If
 					tmpJustPositive += tmpColWidthR
 				Next
+				tmpRowBrush.Dispose()
+				tmpRowBackBrush.Dispose()
+				tmpRowAlternatingBrush.Dispose()
 				CurrentY += RowsHeight(CurrentRow)
 				' The check comes after the row is drawn, so the last row of a page may run past
 				' the limit by up to its own height. Example: page height 1100 with top and bottom
@@ -662,6 +671,7 @@ Public Class clsDataGridViewPanelPrinter
 					If ShowPnlsOnEachPg = True And FotrPanelHt <> 0 Then
 						'113- Added on Aug 11,2010
 						prcPrintFooter(g)
+						tmpRowsPen.Dispose()
 						Return True
 					End If
 					If blnPrintDateTime Then
@@ -677,6 +687,7 @@ Public Class clsDataGridViewPanelPrinter
 						End If
 						blnDatePrinted = True
 						g.DrawString(Date.Now.ToString(), prStampFont, Brushes.Black, tmpJustPositive, PageHeight - TopMargin - BottomMargin, tmpDateStringFormat)
+						prStampFont.Dispose()
 					End If
 
 					If CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 30 Then
@@ -688,12 +699,14 @@ Public Class clsDataGridViewPanelPrinter
 							intPrintOnEveryPg = 0
 						End If
 
+						tmpRowsPen.Dispose()
 						Return True
 					End If
 				End If
 			End If
 			CurrentRow += 1
 		End While
+		tmpRowsPen.Dispose()
 		' Stamps the page where a range's rows run out, unless a stamp was already drawn on this
 		' page.
 		If blnPrintDateTime And blnDatePrinted = False Then
@@ -705,6 +718,7 @@ Public Class clsDataGridViewPanelPrinter
 				tmpJustPositive = LeftMargin
 			End If
 			g.DrawString(Date.Now.ToString(), prStampFont, Brushes.Black, tmpJustPositive, PageHeight - TopMargin - BottomMargin, tmpDateStringFormat)
+			prStampFont.Dispose()
 		End If
 		blnDatePrinted = False
 		' Each column range prints all rows from the first. Pages therefore run through every row
@@ -719,6 +733,7 @@ Public Class clsDataGridViewPanelPrinter
 				prcPrintFooter(g)
 			Else
 				blnPrintFooterOnNew = True
+				mColumnPoint = 0
 				Return True
 			End If
 		ElseIf mColumnPoint = mColumnPoints.Count And ShowPnlsOnEachPg Then

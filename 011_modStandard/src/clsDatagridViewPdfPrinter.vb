@@ -203,7 +203,8 @@ Public Class clsDataGridViewPdfPrinter
             cb = writer.DirectContent
 
         Catch ex As Exception
-            If doc.IsOpen Then doc.Close()
+            If doc IsNot Nothing AndAlso doc.IsOpen Then doc.Close()
+            Throw
         End Try
 
     End Sub
@@ -217,6 +218,7 @@ Public Class clsDataGridViewPdfPrinter
         IsCenterOnPage = CenterOnPage
         IsWithTitle = WithTitle
         TheTitleText = aTitleText
+        Call prcsetFontFactory()
         TheTitleFontD = New Drawing.Font("Times New Roman", 12, FontStyle.Bold, GraphicsUnit.Point)
         TheTitleFont = getFont(TheTitleFontD)
         TheTitleColor = getColor(aTitleColor)
@@ -243,12 +245,12 @@ Public Class clsDataGridViewPdfPrinter
         CurrentRow = 0
     End Sub
     ''' <summary>
-    ''' Runs once per run (PageNumber 0). It fills the per-column widths and per-row heights and
+    ''' Runs once per run, while mColumnPoints is still empty. It fills the per-column widths and per-row heights and
     ''' splits the visible columns into page-wide slices.
     ''' </summary>
     Private Sub Calculate(ByVal g As Graphics)
         'Needed for multi-page print
-        If (PageNumber = 0) Then
+        If (mColumnPoints.Count = 0) Then
             Dim TextSize As New SizeF
 
             TheDataGridViewWidth = 0
@@ -291,9 +293,10 @@ Public Class clsDataGridViewPdfPrinter
 
             'Next lines for change page each time all columns of a printing page are printed
             Dim ColumnLastX As Integer = 0
+            Dim dtOrd As DataTable = prcFillColOrder()
             ' Start of the first slice: the first visible column.
             For I As Integer = 0 To TheDataGridView.Columns.Count - 1
-                If TheDataGridView.Columns(I).Visible Then
+                If TheDataGridView.Columns(CInt(dtOrd.Rows(I).Item("Ind"))).Visible Then
                     ColumnLastX = I
                     Exit For
                 End If
@@ -302,7 +305,7 @@ Public Class clsDataGridViewPdfPrinter
             ' End of the first slice, exclusive: one past the last visible column.
             Dim ColumnLastX2 As Integer = TheDataGridView.Columns.Count
             For I As Integer = TheDataGridView.Columns.Count - 1 To 0 Step -1
-                If TheDataGridView.Columns(I).Visible Then
+                If TheDataGridView.Columns(CInt(dtOrd.Rows(I).Item("Ind"))).Visible Then
                     ColumnLastX2 = I + 1
                     Exit For
                 End If
@@ -320,14 +323,14 @@ Public Class clsDataGridViewPdfPrinter
                 ' 650, which is over 575. That closes the slice [0,2) at width 500 and starts a
                 ' new one at column 2 with width 150.
                 For I As Integer = 0 To TheDataGridView.Columns.Count - 1
-                    If TheDataGridView.Columns(I).Visible Then
-                        iCount += ColumnsWidth(I)
+                    If TheDataGridView.Columns(CInt(dtOrd.Rows(I).Item("Ind"))).Visible Then
+                        iCount += ColumnsWidth(CInt(dtOrd.Rows(I).Item("Ind")))
                         If iCount > ap Then
-                            iCount -= ColumnsWidth(I)
+                            iCount -= ColumnsWidth(CInt(dtOrd.Rows(I).Item("Ind")))
                             mColumnPoints.Add(New Integer() {ColumnLastX, ColumnLastX2})
                             mColumnPointsWidth.Add(iCount)
                             ColumnLastX = I
-                            iCount = ColumnsWidth(I) 'There is page-break and new page, so add this column's width
+                            iCount = ColumnsWidth(CInt(dtOrd.Rows(I).Item("Ind"))) 'There is page-break and new page, so add this column's width
                             'to the new width count.
                         End If
                     End If
@@ -384,7 +387,7 @@ Public Class clsDataGridViewPdfPrinter
 
         'Lets create the header first
         If IsWithPaging Then
-            ' PageNumber only advances here and in DrawEmptyHeader, and only when paging is on.
+            ' PageNumber only advances here and in DrawEmptyHeader, with or without paging.
             ' The range checks depend on it.
             PageNumber += 1
             Dim x As String = "Page " & PageNumber.ToString
@@ -394,6 +397,8 @@ Public Class clsDataGridViewPdfPrinter
             cb.EndText()
             CurrentY += g.MeasureString(x, PageStringFontD).Height
 
+        Else
+            PageNumber += 1
         End If
 
         If IsWithTitle Then
@@ -401,9 +406,12 @@ Public Class clsDataGridViewPdfPrinter
             Dim Center As Integer
             If IsCenterOnPage Then Center = 1 Else Center = 0
             cb.SetFontAndSize(TheTitleFont.BaseFont, TheTitleFont.Size)
+            cb.SaveState()
+            cb.SetColorFill(TheTitleColor)
             cb.BeginText()
-            cb.ShowTextAligned(Center, TheTitleText, LeftMargin, PageHeight - CurrentY, 0)
+            cb.ShowTextAligned(Center, TheTitleText, If(IsCenterOnPage, (PageWidth + LeftMargin - RightMargin) / 2.0F, LeftMargin), PageHeight - CurrentY, 0)
             cb.EndText()
+            cb.RestoreState()
             Dim d As Single = g.MeasureString(TheTitleText, TheTitleFontD).Height
             If d <> 0 Then
                 ' The title takes 10 less than its measured height, and the subhead below adds 10
@@ -420,7 +428,7 @@ Public Class clsDataGridViewPdfPrinter
             If IsCenterOnPage Then Center = 1 Else Center = 0
             cb.SetFontAndSize(TheSubHeadFont.BaseFont, TheSubHeadFont.Size)
             cb.BeginText()
-            cb.ShowTextAligned(Center, TheSubHead, LeftMargin, PageHeight - CurrentY, 0)
+            cb.ShowTextAligned(Center, TheSubHead, If(IsCenterOnPage, (PageWidth + LeftMargin - RightMargin) / 2.0F, LeftMargin), PageHeight - CurrentY, 0)
             cb.EndText()
 
             CurrentY += (g.MeasureString(TheSubHead, TheSubHeadFontD).Height + 10)
@@ -478,7 +486,7 @@ Public Class clsDataGridViewPdfPrinter
 
             cb.ShowTextAligned(Align, TheDataGridView.Columns(colName).HeaderText, CurrentX, PageHeight - CurrentY, 0)
 
-            If TheDataGridView.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
+            If TheDataGridView.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
                 ' The cell frame is centred on the text baseline, half the header height above and
                 ' half below.
                 cb.Rectangle(CurrentX, PageHeight - CurrentY - (RowHeaderHeight / 2), colWidth, RowHeaderHeight)
@@ -540,9 +548,9 @@ Public Class clsDataGridViewPdfPrinter
 
                     ' The row frame spans the whole slice width, which is the sum of its visible
                     ' column widths.
-                    cb.Rectangle(CurrentX, CurrentY, mColumnPointsWidth(mColumnPoint), RowsHeight(CurrentRow)) 'The last  rowheight added (5) is to hold some more space for the bottom of each row
+                    cb.Rectangle(CurrentX, PageHeight - CurrentY - RowsHeight(CurrentRow), mColumnPointsWidth(mColumnPoint), RowsHeight(CurrentRow)) 'The last  rowheight added (5) is to hold some more space for the bottom of each row
                 Else
-                    cb.Rectangle(CurrentX, CurrentY, mColumnPointsWidth(mColumnPoint), RowsHeight(CurrentRow))  'The last  rowheight added (5) is to hold some more space for the bottom of each row
+                    cb.Rectangle(CurrentX, PageHeight - CurrentY - RowsHeight(CurrentRow), mColumnPointsWidth(mColumnPoint), RowsHeight(CurrentRow))  'The last  rowheight added (5) is to hold some more space for the bottom of each row
 
                 End If
 
@@ -565,10 +573,10 @@ Public Class clsDataGridViewPdfPrinter
                     Dim rect As New System.Drawing.RectangleF(CurrentX, CurrentY, colWidth, RowsHeight(CurrentRow))
                     Dim rect2 As New System.Drawing.RectangleF(CurrentX + 5, CurrentY + 5, colWidth - 5, RowsHeight(CurrentRow) - 5)
 
-                    cb.ShowTextAligned(Align, TheDataGridView.Rows(CurrentRow).Cells(colName).EditedFormattedValue.ToString, CurrentX + 5, CurrentY + 5, 0)
+                    cb.ShowTextAligned(Align, TheDataGridView.Rows(CurrentRow).Cells(colName).EditedFormattedValue.ToString, If(Align = 2, CurrentX + colWidth - 5, If(Align = 1, CurrentX + colWidth / 2, CurrentX + 5)), PageHeight - CurrentY - RowsHeight(CurrentRow) + 5, 0)
 
                     If TheDataGridView.CellBorderStyle <> DataGridViewCellBorderStyle.None Then
-                        cb.Rectangle(CurrentX, CurrentY, colWidth, RowsHeight(CurrentRow))
+                        cb.Rectangle(CurrentX, PageHeight - CurrentY - RowsHeight(CurrentRow), colWidth, RowsHeight(CurrentRow))
                     End If
 
                     CurrentX = CurrentX + colWidth
@@ -599,7 +607,10 @@ Public Class clsDataGridViewPdfPrinter
                         ' Marks the date as printed so it is not printed again at the end of the
                         ' data on this call.
                         blnDatePrinted = True
-                        cb.ShowTextAligned(strAllAllignement, DateTime.Now.ToString, CurrentX, CurrentY, 0)
+                        cb.SetFontAndSize(tthedatagridviewfont.BaseFont, tthedatagridviewfont.Size)
+                        cb.BeginText()
+                        cb.ShowTextAligned(strAllAllignement, DateTime.Now.ToString, CurrentX, PageHeight - CurrentY - tthedatagridviewfont.Size, 0)
+                        cb.EndText()
                     End If
                     If CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 30 Then
                         Return True
@@ -623,7 +634,10 @@ Public Class clsDataGridViewPdfPrinter
             ElseIf strAllAllignement = 0 Then
                 CurrentX = LeftMargin
             End If
-            cb.ShowTextAligned(strAllAllignement, DateTime.Now.ToString, CurrentX, CurrentY, 0)
+            cb.SetFontAndSize(tthedatagridviewfont.BaseFont, tthedatagridviewfont.Size)
+            cb.BeginText()
+            cb.ShowTextAligned(strAllAllignement, DateTime.Now.ToString, CurrentX, PageHeight - CurrentY - tthedatagridviewfont.Size, 0)
+            cb.EndText()
         End If
         ' End of the data for this slice: the next slice starts again at row 0.
         blnDatePrinted = False
@@ -706,7 +720,7 @@ Public Class clsDataGridViewPdfPrinter
     ''' </summary>
     Public Function Export() As Boolean
         Try
-            Dim g As Graphics = TheDataGridView.CreateGraphics
+            Using g As Graphics = TheDataGridView.CreateGraphics
             Call prcSetUpDocumentDGV()
             Dim Continued As Boolean = True
 
@@ -715,6 +729,7 @@ Public Class clsDataGridViewPdfPrinter
                 ' Closes the page just drawn so the next call draws on a new page.
                 doc.NewPage()
             End While
+            End Using
 
 
             If doc.IsOpen Then doc.Close()
@@ -723,7 +738,7 @@ Public Class clsDataGridViewPdfPrinter
 
         Catch Ex As Exception
 
-            If doc.IsOpen Then doc.Close()
+            If doc IsNot Nothing AndAlso doc.IsOpen Then doc.Close()
             Return False
         End Try
 
@@ -776,6 +791,8 @@ Public Class clsDataGridViewPdfPrinter
             AlignPage.Alignment = StringAlignment.Far
             Dim RectTitle As New System.Drawing.RectangleF(LeftMargin, CurrentY, PageWidth - RightMargin - LeftMargin, g.MeasureString(x, PageStringFontD).Height)
             CurrentY += g.MeasureString(x, PageStringFontD).Height
+        Else
+            PageNumber += 1
         End If
 
         If IsWithTitle Then

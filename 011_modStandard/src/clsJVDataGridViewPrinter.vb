@@ -191,13 +191,14 @@ Public Class clsJVDataGridViewPrinter
                 For iCount As Integer = mColumnPoints(mColumnPoint).GetValue(0) To mColumnPoints(mColumnPoint).GetValue(1) - 1
                     Dim strCName As String
                     strCName = dt.Rows(iCount).Item("ColName")
-                    DGVCellStyle = TheDataGridView.Rows(CurrentRow).Cells(iCount).Style
+                    DGVCellStyle = TheDataGridView.Rows(CurrentRow).Cells(strCName).Style
                     colFont = DGVCellStyle.Font
                     colForeColor = DGVCellStyle.ForeColor
                     rowFrSolidBrush1 = New SolidBrush(colForeColor)
 
                     If colFont Is Nothing Then colFont = rowFnt
                     If rowFrSolidBrush1 Is Nothing Then rowFrSolidBrush1 = rowFrSolidBrush
+                    rowFrSolidBrush1.Dispose()
 
                     ' Hidden columns are skipped without moving XVal.
                     If Not TheDataGridView.Columns(strCName).Visible Then
@@ -221,6 +222,7 @@ Public Class clsJVDataGridViewPrinter
 
                         rowBkSolidBrush11 = New SolidBrush(DGVCellStyle.BackColor)
                         g.FillRectangle(rowBkSolidBrush11, r.X, r.Y, r.Width, r.Height)
+                        rowBkSolidBrush11.Dispose()
 
 
                         ' The text uses the row font and the row fore colour. Only the cell's back
@@ -234,6 +236,9 @@ Public Class clsJVDataGridViewPrinter
 
                 Next
 
+                rowFrSolidBrush.Dispose()
+                rowBkSolidBrush.Dispose()
+                rowBkSolidBrush1.Dispose()
                 CurrentY += RowsHeight(CurrentRow)
 
                 ' The page ends once CurrentY passes PageHeight - TopMargin - BottomMargin - 30.
@@ -250,16 +255,18 @@ Public Class clsJVDataGridViewPrinter
                         Dim drawFont As New Font("Times New Roman", 9, FontStyle.Regular, GraphicsUnit.Point)
                         sf1.Alignment = strAllAllignement
                         If strAllAllignement = StringAlignment.Center Then
-                            XVal = ((PageWidth - RightMargin - LeftMargin)) / 2
+                            XVal = LeftMargin + ((PageWidth - RightMargin - LeftMargin)) / 2
                         ElseIf strAllAllignement = StringAlignment.Near Then
                             XVal = LeftMargin
                         End If
                         blnDatePrinted = True
                         g.DrawString(Date.Now.ToString(), drawFont, System.Drawing.Brushes.Black, XVal, CurrentY + 35, sf1)
+                        drawFont.Dispose()
                     End If
                     If CInt(CurrentY) > (PageHeight - TopMargin - BottomMargin - 30) Then
                         ' At a page break, CurrentRow has already moved past the row just drawn,
                         ' so the next page starts with the following row.
+                        RowPen.Dispose()
                         Return True
                     End If
 
@@ -287,14 +294,16 @@ Public Class clsJVDataGridViewPrinter
                             Dim Font As New Font("Times New Roman", 9, FontStyle.Regular, GraphicsUnit.Point)
                             sf1.Alignment = strAllAllignement
                             If strAllAllignement = StringAlignment.Center Then
-                                XVal = (PageWidth - RightMargin - LeftMargin) / 2
+                                XVal = LeftMargin + (PageWidth - RightMargin - LeftMargin) / 2
                             ElseIf strAllAllignement = StringAlignment.Near Then
                                 XVal = LeftMargin
                             End If
                             blnDatePrinted = True
                             g.DrawString(Date.Now.ToString(), Font, Brushes.Black, XVal, CurrentY + 35, sf1)
+                            Font.Dispose()
                         End If
                         If CInt(CurrentEntryY) > (PageHeight - TopMargin - BottomMargin - 30) Then
+                            RowPen.Dispose()
                             Return True
                         End If
                     End If
@@ -307,12 +316,14 @@ Public Class clsJVDataGridViewPrinter
             Dim drawFont As New Font("Times New Roman", 9, FontStyle.Regular, GraphicsUnit.Point)
             sf1.Alignment = strAllAllignement
             If strAllAllignement = StringAlignment.Center Then
-                XVal = (PageWidth - RightMargin - LeftMargin) / 2
+                XVal = LeftMargin + (PageWidth - RightMargin - LeftMargin) / 2
             ElseIf strAllAllignement = StringAlignment.Near Then
                 XVal = LeftMargin
             End If
             g.DrawString(Date.Now.ToString(), drawFont, Brushes.Black, XVal, CurrentY + 35, sf1)
+            drawFont.Dispose()
         End If
+        RowPen.Dispose()
         blnDatePrinted = False
         CurrentRow = 0
         mColumnPoint += 1
@@ -373,8 +384,8 @@ Public Class clsJVDataGridViewPrinter
 
             'to re initilaize when new print
             If Not bMoreLinesToPrint Then
-                ' Resetting here lets the same instance print again. PageNumber = 0 makes
-                ' Calculate measure anew, and the new lists replace the old measurements.
+                ' Resetting here lets the same instance print again. The new empty lists make
+                ' Calculate measure anew and replace the old measurements.
                 PageNumber = 0
                 CurrentRow = 0
                 RowsHeight = New List(Of Single)
@@ -388,6 +399,12 @@ Public Class clsJVDataGridViewPrinter
         Catch ex As Exception
 
             MessageBox.Show("Operation failed: " + ex.Message.ToString, Application.ProductName + " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            PageNumber = 0
+            CurrentRow = 0
+            RowsHeight = New List(Of Single)
+            ColumnsWidth = New List(Of Single)
+            mColumnPoints = New List(Of Integer())
+            mColumnPointsWidth = New List(Of Single)
 
             Return False
 
@@ -630,8 +647,8 @@ Public Class clsJVDataGridViewPrinter
     End Sub
 
     Private Sub Calculate(ByVal g As Graphics)
-        ' Measuring happens only while PageNumber is 0, which marks the first page of a job.
-        If PageNumber <> 0 Then Exit Sub
+        ' Measuring happens only while no bands are laid out, which marks the first page of a job.
+        If mColumnPoints.Count <> 0 Then Exit Sub
 
         Dim colFont As Font
         Dim TheCurrentHeaderSize As New SizeF(0, 0)
@@ -682,16 +699,17 @@ Public Class clsJVDataGridViewPrinter
         Dim mColumnPointsWidth As Single
         ' mStartPoint and mEndPoint bracket the first and last visible columns, with the end
         ' exclusive. When no column is visible they stay 0 and Columns.Count.
+        Dim dtOrder As DataTable = prcFillColOrder()
         Dim mStartPoint As Integer = 0
         For i As Integer = 0 To TheDataGridView.Columns.Count - 1
-            If Not TheDataGridView.Columns(i).Visible Then Continue For
+            If Not TheDataGridView.Columns(CStr(dtOrder.Rows(i).Item("ColName"))).Visible Then Continue For
             mStartPoint = i
             Exit For
         Next
 
         Dim mEndPoint As Integer = TheDataGridView.Columns.Count
         For i As Integer = TheDataGridView.Columns.Count - 1 To 0 Step -1
-            If Not TheDataGridView.Columns(i).Visible Then Continue For
+            If Not TheDataGridView.Columns(CStr(dtOrder.Rows(i).Item("ColName"))).Visible Then Continue For
             mEndPoint = i + 1
             Exit For
         Next
@@ -707,17 +725,18 @@ Public Class clsJVDataGridViewPrinter
             mColumnPointsWidth = 0
 
             For i As Integer = 0 To TheDataGridView.Columns.Count - 1
-                If TheDataGridView.Columns(i).Visible Then
+                Dim intColIndex As Integer = TheDataGridView.Columns(CStr(dtOrder.Rows(i).Item("ColName"))).Index
+                If TheDataGridView.Columns(intColIndex).Visible Then
 
-                    mColumnPointsWidth += ColumnsWidth(i)
+                    mColumnPointsWidth += ColumnsWidth(intColIndex)
                     If mColumnPointsWidth > PrintWidth Then
-                        mColumnPointsWidth -= ColumnsWidth(i)
+                        mColumnPointsWidth -= ColumnsWidth(intColIndex)
                         mColumnPoints.Add(New Integer() {mStartPoint, mEndPoint})
                         ' Me. reaches the field, which the local mColumnPointsWidth declared above
                         ' hides.
                         Me.mColumnPointsWidth.Add(mColumnPointsWidth)
                         mStartPoint = i
-                        mColumnPointsWidth = ColumnsWidth(i)
+                        mColumnPointsWidth = ColumnsWidth(intColIndex)
 
                     End If
 
@@ -770,7 +789,7 @@ Public Class clsJVDataGridViewPrinter
 
         If IsWithPaging Then
             ' PageNumber advances only here and in DrawEmptyHeader, and only when paging is on.
-            ' Page ranges and the first-page test in Calculate both depend on it.
+            ' Page ranges depend on it.
             PageNumber += 1
             Dim PageString As String = "Page " + PageNumber.ToString
             Dim PageSF As New StringFormat
@@ -876,7 +895,7 @@ Public Class clsJVDataGridViewPrinter
             Dim r As New RectangleF(XVal, CurrentY, ColWidth, RowHeaderHeight)
             g.DrawString(TheDataGridView.Columns(ColName).HeaderText, ColFont, colFrSolidBrush, r, strFormat)
 
-            If TheDataGridView.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then g.DrawRectangle(PrintPen, XVal, CurrentY, ColWidth, RowHeaderHeight)
+            If TheDataGridView.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then g.DrawRectangle(PrintPen, XVal, CurrentY, ColWidth, RowHeaderHeight)
             'Re-calculate the new X - Coordinate
             If Not blnWrap Then
                 ' blnWrap is set from the columns of the current band and read when DrawRows

@@ -142,6 +142,7 @@ Public Class clsLabelPrinter
         ' stored margins are scaled by this value.
         g = TheHdrPanel.CreateGraphics()
         DpiX = g.DpiX
+        g.Dispose()
 
         ' Needs at least one row in the settings table. The column names must match exactly as
         ' spelled, including "Rt_Masrgin" and "Sapce".
@@ -183,7 +184,7 @@ Public Class clsLabelPrinter
                 str2 = str2 & str(i)
             Else
                 str2 = str2 & vbNewLine & str(i)
-                str3 = ""
+                str3 = str(i)
             End If
         Next
         Return str2
@@ -215,15 +216,17 @@ Public Class clsLabelPrinter
                         Case "Button"
                             Dim mButton As Button
                             mButton = ct
-                            ControlPaint.DrawButton(g, ct.Left + LeftMargin, ct.Top + TopMargin, ct.Width, ct.Height, ButtonState.Normal)
-                            g.DrawString(mButton.Text, mButton.Font, New SolidBrush(mButton.ForeColor), CSng(mButton.Left + (mButton.Width / 2) - (g.MeasureString(mButton.Text, mButton.Font).Width / 2)), CSng(mButton.Top + (mButton.Height / 2) - (g.MeasureString("a", mButton.Font).Height / 2)), New StringFormat)
+                            ControlPaint.DrawButton(g, CInt(ct.Left + CurrentX), CInt(ct.Top + CurrentY), ct.Width, ct.Height, ButtonState.Normal)
+                            g.DrawString(mButton.Text, mButton.Font, New SolidBrush(mButton.ForeColor), CSng(mButton.Left + CurrentX + (mButton.Width / 2) - (g.MeasureString(mButton.Text, mButton.Font).Width / 2)), CSng(mButton.Top + CurrentY + (mButton.Height / 2) - (g.MeasureString("a", mButton.Font).Height / 2)), New StringFormat)
                             maxCy = CSng(mButton.Top + (mButton.Height / 2) - (g.MeasureString("a", mButton.Font).Height / 2) + TopMargin)
                         Case "Label"
                             Dim mLabel As Label
                             mLabel = ct
                             If mLabel.Text <> "" Then
-                                g.FillRectangle(New SolidBrush(mLabel.BackColor), mLabel.Left + 1 + LeftMargin, mLabel.Top + 1 + TopMargin, mLabel.Width + 2, mLabel.Height - 2)
-                                g.DrawString(mLabel.Text, mLabel.Font, New SolidBrush(mLabel.ForeColor), mLabel.Left + 2 + LeftMargin, CSng(mLabel.Top + 7.5 - (g.MeasureString("a", mLabel.Font).Height / 2) + TopMargin), New StringFormat)
+                                Using bkBrush As New SolidBrush(mLabel.BackColor), fgBrush As New SolidBrush(mLabel.ForeColor), fmt As New StringFormat
+                                    g.FillRectangle(bkBrush, mLabel.Left + 1 + CurrentX, mLabel.Top + 1 + CurrentY, mLabel.Width + 2, mLabel.Height - 2)
+                                    g.DrawString(mLabel.Text, mLabel.Font, fgBrush, mLabel.Left + 2 + CurrentX, CSng(mLabel.Top + 7.5 - (g.MeasureString("a", mLabel.Font).Height / 2) + CurrentY), fmt)
+                                End Using
                                 maxCy = CSng(mLabel.Top + (mLabel.Height / 2) - (g.MeasureString("a", mLabel.Font).Height / 2) + TopMargin)
                             End If
                         Case "TextBox"
@@ -402,10 +405,10 @@ Public Class clsLabelPrinter
                             ' assumed to be the same size. When no item was filled on this pass,
                             ' ItemHt keeps its earlier value.
                             CurrentY = CurrentY + ItemHt + SpaceBetRows
-                            ' CurrentY already includes TopMargin, so the top margin is counted
-                            ' twice in this fit test. A row is placed only if it ends within that
-                            ' limit.
-                            If CurrentY + ItemHt <= PageHeight - TopMargin - BottomMargin Then
+                            ' CurrentY already includes TopMargin, so only the bottom margin is
+                            ' taken off the extent, which is the page width when rotated. A row is
+                            ' placed only if it ends within that limit.
+                            If CurrentY + ItemHt <= If(blnRotateBy90, PageWidth, PageHeight) - BottomMargin Then
                                 CurrentX = LeftMargin
                             Else
                                 Exit Do
@@ -415,9 +418,9 @@ Public Class clsLabelPrinter
 
                     End If
                     If NextPage Then
-                        ' This runs before PageNumber is advanced below, so it tests the page just
-                        ' drawn.
-                        NextPage = fnIsInRange()
+                        ' This runs before PageNumber is advanced below, so it tests the page that
+                        ' follows the one just drawn.
+                        NextPage = (PrintType = PrintRange.AllPages) OrElse (PageNumber + 1 <= intToPage)
                     End If
                 End If
 
@@ -442,6 +445,7 @@ Public Class clsLabelPrinter
             ' Resetting the shared counters when the run ends lets the same document be printed
             ' again.
             If NextPage = False Then
+                ind = 0
                 PageNumber = 0
                 PageNumberDisplay = 0
             End If

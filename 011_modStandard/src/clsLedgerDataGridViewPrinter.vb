@@ -86,13 +86,13 @@ Public Class clsLedgerDataGridViewPrinter
     End Property
 
     Shared intFromPage As Integer
-    Shared intToPage As Integer
+    Shared intToPage As Integer = -1
 
     Dim PrintType As Printing.PrintRange
 
     ''' <summary>
     ''' Advanced only by DrawHeader and DrawEmptyHeader, and only when paging is on. The range tests
-    ''' and the once-per-print Calculate both read it.
+    ''' read it.
     ''' </summary>
     Shared PageNumber As Integer
     Public Property proPageNumber() As Integer
@@ -141,12 +141,13 @@ Public Class clsLedgerDataGridViewPrinter
     ''' <remarks></remarks>
     Public Property ToPage() As Integer
         Get
-            Return intToPage
+            Return Math.Max(intToPage, 0)
         End Get
         Set(ByVal value As Integer)
             ' Stores the page number less one. ToPage = 5 stores 4; once page 5 is drawn
             ' PageNumber is 5, the test after drawing fails and printing stops.
-            If value > 0 Then value -= 1
+            ' Zero or less stores -1, meaning no last page for a Some pages range.
+            If value > 0 Then value -= 1 Else value = -1
             intToPage = value
         End Set
     End Property
@@ -225,9 +226,10 @@ Public Class clsLedgerDataGridViewPrinter
 
                     Dim CellFont1 As New Font("Arial", 9, FontStyle.Regular)
 
-                    aCS = TheDataGridView.Rows(CurrentRow).Cells(intColCtr1).Style
+                    aCS = TheDataGridView.Rows(CurrentRow).Cells(ColName).Style
                     cellFont = aCS.Font
                     CellForeColor = aCS.ForeColor
+                    If CellForeColor.IsEmpty Then CellForeColor = TheForeColor
                     cellFore = New SolidBrush(CellForeColor)
                     If cellFont Is Nothing Then cellFont = mPrintFont
                     If cellFore Is Nothing Then cellFore = aCellForeColorBrush
@@ -253,8 +255,9 @@ Public Class clsLedgerDataGridViewPrinter
                         CellBackBrush = New SolidBrush(aCS.BackColor)
                         g.FillRectangle(CellBackBrush, CellRectangle.X, CellRectangle.Y, _
                         CellRectangle.Width, CellRectangle.Height)
+                        CellBackBrush.Dispose()
                         g.DrawString(TheDataGridView.Rows(CurrentRow).Cells(ColName).EditedFormattedValue.ToString(), _
-                        cellFont, aCellForeColorBrush, CellRectangle, format1)
+                        cellFont, cellFore, CellRectangle, format1)
 
                         If TheDataGridView.CellBorderStyle <> DataGridViewCellBorderStyle.None Then
                             g.DrawRectangle(GridPen, X, CurrentY, _
@@ -263,6 +266,8 @@ Public Class clsLedgerDataGridViewPrinter
 
                         X += ColumnsWidth(TheDataGridView.Columns(ColName).Index)
                     End If
+                    CellFont1.Dispose()
+                    cellFore.Dispose()
                 Next
                 If RowsHeight(CurrentRow) > 20 Then
                     CurrentY += RowsHeight(CurrentRow) 'Size.Height
@@ -446,7 +451,6 @@ Public Class clsLedgerDataGridViewPrinter
                         ElseIf strAllAllignement = StringAlignment.Near Then
                             X = LeftMargin
                         End If
-                        g.DrawString(Date.Now.ToString, PageStringFont, Brushes.Black, X, CurrentY + 35, format2)
                     End If
                     If CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 30 Then
                         Return (True)
@@ -591,7 +595,7 @@ Public Class clsLedgerDataGridViewPrinter
         ' range other than AllPages uses FromPage and ToPage.
         If PrintType = Printing.PrintRange.AllPages Then
             Return True
-        ElseIf PageNumber >= intFromPage And PageNumber <= intToPage Then
+        ElseIf PageNumber >= intFromPage And ((intToPage < 0 And PrintType = Printing.PrintRange.SomePages) Or PageNumber <= Math.Max(intToPage, 0)) Then
             Return True
         Else
             Return False
@@ -604,7 +608,7 @@ Public Class clsLedgerDataGridViewPrinter
     Private Function fnIsOutOfRange() As Boolean
         If PrintType = Printing.PrintRange.AllPages Then
             Return False
-        ElseIf PageNumber > intToPage Then
+        ElseIf Not (intToPage < 0 And PrintType = Printing.PrintRange.SomePages) And PageNumber > Math.Max(intToPage, 0) Then
             Return True
         Else
             Return False
@@ -633,7 +637,7 @@ Public Class clsLedgerDataGridViewPrinter
         TheSubHead = StrSubHead
         IsLedHdWiseSumm = blnIsLedHdWiseSumm
         TheSubHeadFont = New Font("Times New Roman", 10, FontStyle.Bold, GraphicsUnit.Point)
-        ' Zero makes the next DrawDatagridView run Calculate. Being Shared, it resets the count
+        ' Zero restarts the page count. Being Shared, it resets the count
         ' for every instance.
         PageNumber = 0
 
@@ -661,9 +665,9 @@ Public Class clsLedgerDataGridViewPrinter
 
     ' The function that calculates the height of each row, and the column ranges of each page
     Private Sub Calculate(ByVal g As Graphics)
-        ' Runs only while PageNumber is 0, so sizes and column slices are worked out once per
-        ' print and reused for every page.
-        If PageNumber <> 0 Then
+        ' Runs only while no column slices exist, so sizes and column slices are worked out once
+        ' per print and reused for every page.
+        If mColumnPoints.Count <> 0 Then
             Return
         End If
         ' This should be done once at the beginning
@@ -701,18 +705,18 @@ Public Class clsLedgerDataGridViewPrinter
 
                 TheSize = g.MeasureString(TheDataGridView.Rows(rowcounter).Cells(colcounter).EditedFormattedValue.ToString(), mPrintFont)
             Next rowcounter
-            ' Adding the column width to the total DataGridView width
-
-            If (TheDataGridView.Columns(colcounter).Visible) Then
-                TheDataGridViewWidth += ColumnWidth
-            End If
-
             ' Printed widths are padded: Particulars by 20, and CREDIT, DEBIT and BALANCE by 5.
             ' ColumnsWidth is indexed by the column's collection index.
             If TheDataGridView.Columns(colcounter).Name = "Particulars" Then
                 ColumnWidth += 20
             ElseIf TheDataGridView.Columns(colcounter).Name = "CREDIT" Or TheDataGridView.Columns(colcounter).Name = "DEBIT" Or TheDataGridView.Columns(colcounter).Name = "BALANCE" Then
                 ColumnWidth += 5
+            End If
+
+            ' Adding the column width to the total DataGridView width
+
+            If (TheDataGridView.Columns(colcounter).Visible) Then
+                TheDataGridViewWidth += ColumnWidth
             End If
             ' Saving the width so we can reuse it when drawing
             ColumnsWidth.Add(ColumnWidth)
@@ -728,9 +732,10 @@ Public Class clsLedgerDataGridViewPrinter
         Dim TheNextVisibleColumnIndex As Integer
         Dim TheDataGridViewWidth_new As Single
         Dim PageWidth_new As Single
+        Dim dtOrder As DataTable = prcFillColOrder()
         ' The first slice starts at the first visible column.
         For i = 0 To TheDataGridView.Columns.Count - 1
-            If TheDataGridView.Columns(i).Visible = True Then
+            If fnDisplayColumn(dtOrder, i).Visible = True Then
                 TheCurrentVisibleColumnIndex = i
                 Exit For
             End If
@@ -739,7 +744,7 @@ Public Class clsLedgerDataGridViewPrinter
         ' End of the only slice when no split is needed: one past the last visible column.
         TheNextVisibleColumnIndex = TheDataGridView.Columns.Count
         For i = TheDataGridView.Columns.Count - 1 To 0 Step -1
-            If TheDataGridView.Columns(i).Visible = True Then
+            If fnDisplayColumn(dtOrder, i).Visible = True Then
                 TheNextVisibleColumnIndex = i + 1
                 Exit For
             End If
@@ -748,20 +753,20 @@ Public Class clsLedgerDataGridViewPrinter
         TheDataGridViewWidth_new = TheDataGridViewWidth
         PageWidth_new = PageWidth - LeftMargin - RightMargin
 
-        ' Fills page-wide slices in collection order. With printable width 700 and visible widths
+        ' Fills page-wide slices in display order. With printable width 700 and visible widths
         ' 300, 250 and 200, the first two fit (550) but 750 does not. So slice {0, 2} with width
         ' 550 is stored, and the next slice starts at column 2 with 200.
         If TheDataGridViewWidth > PageWidth - LeftMargin - RightMargin Then
             TheDataGridViewWidth_new = 0
             For i = 0 To TheDataGridView.Columns.Count - 1
-                If TheDataGridView.Columns(i).Visible = True Then
-                    TheDataGridViewWidth_new = TheDataGridViewWidth_new + ColumnsWidth(i)
+                If fnDisplayColumn(dtOrder, i).Visible = True Then
+                    TheDataGridViewWidth_new = TheDataGridViewWidth_new + ColumnsWidth(fnDisplayColumn(dtOrder, i).Index)
                     If TheDataGridViewWidth_new > PageWidth_new Then
-                        TheDataGridViewWidth_new -= ColumnsWidth(i)
+                        TheDataGridViewWidth_new -= ColumnsWidth(fnDisplayColumn(dtOrder, i).Index)
                         mColumnPoints.Add(New Integer() {TheCurrentVisibleColumnIndex, TheNextVisibleColumnIndex})
                         mColumnPointsWidth.Add(TheDataGridViewWidth_new)
                         TheCurrentVisibleColumnIndex = i
-                        TheDataGridViewWidth_new = ColumnsWidth(i)
+                        TheDataGridViewWidth_new = ColumnsWidth(fnDisplayColumn(dtOrder, i).Index)
                     End If
                 End If
                 ' Keeps the end one past the last column checked.
@@ -776,6 +781,10 @@ Public Class clsLedgerDataGridViewPrinter
         ' We will use it to determine at which column we are
         mColumnPoint = 0
     End Sub
+
+    Private Function fnDisplayColumn(ByVal dt As DataTable, ByVal intPos As Integer) As DataGridViewColumn
+        Return TheDataGridView.Columns(CStr(dt.Rows(intPos).Item("ColName")))
+    End Function
 
     ''' <summary>
     ''' Returns each column's index, display index and name, sorted by DisplayIndex, so a row's
@@ -913,7 +922,7 @@ Public Class clsLedgerDataGridViewPrinter
                 HeaderFormat.Alignment = StringAlignment.Center
                 Dim CellRectangle As New RectangleF(X, CurrentY, ColWidth, RowHeaderHeight)
                 g.DrawString(TheDataGridView.Columns(mColName).HeaderText, HeaderFont, HeaderForeBrush, CellRectangle, HeaderFormat)
-                If TheDataGridView.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
+                If TheDataGridView.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
                     g.DrawRectangle(GridPen, X, CurrentY, ColWidth, RowHeaderHeight)
                 End If
                 'Wrapping is Enabled when at least one column has a True wrap mode.

@@ -37,6 +37,7 @@ Public Class clsMultipleDataGridViewPrinter
     Private mColumnPointsDGV2 As List(Of Integer())
     Private mColumnPointsWidthDGV2 As List(Of Single)
     Private mColumnPointDGV2 As Integer
+    Private blnDGV1Done As Boolean
     ''' <summary>
     ''' Reads and writes only the second grid's date flag. The first grid's flag is set only through
     ''' the constructor.
@@ -117,8 +118,8 @@ Public Class clsMultipleDataGridViewPrinter
     ''' each fit between the left and right margins.
     ''' </summary>
     Private Sub CalculateDGV1(ByVal g As Graphics)
-        ' PageNumber only advances in DrawHeaderDgv1 and DrawHeaderDgv2, and only when paging is
-        ' on.
+        ' PageNumber advances on every page, in DrawHeaderDgv1 or, on a page of grid two alone, in
+        ' DrawDatagridView.
         If PageNumber = 0 Then 'Just to avoid re-calculating all these variables on each New Page
 
             Dim CurrentColumnWidth As Single
@@ -187,10 +188,11 @@ Public Class clsMultipleDataGridViewPrinter
             'We calculate how we will distribute the width of the Columns
             Dim StartPoint As Integer = 0
             Dim EndPoint As Integer
-            ' StartPoint becomes the index of the first visible column. With no visible column it
-            ' stays 0.
+            Dim ColOrder As DataTable = prcFillColOrderDGV1()
+            ' StartPoint becomes the display position of the first visible column. With no visible
+            ' column it stays 0.
             For CurrentPoint As Integer = 0 To TheDataGridView1.Columns.Count - 1
-                If TheDataGridView1.Columns(CurrentPoint).Visible = True Then
+                If TheDataGridView1.Columns(CInt(ColOrder.Rows(CurrentPoint).Item("ind"))).Visible = True Then
                     StartPoint = CurrentPoint
                     Exit For
                 End If
@@ -200,7 +202,7 @@ Public Class clsMultipleDataGridViewPrinter
             ' where 0 and 4 are hidden, StartPoint is 1 and EndPoint is 4.
             EndPoint = TheDataGridView1.Columns.Count
             For CurrentPoint As Integer = TheDataGridView1.Columns.Count - 1 To 0 Step -1
-                If TheDataGridView1.Columns(CurrentPoint).Visible = True Then
+                If TheDataGridView1.Columns(CInt(ColOrder.Rows(CurrentPoint).Item("ind"))).Visible = True Then
                     EndPoint = CurrentPoint + 1
                     Exit For
                 End If
@@ -216,14 +218,15 @@ Public Class clsMultipleDataGridViewPrinter
                 ' gives 750, so section {0,2} of width 550 is stored and the next section starts
                 ' at column 2 with 200.
                 For CurrentPoint As Integer = 0 To TheDataGridView1.Columns.Count - 1
-                    If TheDataGridView1.Columns(CurrentPoint).Visible = True Then
-                        TempWidth += ColumnsWidthDGV1(CurrentPoint)
+                    Dim ColIndex As Integer = CInt(ColOrder.Rows(CurrentPoint).Item("ind"))
+                    If TheDataGridView1.Columns(ColIndex).Visible = True Then
+                        TempWidth += ColumnsWidthDGV1(ColIndex)
                         If TempWidth > AllowedWidth Then
-                            TempWidth -= ColumnsWidthDGV1(CurrentPoint)
+                            TempWidth -= ColumnsWidthDGV1(ColIndex)
                             mColumnPointsDGV1.Add(New Integer() {StartPoint, EndPoint})
                             mColumnPointsWidthDGV1.Add(TempWidth)
                             StartPoint = CurrentPoint
-                            TempWidth = ColumnsWidthDGV1(CurrentPoint)
+                            TempWidth = ColumnsWidthDGV1(ColIndex)
                         End If
                     End If
                     ' Advances for hidden columns too, so hidden columns stay inside the current
@@ -303,8 +306,9 @@ Public Class clsMultipleDataGridViewPrinter
             'We calculate how we will distribute the width of the Columns
             Dim StartPoint As Integer = 0
             Dim EndPoint As Integer
+            Dim ColOrder As DataTable = prcFillColOrderDGV2()
             For CurrentPoint As Integer = 0 To TheDataGridView2.Columns.Count - 1
-                If TheDataGridView2.Columns(CurrentPoint).Visible = True Then
+                If TheDataGridView2.Columns(CInt(ColOrder.Rows(CurrentPoint).Item("ind"))).Visible = True Then
                     StartPoint = CurrentPoint
                     Exit For
                 End If
@@ -312,7 +316,7 @@ Public Class clsMultipleDataGridViewPrinter
 
             EndPoint = TheDataGridView2.Columns.Count
             For CurrentPoint As Integer = TheDataGridView2.Columns.Count - 1 To 0 Step -1
-                If TheDataGridView2.Columns(CurrentPoint).Visible = True Then
+                If TheDataGridView2.Columns(CInt(ColOrder.Rows(CurrentPoint).Item("ind"))).Visible = True Then
                     EndPoint = CurrentPoint + 1
                     Exit For
                 End If
@@ -324,14 +328,15 @@ Public Class clsMultipleDataGridViewPrinter
             If TheDataGridView2Width > AllowedWidth Then
                 TempWidth = 0
                 For CurrentPoint As Integer = 0 To TheDataGridView2.Columns.Count - 1
-                    If TheDataGridView2.Columns(CurrentPoint).Visible = True Then
-                        TempWidth += ColumnsWidthDGV2(CurrentPoint)
+                    Dim ColIndex As Integer = CInt(ColOrder.Rows(CurrentPoint).Item("ind"))
+                    If TheDataGridView2.Columns(ColIndex).Visible = True Then
+                        TempWidth += ColumnsWidthDGV2(ColIndex)
                         If TempWidth > AllowedWidth Then
-                            TempWidth -= ColumnsWidthDGV2(CurrentPoint)
+                            TempWidth -= ColumnsWidthDGV2(ColIndex)
                             mColumnPointsDGV2.Add(New Integer() {StartPoint, EndPoint})
                             mColumnPointsWidthDGV2.Add(TempWidth)
                             StartPoint = CurrentPoint
-                            TempWidth = ColumnsWidthDGV2(CurrentPoint)
+                            TempWidth = ColumnsWidthDGV2(ColIndex)
                         End If
                     End If
                     EndPoint = CurrentPoint + 1
@@ -427,11 +432,11 @@ Public Class clsMultipleDataGridViewPrinter
         Dim CellBoundsRectangle As RectangleF
 
 
+        ' Incrementing here is also what stops CalculateDGV1 and CalculateDGV2 from running
+        ' again on later pages.
+        PageNumber += 1
         'Print Paging string
         If IsWithPaging Then
-            ' Incrementing here is also what stops CalculateDGV1 and CalculateDGV2 from running
-            ' again on later pages.
-            PageNumber += 1
             Dim PageString = "Page " & PageNumber.ToString()
             Dim sf As New StringFormat()
             sf.Trimming = StringTrimming.Word
@@ -527,8 +532,8 @@ Public Class clsMultipleDataGridViewPrinter
             CellStringFormat.Alignment = StringAlignment.Center
             CellBoundsRectangle = New RectangleF(CurrentX, CurrentY, CellWidth, RowHeaderHeight) 'CellRectangle
             g.DrawString(TheDataGridView1.Columns(CurrentColumnName).HeaderText, CellFont, CellBrush, CellBoundsRectangle, CellStringFormat)
-            ' Header borders depend on RowHeadersBorderStyle.
-            If Me.TheDataGridView1.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
+            ' Header borders depend on ColumnHeadersBorderStyle.
+            If Me.TheDataGridView1.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
                 g.DrawRectangle(CellPen, CurrentX, CurrentY, CellWidth, RowHeaderHeight)
             End If
             'We search for at least one cell that has flag of wrap text, because we will take it in consideration while printing rows
@@ -569,7 +574,6 @@ Public Class clsMultipleDataGridViewPrinter
 
         'Print Paging string
         If IsWithPaging Then
-            PageNumber += 1
             Dim PageString = "Page " & PageNumber.ToString()
             Dim sf As New StringFormat()
             sf.Trimming = StringTrimming.Word
@@ -652,7 +656,7 @@ Public Class clsMultipleDataGridViewPrinter
             CellStringFormat.Alignment = StringAlignment.Center
             CellBoundsRectangle = New RectangleF(CurrentX, CurrentY, CellWidth, RowHeaderHeight) 'CellRectangle
             g.DrawString(TheDataGridView2.Columns(CurrentColumnName).HeaderText, CellFont, CellBrush, CellBoundsRectangle, CellStringFormat)
-            If Me.TheDataGridView2.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
+            If Me.TheDataGridView2.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
                 g.DrawRectangle(CellPen, CurrentX, CurrentY, CellWidth, RowHeaderHeight)
             End If
             'We search for at least one cell that has flag of wrap text, because we will take it in consideration while printing rows
@@ -1021,8 +1025,8 @@ ContinueNextRow:
         Return True
     End Function
     ''' <summary>
-    ''' Prints one page. Grid two is drawn only on the page where grid one finishes. The result is
-    ''' grid one's DrawRowsDGV1 value.
+    ''' Prints one page. Grid two starts on the page where grid one finishes and continues on later
+    ''' pages. The result is True while either grid has more to print.
     ''' </summary>
     Public Function DrawDatagridView(ByVal g As Graphics) As Boolean
         Try
@@ -1040,14 +1044,23 @@ ContinueNextRow:
             ' fill.
             CalculateDGV1(g)
             CalculateDGV2(g)
-            DrawHeaderDgv1(g, dt)
+            Dim MoreRows As Boolean
+            If Not blnDGV1Done Then
+                DrawHeaderDgv1(g, dt)
 
-            Dim MoreRows As Boolean = DrawRowsDGV1(g, dt)
+                MoreRows = DrawRowsDGV1(g, dt)
+                blnDGV1Done = Not MoreRows
+            Else
+                ' Grid two continues from the top of a new page, which counts as a page of its own.
+                PageNumber += 1
+                CurrentY = TopMargin
+            End If
 
             ' Grid two starts on the same page, directly below grid one's last row.
-            If Not MoreRows Then
+            If blnDGV1Done Then
                 DrawHeaderDgv2(g, dt1)
-                Dim TheOneStartingRow = DrawRowsDGV2(g, dt1)
+                MoreRows = DrawRowsDGV2(g, dt1)
+                If Not MoreRows Then blnDGV1Done = False
             End If
 
             ' The job ends: the lists are recreated so the next job (a re-render or a print after

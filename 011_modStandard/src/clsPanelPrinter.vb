@@ -168,9 +168,11 @@ Public Class clsPanelPrinter
         ' top margin.
         CurrentY = TopMargin
         If IsNothing(TheHdrPanel) Then
+            PageNumber += 1
             Exit Sub
         End If
         If TheHdrPanel.Controls.Count = 0 Then
+            PageNumber += 1
             Exit Sub
         End If
         Dim ImgHandler As PictureBox
@@ -204,7 +206,7 @@ Public Class clsPanelPrinter
                 Case "Button"
                     BtnHandler = CType(Ctrl, Button)
                     ControlPaint.DrawButton(g, CType(Ctrl, Button).Left + LeftMargin, CType(Ctrl, Button).Top + TopMargin, CType(Ctrl, Button).Width, CType(Ctrl, Button).Height, ButtonState.Normal)
-                    g.DrawString(BtnHandler.Text, BtnHandler.Font, New SolidBrush(BtnHandler.ForeColor), BtnHandler.Left + BtnHandler.Width / 2 - g.MeasureString(BtnHandler.Text, BtnHandler.Font).Width / 2, BtnHandler.Top + BtnHandler.Height / 2 - g.MeasureString("a", BtnHandler.Font).Height / 2, New StringFormat())
+                    g.DrawString(BtnHandler.Text, BtnHandler.Font, New SolidBrush(BtnHandler.ForeColor), BtnHandler.Left + BtnHandler.Width / 2 - g.MeasureString(BtnHandler.Text, BtnHandler.Font).Width / 2 + LeftMargin, BtnHandler.Top + BtnHandler.Height / 2 - g.MeasureString("a", BtnHandler.Font).Height / 2 + TopMargin, New StringFormat())
                     CurY = BtnHandler.Top + BtnHandler.Height / 2 - g.MeasureString("a", BtnHandler.Font).Height / 2 + TopMargin
                 Case "TextBox"
                     TxtHandler = CType(Ctrl, TextBox)
@@ -228,6 +230,7 @@ Public Class clsPanelPrinter
                         Dim angle As Double = (lblRotateHandler.rotationAngle Mod 360) / 180 * Math.PI
                         ' translate coordinate system to the center of text, rotate it and translate back again
                         Dim brush As Brush = New SolidBrush(lblRotateHandler.ForeColor)
+                        g.TranslateTransform(lblRotateHandler.Left + LeftMargin, lblRotateHandler.Top + TopMargin)
                         If lblRotateHandler.quadrantMode = True Then ' adjust text into the first quadrant
                             ' Negative angles take the same branch as their positive equivalent,
                             ' so -300 is handled like 60.
@@ -246,8 +249,8 @@ Public Class clsPanelPrinter
                         ' RotateTransform takes degrees and the unreduced angle, which gives the
                         ' same turn as the reduced one.
                         g.RotateTransform(lblRotateHandler.rotationAngle)
-                        g.FillRectangle(New SolidBrush(lblRotateHandler.BackColor), lblRotateHandler.Left + 1 + LeftMargin, lblRotateHandler.Top + 1 + TopMargin, lblRotateHandler.Width + 2, lblRotateHandler.Height - 2)
-                        g.DrawString(lblRotateHandler.Text, lblRotateHandler.Font, New SolidBrush(lblRotateHandler.ForeColor), lblRotateHandler.Left + 2 + LeftMargin, CType(lblRotateHandler.Top + lblRotateHandler.Height / 2 - g.MeasureString("a", lblRotateHandler.Font).Height / 2 + TopMargin, Single), New StringFormat())
+                        g.FillRectangle(New SolidBrush(lblRotateHandler.BackColor), 1, 1, lblRotateHandler.Width + 2, lblRotateHandler.Height - 2)
+                        g.DrawString(lblRotateHandler.Text, lblRotateHandler.Font, New SolidBrush(lblRotateHandler.ForeColor), 2, CType(lblRotateHandler.Height / 2 - g.MeasureString("a", lblRotateHandler.Font).Height / 2, Single), New StringFormat())
                         CurY = CType(lblRotateHandler.Top + lblRotateHandler.Height / 2 - g.MeasureString("a", lblRotateHandler.Font).Height / 2 + TopMargin, Single)
                         ' Clears the translation and rotation so later controls draw upright. This
                         ' also drops any transform the caller had set on g.
@@ -344,7 +347,7 @@ Public Class clsPanelPrinter
             End If
         Next
 
-        ' Both counters advance only after a header is drawn, so PageNumber now points at the next
+        ' Both counters advance after a header is drawn, so PageNumber now points at the next
         ' record.
         PageNumber += 1
         PageNumberDisplay += 1

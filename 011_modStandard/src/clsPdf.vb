@@ -139,8 +139,9 @@ Public Class pdf
         FontFactory.RegisterDirectory(WinPath)
     End Sub
     Public Sub prcSetUpDocument()
-        ' The DataGridView takes precedence if both grids are set. Errors are swallowed, so a
-        ' failed export leaves no message.
+        ' The DataGridView takes precedence if both grids are set. Errors are passed on to the
+        ' caller.
+        PageWidth = 0
         Try
             If (data IsNot Nothing) Then
                 prcSetUpDocumentDGV()
@@ -148,7 +149,7 @@ Public Class pdf
                 prcSetUpDocumentTGV()
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -193,6 +194,7 @@ Public Class pdf
         End Select
     End Sub
     Private Sub prcSetUpDocumentDGV()
+        Dim fs As FileStream = Nothing
         Try
 
             BorderCol = getColor(data.GridColor)
@@ -221,7 +223,8 @@ Public Class pdf
             ' FileMode.CreateNew throws if the file exists, so any earlier export with the same
             ' name is deleted first.
             If File.Exists(strFile) Then File.Delete(strFile)
-            writer = PdfWriter.GetInstance(doc, New FileStream(strFile, FileMode.CreateNew))
+            fs = New FileStream(strFile, FileMode.CreateNew)
+            writer = PdfWriter.GetInstance(doc, fs)
 
             Dim ThePhrase As iTextSharp.text.Chunk
 
@@ -257,9 +260,14 @@ Public Class pdf
 
             doc.Close()
         Catch ex As Exception
-            If doc.IsOpen Then
-                doc.Close()
-            End If
+            Try
+                If doc.IsOpen Then
+                    doc.Close()
+                End If
+            Finally
+                If fs IsNot Nothing Then fs.Close()
+            End Try
+            Throw
         End Try
 
     End Sub
@@ -292,6 +300,7 @@ Public Class pdf
             For c As Integer = 0 To arrCols.Length - 1
 
                 Dim tc1 As String = IIf(IsDBNull(data.Rows(r).Cells(arrCols(c)).Value) = True, "", data.Rows(r).Cells(arrCols(c)).Value)
+                If tc1 Is Nothing Then tc1 = ""
 
 
                 Dim MPhrase As New Phrase(tc1, mFnt)
@@ -302,13 +311,13 @@ Public Class pdf
                     If Directory.Exists(strImgpath) Then
                         If tc1.ToUpper.Contains(".JPG") Or tc1.ToUpper.Contains(".JPEG") Then
                             Dim strImgFile As String
-                            ' The thumbnail name is built from the text before the first dot plus
+                            ' The thumbnail name is built from the text before the last dot plus
                             ' "_small", then the part after that dot. For example, "photo.jpg"
                             ' becomes "<Imgpath>\photo_small.jpg". If that file is missing,
                             ' GetInstance throws and the export ends through the outer Catch.
                             Dim lstrRecfile As Array = Split(tc1, ".")
-                            Dim Newfilename As String = lstrRecfile(0) + "_small"
-                            Dim strImageFormat As String = lstrRecfile(1)
+                            Dim Newfilename As String = tc1.Substring(0, tc1.LastIndexOf(".")) + "_small"
+                            Dim strImageFormat As String = tc1.Substring(tc1.LastIndexOf(".") + 1)
                             Dim imgfilename As String = Newfilename + "." + strImageFormat
                             strImgFile = strImgpath + "\" + Trim(imgfilename)
 
@@ -505,6 +514,7 @@ Public Class pdf
             If doc.IsOpen Then
                 doc.Close()
             End If
+            Throw
         End Try
 
     End Sub
@@ -578,6 +588,7 @@ Public Class pdf
             doc.Add(mt)
         Catch ex As Exception
             System.Diagnostics.Debug.Write(ex.Message)
+            Throw
         End Try
     End Sub
     Private Function getTableTgv() As iTextSharp.text.Table

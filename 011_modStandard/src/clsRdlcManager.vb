@@ -15,7 +15,7 @@ Public Class clsRdlcManager
             Dim manager As New XmlNamespaceManager(xml.NameTable)
             ' Every XPath below uses the 2005 report-definition namespace. A layout in another
             ' schema matches no node, so SelectSingleNode returns Nothing and the assignment
-            ' throws. The empty catch then leaves exportFilePath unchanged.
+            ' throws. The catch passes the exception on to the caller.
             manager.AddNamespace("nm", "http://schemas.microsoft.com/sqlserver/reporting/2005/01/reportdefinition")
             manager.AddNamespace("rd", "http://schemas.microsoft.com/SQLServer/reporting/reportdesigner")
             Dim textBoxes As XmlNodeList
@@ -91,6 +91,7 @@ Public Class clsRdlcManager
             exportFilePath = filepath & "\" & Guid.NewGuid().ToString() & ".rdlc"
             xml.Save(exportFilePath)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Private Function GetValue(ByVal intData As Integer) As Double

@@ -83,8 +83,8 @@ Public Class clsTBALTGVDataGridViewPrinter
         End Set
     End Property
     ''' <summary>
-    ''' Shared page counter. Setting it to 0 makes the next DrawDatagridView call run Calculate as
-    ''' for a new job.
+    ''' Shared page counter. Setting it to 0 restarts the page count; Calculate runs when the column
+    ''' slices are empty, as at the start of a job.
     ''' </summary>
     Public Property proPageNumber As Integer
         Get
@@ -204,8 +204,8 @@ Public Class clsTBALTGVDataGridViewPrinter
     ''' the columns into slices that fit the printable width.
     ''' </summary>
     Private Sub Calculate(ByVal g As Graphics)
-        ' Runs only while PageNumber is 0, before the first page of a job has been counted.
-        If PageNumber = 0 Then
+        ' Runs only while the column slices are empty, before the first page of a job.
+        If mColumnPoints.Count = 0 Then
             Dim PrintingSize As New SizeF
 
             '' Calculating total table width (we cant use dt.Columns.Count, because we may
@@ -535,7 +535,7 @@ Public Class clsTBALTGVDataGridViewPrinter
             CurrentXPrev = CurrentXPrev + CurrentX
         End If
         If IsCenterOnPage Then
-            CurrentXPrev = CurrentXPrev + CurrentX
+            CurrentXPrev = CurrentXPrev + (PageWidth - RightMargin - LeftMargin - mColumnPointsWidth((mColumnPoint))) / 2
         End If
         Dim ColumnHeaderRectangleTGV2 As New RectangleF(CurrentXPrev, CurrentYTGV2, mColumnPointsWidth((mColumnPoint)), RowHeaderHeightTGV2)
 
@@ -1016,8 +1016,10 @@ Public Class clsTBALTGVDataGridViewPrinter
                             ' A break on the first grid also moves the second grid past its
                             ' current row. The return skips the usual increments below, so without
                             ' this the row would print again on the next page.
-                            CurrentRowTGV2 = CurrentRowTGV2 + 1
-                            CurrentVisibleRowTGV2 = CurrentVisibleRowTGV2 + 1
+                            If CurrentRowTGV2 < TheTreeGridView2.Rows.Count Then
+                                CurrentRowTGV2 = CurrentRowTGV2 + 1
+                                CurrentVisibleRowTGV2 = CurrentVisibleRowTGV2 + 1
+                            End If
                             Return True
                         End If
                     End If
@@ -1045,8 +1047,10 @@ Public Class clsTBALTGVDataGridViewPrinter
                         If CInt(CurrentYTGV2) > PageHeight - TopMargin - BottomMargin - 30 Then
                             ' Same as above for a break on the second grid: the first grid's
                             ' counters move on before returning.
-                            CurrentRowTGV1 = CurrentRowTGV1 + 1
-                            CurrentVisibleRowTGV1 = CurrentVisibleRowTGV1 + 1
+                            If CurrentRowTGV1 < TheTreeGridView1.Rows.Count Then
+                                CurrentRowTGV1 = CurrentRowTGV1 + 1
+                                CurrentVisibleRowTGV1 = CurrentVisibleRowTGV1 + 1
+                            End If
                             Return True
                         End If
                     End If
@@ -1146,6 +1150,8 @@ Public Class clsTBALTGVDataGridViewPrinter
         If ColumnFont2 Is Nothing Then ColumnFont2 = TheTreeGridView2.DefaultCellStyle.Font
         ColumnFont2 = New Font("Arial", 9, FontStyle.Bold)
 
+        ColumnForeColor2 = TheTreeGridView2.Rows(TheTreeGridView2.Rows.Count - 1).DefaultCellStyle.ForeColor
+        If ColumnForeColor2.IsEmpty Then ColumnForeColor2 = TheTreeGridView2.DefaultCellStyle.ForeColor
         ForeBrush2 = New SolidBrush(ColumnForeColor2)
 
 
@@ -1205,7 +1211,7 @@ Public Class clsTBALTGVDataGridViewPrinter
 
                 End If
                 blnDatePrinted = True
-                g.DrawString(DateTime.Now.ToString, TmpDatetime, Brushes.Black, CurrentXTGV2, 1099, TmpDatetimeFormat1)
+                g.DrawString(DateTime.Now.ToString, TmpDatetime, Brushes.Black, CurrentXTGV2, Math.Max(CurrentYTGV1, CurrentYTGV2) + 35, TmpDatetimeFormat1)
             End If
         End If
 
@@ -1266,13 +1272,16 @@ Public Class clsTBALTGVDataGridViewPrinter
                 ReturnValue = False
             End If
 
-            ' The lists are recreated so the next job measures again, and PageNumber 0 makes
-            ' Calculate run.
+            ' The lists are recreated so the next job measures again, and the empty slice list
+            ' makes Calculate run.
             If ReturnValue = False Then
                 '' Reset Variables
                 PageNumber = 0
                 CurrentRowTGV1 = 0
                 CurrentRowTGV2 = 0
+                CurrentVisibleRowTGV1 = 0
+                CurrentVisibleRowTGV2 = 0
+                mColumnPoint = 0
                 RowsHeightTGV1 = New List(Of Single)()
                 ColumnsWidthTGV1 = New List(Of Single)()
                 RowsHeightTGV2 = New List(Of Single)()
@@ -1702,8 +1711,10 @@ Public Class clsTBALTGVDataGridViewPrinter
 
                         End If
                         If CInt(CurrentYTGV1) > PageHeight - TopMargin - BottomMargin - 30 Then
-
-
+                            If CurrentRowTGV2 < TheTreeGridView2.Rows.Count Then
+                                CurrentRowTGV2 = CurrentRowTGV2 + 1
+                                CurrentVisibleRowTGV2 = CurrentVisibleRowTGV2 + 1
+                            End If
                             Return True
                         End If
                     End If
@@ -1730,6 +1741,10 @@ Public Class clsTBALTGVDataGridViewPrinter
                         End If
 
                         If CInt(CurrentYTGV2) > PageHeight - TopMargin - BottomMargin - 30 Then
+                            If CurrentRowTGV1 < TheTreeGridView1.Rows.Count Then
+                                CurrentRowTGV1 = CurrentRowTGV1 + 1
+                                CurrentVisibleRowTGV1 = CurrentVisibleRowTGV1 + 1
+                            End If
                             Return True
                         End If
                     End If

@@ -60,7 +60,7 @@ Public Class clsTBALTGVTreeGridViewPrinter1
     End Property
 
     ''' <summary>
-    ''' Writes the shared counter. Any value other than zero makes the next page skip Calculate.
+    ''' Writes the shared counter. Whether Calculate runs depends on the cached band list, not on this value.
     ''' </summary>
     Public Property proPageNumber() As Integer
         Get
@@ -159,10 +159,10 @@ Public Class clsTBALTGVTreeGridViewPrinter1
     End Sub
 
     Private Sub Calculate(ByVal g As Graphics)
-        ' Measurements are taken once per print job, on the first page while PageNumber is still
-        ' zero, and later pages reuse the cached lists. DrawDatagridView clears the lists and
+        ' Measurements are taken once per print job, on the first page while the band list is still
+        ' empty, and later pages reuse the cached lists. DrawDatagridView clears the lists and
         ' PageNumber after the last page so the next job measures again.
-        If PageNumber <> 0 Then
+        If mColumnPoints.Count <> 0 Then
             Return
         End If
         Dim GridCellSize As New SizeF()
@@ -244,7 +244,7 @@ Public Class clsTBALTGVTreeGridViewPrinter1
                 Exit For
             End If
         Next
-        CurrentWidth = TheDataGridViewWidth - 10
+        CurrentWidth = TheDataGridViewWidth - If(TheTreeGridView1.Columns.Count > 0 AndAlso TheTreeGridView1.Columns(0).Visible, 10, 0)
         MaxWidth = PageWidth - LeftMargin - RightMargin
         ' Columns that do not fit within the margins are split into bands, each printed on its own
         ' run of pages. A band is stored as {first column, last column + 1} together with its
@@ -518,7 +518,7 @@ Public Class clsTBALTGVTreeGridViewPrinter1
         End If
 
         If IsCenterOnPage Then
-            CurrentXTGV2 += CurrentXTGV1
+            CurrentXTGV2 += (PageWidth - RightMargin - LeftMargin - mColumnPointsWidth(mColumnPoint)) / 2
         End If
 
         Dim RowHeaderRectTGV2 As RectangleF = New RectangleF(CurrentXTGV2, CurrentYTGV2, _
@@ -969,6 +969,10 @@ Public Class clsTBALTGVTreeGridViewPrinter1
                             g.DrawString(DateTime.Now.ToString(), DateOnPageHeaderFont, Brushes.Black, CurrentXTGV1, CurrentYTGV1 + 35, DateFormat)
                         End If
                         If CInt(CurrentYTGV1) > PageHeight - TopMargin - BottomMargin - 30 Then
+                            If CurrentRowTGV2 < TheTreeGridView2.Rows.Count - 1 AndAlso TheTreeGridView2.Rows(CurrentRowTGV2).Visible Then
+                                CurrentRowTGV2 += 1
+                                CurrentVisibleRowTGV2 += 1
+                            End If
                             Return True
                         End If
                     End If
@@ -994,6 +998,10 @@ Public Class clsTBALTGVTreeGridViewPrinter1
                             g.DrawString(DateTime.Now.ToString(), DateOnPageHeaderFont, Brushes.Black, CurrentXTGV2, CurrentYTGV2 + 35, DateFormat)
                         End If
                         If CInt(CurrentYTGV2) > PageHeight - TopMargin - BottomMargin - 30 Then
+                            If CurrentRowTGV1 < TheTreeGridView1.Rows.Count - 1 AndAlso TheTreeGridView1.Rows(CurrentRowTGV1).Visible Then
+                                CurrentRowTGV1 += 1
+                                CurrentVisibleRowTGV1 += 1
+                            End If
                             Return True
                         End If
                     End If
@@ -1031,8 +1039,8 @@ Public Class clsTBALTGVTreeGridViewPrinter1
 
         'PRINT TREEGRIDVIEW1 LAST ROW
         CurrentXTGV1 = LeftMargin
-        ' Each grid needs at least one row. With none the index here is -1 and throws, which
-        ' DrawDatagridView reports before ending the print.
+        ' A grid without rows has no last row, so its part is skipped.
+        If TheTreeGridView1.Rows.Count > 0 Then
         TheFontTGV1 = TheTreeGridView1.Rows(TheTreeGridView1.Rows.Count - 1).DefaultCellStyle.Font
         If (TheFontTGV1 Is Nothing) Then
             TheFontTGV1 = TheTreeGridView1.DefaultCellStyle.Font
@@ -1085,17 +1093,21 @@ Public Class clsTBALTGVTreeGridViewPrinter1
             CurrentXPrevTGV1 += ColumnWidth1
             i1 += 1
         End While
+        End If
 
 
         'PRINT TREEGRIDVIEW2 LAST ROW
         CurrentXTGV2 = CurrentXTGV1
+        If TheTreeGridView2.Rows.Count > 0 Then
         TheFontTGV2 = TheTreeGridView2.Rows(TheTreeGridView2.Rows.Count - 1).DefaultCellStyle.Font
         If (TheFontTGV2 Is Nothing) Then
             TheFontTGV2 = TheTreeGridView2.DefaultCellStyle.Font
         End If
         TheFontTGV2 = New Font("Arial", 9, FontStyle.Bold)
-        ' ForeColor2 still holds the colour of the last TGV2 row drawn during this call, not the
-        ' last row's own style.
+        ForeColor2 = TheTreeGridView2.Rows(TheTreeGridView2.Rows.Count - 1).DefaultCellStyle.ForeColor
+        If ForeColor2.IsEmpty Then
+            ForeColor2 = TheTreeGridView2.DefaultCellStyle.ForeColor
+        End If
         ForeColorBrush2 = New SolidBrush(ForeColor2)
         'PRINT FIRST COLUMN if there is no subtotal
         Dim i2 As Integer = mColumnPoints(mColumnPoint).GetValue(0)
@@ -1135,6 +1147,7 @@ Public Class clsTBALTGVTreeGridViewPrinter1
             CurrentXTGV2 += ColumnWidth1
             i2 += 1
         End While
+        End If
         'DRAW KEY ITEM FOR THIS PAGE
         'BEFORE PREPARE FOR NEW AND RESET
         If blnPrintDateTime And (Not blnDatePrinted) Then
@@ -1147,8 +1160,8 @@ Public Class clsTBALTGVTreeGridViewPrinter1
                     CurrentXTGV2 = LeftMargin
                 End If
                 blnDatePrinted = True
-                ' Here the date is drawn at a fixed vertical position rather than below the rows.
-                g.DrawString(DateTime.Now.ToString(), DateOnPageHeaderFont, Brushes.Black, CurrentXTGV2, 1099, DateFormat)
+                ' Here the date goes 35 units below the top of the line holding the last rows.
+                g.DrawString(DateTime.Now.ToString(), DateOnPageHeaderFont, Brushes.Black, CurrentXTGV2, Math.Max(CurrentYTGV1, CurrentYTGV2) + 35, DateFormat)
             End If
         End If
 
@@ -1219,12 +1232,14 @@ Public Class clsTBALTGVTreeGridViewPrinter1
 
 
             ' Clearing the caches here makes Calculate measure again for the next job. The
-            ' visible-row counters and mColumnPoint are not cleared here; DrawTGVRows clears them
-            ' after the last band.
+            ' visible-row counters are cleared too, as a page range can end the job early;
+            ' mColumnPoint is not cleared here; DrawTGVRows clears it after the last band.
             If Not TheMorePagesToPrintTGV1 Then
                 PageNumber = 0       ' Make current page number zero so that it prepares to print more pages
                 CurrentRowTGV1 = 0   ' Make current row zero so that it prepares to print more rows
                 CurrentRowTGV2 = 0   ' Make current row zero so that it prepares to print more rows
+                CurrentVisibleRowTGV1 = 0
+                CurrentVisibleRowTGV2 = 0
                 RowsHeightTGV1 = New List(Of Single)()
                 ColumnsWidthTGV1 = New List(Of Single)()
 
@@ -1676,6 +1691,10 @@ Public Class clsTBALTGVTreeGridViewPrinter1
                             End If
                         End If
                         If CInt(CurrentYTGV1) > PageHeight - TopMargin - BottomMargin - 30 Then
+                            If CurrentRowTGV2 < TheTreeGridView2.Rows.Count - 1 AndAlso TheTreeGridView2.Rows(CurrentRowTGV2).Visible Then
+                                CurrentRowTGV2 += 1
+                                CurrentVisibleRowTGV2 += 1
+                            End If
                             Return True
                         End If
                     End If
@@ -1699,6 +1718,10 @@ Public Class clsTBALTGVTreeGridViewPrinter1
                             End If
                         End If
                         If CInt(CurrentYTGV2) > PageHeight - TopMargin - BottomMargin - 30 Then
+                            If CurrentRowTGV1 < TheTreeGridView1.Rows.Count - 1 AndAlso TheTreeGridView1.Rows(CurrentRowTGV1).Visible Then
+                                CurrentRowTGV1 += 1
+                                CurrentVisibleRowTGV1 += 1
+                            End If
                             Return True
                         End If
                     End If
@@ -1735,6 +1758,7 @@ Public Class clsTBALTGVTreeGridViewPrinter1
 
         'PRINT TREEGRIDVIEW1 LAST ROW
         CurrentXTGV1 = LeftMargin
+        If TheTreeGridView1.Rows.Count > 0 Then
         TheFontTGV1 = TheTreeGridView1.Rows(TheTreeGridView1.Rows.Count - 1).DefaultCellStyle.Font
         If (TheFontTGV1 Is Nothing) Then
             TheFontTGV1 = TheTreeGridView1.DefaultCellStyle.Font
@@ -1771,10 +1795,12 @@ Public Class clsTBALTGVTreeGridViewPrinter1
             CurrentXPrevTGV1 += ColumnWidth1
             i1 += 1
         End While
+        End If
 
 
         'PRINT TREEGRIDVIEW2 LAST ROW
         CurrentXTGV2 = CurrentXTGV1
+        If TheTreeGridView2.Rows.Count > 0 Then
         TheFontTGV2 = TheTreeGridView2.Rows(TheTreeGridView2.Rows.Count - 1).DefaultCellStyle.Font
         If (TheFontTGV2 Is Nothing) Then
             TheFontTGV2 = TheTreeGridView2.DefaultCellStyle.Font
@@ -1808,6 +1834,7 @@ Public Class clsTBALTGVTreeGridViewPrinter1
             CurrentXTGV2 += ColumnWidth2
             i2 += 1
         End While
+        End If
 
         'PREPARE FOR NEW AND RESET
         CurrentRowTGV1 = 0

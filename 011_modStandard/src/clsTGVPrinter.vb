@@ -108,7 +108,7 @@ Public Class clSTGVPrinter
 
     ''' <summary>
     ''' Measures columns and rows and splits the visible columns into bands that each fit the
-    ''' printable width. The work is done only while PageNumber is still 0.
+    ''' printable width. The work is done only once, while no band has been built yet.
     ''' </summary>
     Private Sub Calculate(ByVal g As Graphics)
 
@@ -118,7 +118,7 @@ Public Class clSTGVPrinter
         TheHeaderSize = New SizeF
 
         ' PageNumber grows only in DrawHeader and only when paging is on.
-        If PageNumber = 0 Then
+        If mColumnPoints.Count = 0 Then
             TheDataGridViewWidth = 0
 
             For i As Integer = 0 To TheDataGridView.Columns.Count - 1
@@ -155,8 +155,9 @@ Public Class clSTGVPrinter
 
             Dim tempWidth As Single, tempColCount As Integer
             Dim tempColStart As Integer = 0
+            Dim dtOrder As DataTable = Me.prcFillColOrder
             For tempColCount = 0 To TheDataGridView.Columns.Count - 1
-                If TheDataGridView.Columns(tempColCount).Visible = True Then
+                If TheDataGridView.Columns(CInt(dtOrder.Rows(tempColCount).Item("ind"))).Visible = True Then
                     tempColStart = tempColCount
                     Exit For
                 End If
@@ -165,7 +166,7 @@ Public Class clSTGVPrinter
             ' If no column is visible, this stays at Columns.Count.
             Dim LastVisibleColumn As Integer = TheDataGridView.Columns.Count
             For tempColCount = TheDataGridView.Columns.Count - 1 To 0 Step -1
-                If TheDataGridView.Columns(tempColCount).Visible = True Then
+                If TheDataGridView.Columns(CInt(dtOrder.Rows(tempColCount).Item("ind"))).Visible = True Then
                     LastVisibleColumn = tempColCount + 1
                     Exit For
                 End If
@@ -179,17 +180,18 @@ Public Class clSTGVPrinter
             If TheDataGridViewWidth > FitWidth Then
                 tempWidth = 0
                 For tempColCount = 0 To TheDataGridView.Columns.Count - 1
-                    If TheDataGridView.Columns(tempColCount).Visible = True Then
-                        tempWidth += ColumnsWidth(tempColCount)
+                    Dim tempColIndex As Integer = CInt(dtOrder.Rows(tempColCount).Item("ind"))
+                    If TheDataGridView.Columns(tempColIndex).Visible = True Then
+                        tempWidth += ColumnsWidth(tempColIndex)
                         If tempWidth > FitWidth Then
-                            tempWidth -= ColumnsWidth(tempColCount)
+                            tempWidth -= ColumnsWidth(tempColIndex)
                             ' The band that just filled up is closed before the overflowing
                             ' column. That column then starts the next band with its own
                             ' width.
                             mColumnPoints.Add(New Integer() {tempColStart, LastVisibleColumn})
                             mColumnPointsWidth.Add(tempWidth)
                             tempColStart = tempColCount
-                            tempWidth = ColumnsWidth(tempColCount)
+                            tempWidth = ColumnsWidth(tempColIndex)
                         End If
                     End If
 
@@ -350,8 +352,8 @@ Public Class clSTGVPrinter
             CellRectangle = New RectangleF(ThePoint, CurrentY, CellWidth, RowHeaderHeight)
             g.DrawString(TheDataGridView.Columns(colHeader).HeaderText, _
                      HeaderFont, ForeColor, CellRectangle, ThePrintFormat)
-            ' Header cell borders follow RowHeadersBorderStyle.
-            If TheDataGridView.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then _
+            ' Header cell borders follow ColumnHeadersBorderStyle.
+            If TheDataGridView.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then _
                  g.DrawRectangle(pen, ThePoint, CurrentY, CellWidth, RowHeaderHeight)
 
             If Not Me.blnWrap Then
@@ -461,9 +463,7 @@ Public Class clSTGVPrinter
                 ' as full once CurrentY passes 850.
                 If CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 50 Then
 
-                    CurrentRow = CurrentRow + 2
-
-                    If blnPrintDateTime Then
+                    If blnPrintDateTime AndAlso CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 30 Then
                         Dim strCurDateTime As String
                         Dim StrFont As New Font("Times New Roman", 9, FontStyle.Regular, GraphicsUnit.Point)
                         CellFormat.Alignment = strAllAllignement
@@ -487,7 +487,10 @@ Public Class clSTGVPrinter
                     ' The page ends only once CurrentY also passes the higher limit (870 in
                     ' the example above). Between the two limits, rows keep printing on the
                     ' same page.
-                    If CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 30 Then Return True
+                    If CInt(CurrentY) > PageHeight - TopMargin - BottomMargin - 30 Then
+                        CurrentRow = CurrentRow + 1
+                        Return True
+                    End If
 
                 End If
             End If

@@ -151,7 +151,7 @@ Public Class clsTreeGridViewPrinter
 
     Private Sub Calculate(ByVal g As Graphics)
 
-        If PageNumber = 0 Then ' Just one time...
+        If mColumnPoints.Count = 0 Then ' Just one time...
         Dim TheCurrentFont As Font
             Dim TheCurrentCellStyle As DataGridViewCellStyle
 
@@ -194,16 +194,17 @@ Public Class clsTreeGridViewPrinter
             Dim intWidthEnd As Integer = TheTreeGridView.Columns.Count
             Dim intCurrentWidth As Single = 0
             Dim sngTempWidth As Single = 0
+            Dim dtOrder As DataTable = prcFillColOrder()
 
             For TempCount As Integer = 0 To TheTreeGridView.Columns.Count - 1
-                If TheTreeGridView.Columns(TempCount).Visible = True Then
+                If TheTreeGridView.Columns(CInt(dtOrder.Rows(TempCount).Item("Ind"))).Visible = True Then
                     intWidthStart = TempCount
                     Exit For
                 End If
             Next
             intWidthEnd = TheTreeGridView.Columns.Count
             For TempCount As Integer = TheTreeGridView.Columns.Count - 1 To 0 Step -1
-                If TheTreeGridView.Columns(TempCount).Visible = True Then
+                If TheTreeGridView.Columns(CInt(dtOrder.Rows(TempCount).Item("Ind"))).Visible = True Then
                     intWidthEnd = TempCount + 1
                     Exit For
                 End If
@@ -222,14 +223,15 @@ Public Class clsTreeGridViewPrinter
             If TheDataGridViewWidth > sngTempWidth Then
                 intCurrentWidth = 0
                 For ColumnCount As Integer = 0 To TheTreeGridView.Columns.Count - 1
-                    If TheTreeGridView.Columns(ColumnCount).Visible Then
-                        intCurrentWidth += ColumnsWidth(ColumnCount)
+                    Dim ColIndex As Integer = CInt(dtOrder.Rows(ColumnCount).Item("Ind"))
+                    If TheTreeGridView.Columns(ColIndex).Visible Then
+                        intCurrentWidth += ColumnsWidth(ColIndex)
                         If intCurrentWidth > sngTempWidth Then
-                            intCurrentWidth -= ColumnsWidth(ColumnCount)
+                            intCurrentWidth -= ColumnsWidth(ColIndex)
                             mColumnPoints.Add(New Integer() {intWidthStart, intWidthEnd})
                             mColumnPointsWidth.Add(intCurrentWidth)
                             intWidthStart = ColumnCount
-                            intCurrentWidth = ColumnsWidth(ColumnCount)
+                            intCurrentWidth = ColumnsWidth(ColIndex)
                         End If
                     End If
                     ' Kept one past the column just read, so when the next column overflows, the
@@ -385,7 +387,7 @@ Public Class clsTreeGridViewPrinter
             CurrentRF = New RectangleF(CurrentX, CurrentY, CurrentColumnWidth, RowHeaderHeight)
             g.DrawString(TheTreeGridView.Columns(ColumnHeader).HeaderText, TheCurrentFont, aBrushFC, CurrentRF, CurrentSF)
 
-            If TheTreeGridView.RowHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
+            If TheTreeGridView.ColumnHeadersBorderStyle <> DataGridViewHeaderBorderStyle.None Then
                 g.DrawRectangle(CurrentPen, CurrentX, CurrentY, CurrentColumnWidth, RowHeaderHeight)
             End If
 
@@ -527,10 +529,10 @@ Public Class clsTreeGridViewPrinter
                         AlignSF.Alignment = strAllAllignement
 
                         ' For Far, CurrentX stays at the right edge of the last column drawn, so
-                        ' the date ends there. Center uses half the printable width as the centre
-                        ' point.
+                        ' the date ends there. Center uses the middle of the printable area as the
+                        ' centre point.
                         If strAllAllignement = StringAlignment.Center Then
-                            CurrentX = (PageWidth - RightMargin - LeftMargin) / 2
+                            CurrentX = LeftMargin + (PageWidth - RightMargin - LeftMargin) / 2
                         ElseIf strAllAllignement = StringAlignment.Near Then
                             CurrentX = LeftMargin
                         End If
@@ -556,7 +558,7 @@ Public Class clsTreeGridViewPrinter
             AlignSF.Alignment = strAllAllignement
 
             If strAllAllignement = StringAlignment.Center Then
-                CurrentX = (PageWidth - RightMargin - LeftMargin) / 2
+                CurrentX = LeftMargin + (PageWidth - RightMargin - LeftMargin) / 2
             ElseIf strAllAllignement = StringAlignment.Near Then
                 CurrentX = LeftMargin
             End If
@@ -631,6 +633,12 @@ Public Class clsTreeGridViewPrinter
             Return blnResult
         Catch ex As Exception
             MessageBox.Show("Operation failed: " & ex.Message.ToString, Application.ProductName & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            PageNumber = 0
+            CurrentRow = 0
+            RowsHeight = New List(Of Single)
+            ColumnsWidth = New List(Of Single)
+            mColumnPoints = New List(Of Integer())
+            mColumnPointsWidth = New List(Of Single)
             Return False
         End Try
 

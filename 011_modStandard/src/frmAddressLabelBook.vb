@@ -156,6 +156,7 @@ Public Class frmAddressLabelBook
     End Sub
     Public Sub prcResetListBox()
         Dim introw As Integer
+        ReDim strReportTitle(lstGroup.Items.Count - 1)
         For introw = 0 To lstGroup.Items.Count - 1
             lstGroup.SetItemChecked(introw, False)
         Next introw
@@ -201,8 +202,8 @@ Public Class frmAddressLabelBook
         End Try
     End Sub
 
-    Private Sub rbtEmail_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtEmail.CheckedChanged
-        ' This handler is wired to rbtEmail only. It runs both when rbtEmail becomes checked and
+    Private Sub rbtEmail_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtEmail.CheckedChanged, rbtMobile.CheckedChanged
+        ' This handler is wired to rbtEmail and rbtMobile. It runs both when either becomes checked and
         ' when it loses its check to another button.
         If rbtEmail.Checked Or rbtMobile.Checked Then
             lstGroup.Visible = False
@@ -238,11 +239,14 @@ Public Class frmAddressLabelBook
                 blnChange = True
                 For rowInd As Integer = 0 To dt.Rows.Count - 1
                     dr = dt.Rows(rowInd)
-                    ' Each saved name must match a list item exactly, because FindStringExact
+                    ' Saved names that match no list item are skipped, because FindStringExact
                     ' returns -1 when nothing matches.
-                    lstGroup.SetItemChecked(lstGroup.FindStringExact(dr(0)), True)
-                    strReportTitle(rowInd) = dr(0)
-                    lblRepCap.Text = lblRepCap.Text & dr(0) & " wise "
+                    Dim intItemInd As Integer = lstGroup.FindStringExact(dr(0))
+                    If intItemInd <> -1 Then
+                        lstGroup.SetItemChecked(intItemInd, True)
+                        strReportTitle(rowInd) = dr(0)
+                        lblRepCap.Text = lblRepCap.Text & dr(0) & " wise "
+                    End If
                 Next rowInd
                 blnChange = False
             End If
@@ -478,14 +482,13 @@ Public Class frmAddressLabelBook
         Try
             If Not dt Is Nothing Then
                 intPrintFrom = Val(txtPrintFrom.Text)
-                ' This replaces the first PrintFrom-1 rows with blank rows so the first label
-                ' prints at position PrintFrom. The row count stays the same. Example: PrintFrom 3
-                ' blanks rows 0 and 1, and their data is not shifted down. Positions past the row
+                ' This inserts PrintFrom-1 blank rows at the top so the first label
+                ' prints at position PrintFrom. Example: PrintFrom 3 inserts two blank rows
+                ' and the data is shifted down. Positions past the row
                 ' count are skipped.
                 For intRowInd = 1 To intPrintFrom - 1
                     With dt.Rows
                         If intRowInd <= .Count Then
-                            .RemoveAt(intRowInd - 1)
                             Dim dr As DataRow = dt.NewRow
                             .InsertAt(dr, intRowInd - 1)
                         End If
@@ -527,7 +530,7 @@ Public Class frmAddressLabelBook
         Dim introw As Integer
         Dim drv As DataRowView
 
-        For introw = 0 To UBound(strReportTitle) - 1
+        For introw = 0 To UBound(strReportTitle)
             ' ItemCheck fires before the item's state changes, so GetItemChecked still returns the
             ' old state. If the item is unchecked, it is being checked, and its "Col" value goes
             ' into the first empty slot. If it is checked, it is being unchecked, and the matching
@@ -546,7 +549,7 @@ Public Class frmAddressLabelBook
         With lblRepCap
             .Text = ""
 
-            For introw = 0 To UBound(strReportTitle) - 1
+            For introw = 0 To UBound(strReportTitle)
                 If strReportTitle(introw) <> "" Then .Text = .Text & strReportTitle(introw) & " wise "
             Next
         End With

@@ -150,6 +150,7 @@ Public Class frmCheque
             Dragging = False
             ' Return the Cursor.
             Windows.Forms.Cursor.Clip = New Rectangle
+            Me.Cursor = Cursors.Default
             ' Finally, redraw the panel.
             sender.Invalidate()
         End If
@@ -416,6 +417,7 @@ Public Class frmCheque
         ' Positions are therefore in pixels at this screen's horizontal DPI, which is used for
         ' both axes.
         DpiX = grFX.DpiX
+        grFX.Dispose()
 
         ' Both rulers are 23 px in the designer, so these start at 23.
         dblWidth = RLeft.Width
@@ -450,7 +452,7 @@ Public Class frmCheque
     Public Function Convet(ByVal dbl As Double, ByVal unit As units)
         Select Case unit
             Case frmCheque.units.cm
-                Return (dbl * (DpiX / 3))
+                Return (dbl * (DpiX / 2.54))
             Case frmCheque.units.Inches
                 Return dbl * DpiX
             Case Else
@@ -716,7 +718,7 @@ Public Class frmCheque
                     ' back at 91.
                     .Top = intObj_Top + dblHeight
                     .Left = intObj_Left + dblWidth
-                    .Font = fntControls
+                    If strObj_FontName <> "" Then .Font = fntControls
                 End With
             End If
         Next
@@ -921,6 +923,9 @@ Public Class frmCheque
                 RemoveHandler ACPayee.MouseMove, AddressOf Me.MyMouseMove
                 RemoveHandler ACPayee.MouseUp, AddressOf Me.MyMouseUp
             ElseIf keyData = (Keys.Control Or Keys.U) Then
+                RemoveHandler ACPayee.MouseDown, AddressOf Me.MyMouseClick
+                RemoveHandler ACPayee.MouseMove, AddressOf Me.MyMouseMove
+                RemoveHandler ACPayee.MouseUp, AddressOf Me.MyMouseUp
                 AddHandler ACPayee.MouseDown, AddressOf Me.MyMouseClick
                 AddHandler ACPayee.MouseMove, AddressOf Me.MyMouseMove
                 AddHandler ACPayee.MouseUp, AddressOf Me.MyMouseUp
@@ -932,7 +937,7 @@ Public Class frmCheque
                     .RotatingAngle = Me.ACPayee.rotationAngle
                     .THeight = Me.ACPayee.Height
                     .TWidth = Me.ACPayee.Width
-                    .Location = New Point(Me.ACPayee.Top, Me.ACPayee.Left + Me.ACPayee.Width + 2)
+                    .Location = New Point(Me.ACPayee.Left + Me.ACPayee.Width + 2, Me.ACPayee.Top)
                     .ShowDialog()
 
                     Me.ACPayee.rotationAngle = .RotatingAngle
@@ -955,6 +960,9 @@ Public Class frmCheque
     ''' </summary>
     Private Sub PAID_TO_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles PAID_TO.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler PAID_TO.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler PAID_TO.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler PAID_TO.MouseUp, AddressOf Me.MyMouseUp
             AddHandler PAID_TO.MouseDown, AddressOf Me.MyMouseClick
             AddHandler PAID_TO.MouseMove, AddressOf Me.MyMouseMove
             AddHandler PAID_TO.MouseUp, AddressOf Me.MyMouseUp
@@ -967,6 +975,9 @@ Public Class frmCheque
 
     Private Sub Amount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Amount.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler Amount.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler Amount.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler Amount.MouseUp, AddressOf Me.MyMouseUp
             AddHandler Amount.MouseDown, AddressOf Me.MyMouseClick
             AddHandler Amount.MouseMove, AddressOf Me.MyMouseMove
             AddHandler Amount.MouseUp, AddressOf Me.MyMouseUp
@@ -979,6 +990,9 @@ Public Class frmCheque
 
     Private Sub AmountINWords_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles AmountINWords.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler AmountINWords.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler AmountINWords.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler AmountINWords.MouseUp, AddressOf Me.MyMouseUp
             AddHandler AmountINWords.MouseDown, AddressOf Me.MyMouseClick
             AddHandler AmountINWords.MouseMove, AddressOf Me.MyMouseMove
             AddHandler AmountINWords.MouseUp, AddressOf Me.MyMouseUp
@@ -991,6 +1005,9 @@ Public Class frmCheque
 
     Private Sub BearerCrossline_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles BearerCrossline.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler BearerCrossline.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler BearerCrossline.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler BearerCrossline.MouseUp, AddressOf Me.MyMouseUp
             AddHandler BearerCrossline.MouseDown, AddressOf Me.MyMouseClick
             AddHandler BearerCrossline.MouseMove, AddressOf Me.MyMouseMove
             AddHandler BearerCrossline.MouseUp, AddressOf Me.MyMouseUp
@@ -1003,6 +1020,9 @@ Public Class frmCheque
 
     Private Sub ChqDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ChqDate.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler ChqDate.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler ChqDate.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler ChqDate.MouseUp, AddressOf Me.MyMouseUp
             AddHandler ChqDate.MouseDown, AddressOf Me.MyMouseClick
             AddHandler ChqDate.MouseMove, AddressOf Me.MyMouseMove
             AddHandler ChqDate.MouseUp, AddressOf Me.MyMouseUp
@@ -1015,6 +1035,9 @@ Public Class frmCheque
 
     Private Sub SignDesig_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SignDesig.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler SignDesig.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler SignDesig.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler SignDesig.MouseUp, AddressOf Me.MyMouseUp
             AddHandler SignDesig.MouseDown, AddressOf Me.MyMouseClick
             AddHandler SignDesig.MouseMove, AddressOf Me.MyMouseMove
             AddHandler SignDesig.MouseUp, AddressOf Me.MyMouseUp
@@ -1027,6 +1050,9 @@ Public Class frmCheque
 
     Private Sub SignName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SignName.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler SignName.MouseDown, AddressOf Me.MyMouseClick
+            RemoveHandler SignName.MouseMove, AddressOf Me.MyMouseMove
+            RemoveHandler SignName.MouseUp, AddressOf Me.MyMouseUp
             AddHandler SignName.MouseDown, AddressOf Me.MyMouseClick
             AddHandler SignName.MouseMove, AddressOf Me.MyMouseMove
             AddHandler SignName.MouseUp, AddressOf Me.MyMouseUp

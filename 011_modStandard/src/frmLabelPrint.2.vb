@@ -479,7 +479,7 @@ Partial Public Class frmLabelPrint
 
     ''' <summary>
     ''' All values come from the backing fields, not from the text boxes, so the properties must be
-    ''' set before this is called. Any exception returns False without showing a message.
+    ''' set before this is called. Any exception shows the error and returns False.
     ''' </summary>
     Public Function fnInsertOrUpdateLabelDetails() As Boolean
         Try
@@ -517,7 +517,7 @@ Partial Public Class frmLabelPrint
                 fnInsertOrUpdateLabelDetails = .fnInsertOrUpdateLabelDetails
             End With
         Catch ex As Exception
-
+            modtd.prcHandleErrors(ex)
             fnInsertOrUpdateLabelDetails = False
         End Try
     End Function
@@ -664,6 +664,7 @@ Partial Public Class frmLabelPrint
         If Dragging Then
             Dragging = False
             Cursor.Clip = New Rectangle()
+            Me.Cursor = Cursors.Default
             sender.Invalidate()
         End If
     End Sub

@@ -24,8 +24,8 @@ Partial Public Class frmLabelPrint
         Dim Controlname As String
         Dim fontName As String
         Dim stySize As Single
-        ' This and objFont are declared outside the loop, so a row can inherit what an earlier row
-        ' left in them.
+        ' This and objFont are declared outside the loop and are set again for each row that needs
+        ' them.
         Dim styStyle As FontStyle
         Dim FontStyle As Integer
         Dim Top, Left As Integer
@@ -44,9 +44,8 @@ Partial Public Class frmLabelPrint
                     stySize = IIf(IsDBNull(.Item("Obj_FontSize")) = True, 0, .Item("Obj_FontSize"))
                     FontStyle = IIf(IsDBNull(.Item("Obj_FontStyle")) = True, 0, .Item("Obj_FontStyle"))
 
-                    ' The stored codes are the System.Drawing.FontStyle values 0, 1, 2, 4 and 8,
-                    ' and only one style is applied per row. Any other code, such as 3, leaves
-                    ' styStyle as the previous row set it, or Regular on the first row.
+                    ' The stored codes are System.Drawing.FontStyle values. A code that combines
+                    ' flags, such as 3, is converted to the matching combined style.
                     If FontStyle = 1 Then
                         styStyle = System.Drawing.FontStyle.Bold
                     ElseIf FontStyle = 2 Then
@@ -57,11 +56,11 @@ Partial Public Class frmLabelPrint
                         styStyle = System.Drawing.FontStyle.Strikeout
                     ElseIf FontStyle = 4 Then
                         styStyle = System.Drawing.FontStyle.Underline
+                    Else
+                        styStyle = CType(FontStyle, System.Drawing.FontStyle)
                     End If
 
-                    ' With no font name, objFont keeps the previous row's font. On the first row
-                    ' it stays Nothing, and assigning Nothing to a control's Font makes it take
-                    ' its parent's font.
+                    ' With no font name, no font is built and the control keeps its current font.
                     If fontName <> "" Then
                         objFont = New Drawing.Font(fontName, stySize, styStyle)
                     End If
@@ -76,7 +75,7 @@ Partial Public Class frmLabelPrint
                         ' example, 10 + 2.5 gives 12, and 11 + 2.5 gives 14.
                         .Top = Top + dblHeight
                         .Left = Left + dblWidth
-                        .Font = objFont
+                        If fontName <> "" Then .Font = objFont
                     End With
                 End If
             Else
@@ -100,6 +99,8 @@ Partial Public Class frmLabelPrint
                         styStyle = System.Drawing.FontStyle.Strikeout
                     ElseIf FontStyle = 4 Then
                         styStyle = System.Drawing.FontStyle.Underline
+                    Else
+                        styStyle = CType(FontStyle, System.Drawing.FontStyle)
                     End If
 
                     If fontName <> "" Then
@@ -112,7 +113,7 @@ Partial Public Class frmLabelPrint
                     With con(0)
                         .Top = Top + dblHeight
                         .Left = Left + dblWidth
-                        .Font = objFont
+                        If fontName <> "" Then .Font = objFont
                     End With
                 End If
             End If
@@ -421,10 +422,13 @@ Partial Public Class frmLabelPrint
     End Sub
 
     Private Sub Company_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Company.KeyDown
-        ' E attaches the three mouse handlers to this box and D detaches them. AddHandler does not
-        ' check for an existing copy, so each E press adds another set, and one D removes only one
-        ' set. The key still reaches the box as typed text.
+        ' E attaches the three mouse handlers to this box and D detaches them. E first removes any
+        ' set already attached, so only one set is ever attached. The key still reaches the box as
+        ' typed text.
         If (e.KeyCode = Keys.E) Then
+            RemoveHandler Company.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Company.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Company.MouseUp, AddressOf MyMouseUp
             AddHandler Company.MouseDown, AddressOf MyMouseClick
             AddHandler Company.MouseMove, AddressOf MyMouseMove
             AddHandler Company.MouseUp, AddressOf MyMouseUp
@@ -441,6 +445,9 @@ Partial Public Class frmLabelPrint
     ''' </summary>
     Private Sub Address_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Address.KeyDown
         If (e.KeyCode = Keys.E) Then
+            RemoveHandler Address.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Address.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Address.MouseUp, AddressOf MyMouseUp
             AddHandler Address.MouseDown, AddressOf MyMouseClick
             AddHandler Address.MouseMove, AddressOf MyMouseMove
             AddHandler Address.MouseUp, AddressOf MyMouseUp
@@ -480,6 +487,9 @@ Partial Public Class frmLabelPrint
     ''' </summary>
     Private Sub Tel_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Tel.KeyDown
         If (e.KeyCode = Keys.E) Then
+            RemoveHandler Tel.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Tel.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Tel.MouseUp, AddressOf MyMouseUp
             AddHandler Tel.MouseDown, AddressOf MyMouseClick
             AddHandler Tel.MouseMove, AddressOf MyMouseMove
             AddHandler Tel.MouseUp, AddressOf MyMouseUp
@@ -497,6 +507,9 @@ Partial Public Class frmLabelPrint
     ''' </summary>
     Private Sub Email_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Email.KeyDown
         If (e.KeyCode = Keys.E) Then
+            RemoveHandler Email.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Email.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Email.MouseUp, AddressOf MyMouseUp
             AddHandler Email.MouseDown, AddressOf MyMouseClick
             AddHandler Email.MouseMove, AddressOf MyMouseMove
             AddHandler Email.MouseUp, AddressOf MyMouseUp

@@ -62,24 +62,24 @@ Partial Public Class frmLabelPrint
                     ' Each assignment to txtWidth or txtHeight fires its TextChanged handler,
                     ' which rebuilds the label through prcNew. So prcNew runs once with the new
                     ' width and the old height, then again with both new values.
-                    txtWidth.Text = intChqWidth
-                    txtHeight.Text = intChqHeight
+                    txtWidth.Text = intChqWidth.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtHeight.Text = intChqHeight.ToString(Globalization.CultureInfo.InvariantCulture)
 
                     txtAddress.Text = strLbAddress
                     txtCompany.Text = strLbCompany
                     txtTelNo.Text = strLbCCTel
                     txtEmail.Text = strLbCCEmail
-                    txtTop.Text = dblLbTMargin
-                    txtBottom.Text = dblLbBMargin
-                    txtRight.Text = dblLbRTMargin
-                    txtLeft.Text = dblLbLtMargin
-                    txtSpace.Text = dblLbSpace
-                    txtsprows.Text = dblLbSpaceRows
+                    txtTop.Text = dblLbTMargin.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtBottom.Text = dblLbBMargin.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtRight.Text = dblLbRTMargin.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtLeft.Text = dblLbLtMargin.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtSpace.Text = dblLbSpace.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtsprows.Text = dblLbSpaceRows.ToString(Globalization.CultureInfo.InvariantCulture)
                 Else
                     ' With no saved layout row, the label size defaults to 8 by 3.6. These text
                     ' assignments also fire prcNew.
                     txtWidth.Text = 8
-                    txtHeight.Text = 3.6
+                    txtHeight.Text = "3.6"
                 End If
             End If
 
@@ -340,8 +340,8 @@ Partial Public Class frmLabelPrint
             Next
             ' These assignments already fire prcNew through TextChanged. The explicit call makes
             ' sure the final height and width are applied together.
-            txtHeight.Text = dth.Rows(0)("Height")
-            txtWidth.Text = dth.Rows(0)("Width")
+            txtHeight.Text = CDbl(dth.Rows(0)("Height")).ToString(Globalization.CultureInfo.InvariantCulture)
+            txtWidth.Text = CDbl(dth.Rows(0)("Width")).ToString(Globalization.CultureInfo.InvariantCulture)
             prcNew(Val(txtHeight.Text), Val(txtWidth.Text), units.Inches)
 
         Catch ex As Exception
@@ -582,12 +582,14 @@ Partial Public Class frmLabelPrint
     End Sub
 
     ''' <summary>
-    ''' E attaches the drag handlers and D detaches them. Every E press adds another subscription
-    ''' while a D press removes one, so after two E presses each mouse event runs the handlers twice
-    ''' until D is pressed twice.
+    ''' E attaches the drag handlers and D detaches them. An E press first removes any existing
+    ''' subscription, so each mouse event runs the handlers once and one D press stops dragging.
     ''' </summary>
     Private Sub ImportedOn_KeyDown(sender As Object, e As KeyEventArgs) Handles ImportedOn.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler ImportedOn.MouseDown, AddressOf MyMouseClick
+            RemoveHandler ImportedOn.MouseMove, AddressOf MyMouseMove
+            RemoveHandler ImportedOn.MouseUp, AddressOf MyMouseUp
             AddHandler ImportedOn.MouseDown, AddressOf MyMouseClick
             AddHandler ImportedOn.MouseMove, AddressOf MyMouseMove
             AddHandler ImportedOn.MouseUp, AddressOf MyMouseUp
@@ -600,6 +602,9 @@ Partial Public Class frmLabelPrint
 
     Private Sub PkdOn_KeyDown(sender As Object, e As KeyEventArgs) Handles PkdOn.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler PkdOn.MouseDown, AddressOf MyMouseClick
+            RemoveHandler PkdOn.MouseMove, AddressOf MyMouseMove
+            RemoveHandler PkdOn.MouseUp, AddressOf MyMouseUp
             AddHandler PkdOn.MouseDown, AddressOf MyMouseClick
             AddHandler PkdOn.MouseMove, AddressOf MyMouseMove
             AddHandler PkdOn.MouseUp, AddressOf MyMouseUp
@@ -612,6 +617,9 @@ Partial Public Class frmLabelPrint
 
     Private Sub Line1_KeyDown(sender As Object, e As KeyEventArgs) Handles Line1.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler Line1.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Line1.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Line1.MouseUp, AddressOf MyMouseUp
             AddHandler Line1.MouseDown, AddressOf MyMouseClick
             AddHandler Line1.MouseMove, AddressOf MyMouseMove
             AddHandler Line1.MouseUp, AddressOf MyMouseUp
@@ -624,6 +632,9 @@ Partial Public Class frmLabelPrint
 
     Private Sub Line2_KeyDown(sender As Object, e As KeyEventArgs) Handles Line2.KeyDown
         If e.KeyCode = Keys.E Then
+            RemoveHandler Line2.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Line2.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Line2.MouseUp, AddressOf MyMouseUp
             AddHandler Line2.MouseDown, AddressOf MyMouseClick
             AddHandler Line2.MouseMove, AddressOf MyMouseMove
             AddHandler Line2.MouseUp, AddressOf MyMouseUp

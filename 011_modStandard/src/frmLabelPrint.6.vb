@@ -13,12 +13,14 @@ Partial Public Class frmLabelPrint
 #End Region
 
     ''' <summary>
-    ''' Each E press adds another set of handlers and each D press removes one set, so presses must
-    ''' pair up to stop dragging.
+    ''' E attaches the drag handlers once, however often it is pressed, and D detaches them.
     ''' </summary>
     Private Sub Line3_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Line3.KeyDown
         If e.KeyCode = Keys.E Then
             '' Subscribe to mouse events
+            RemoveHandler Line3.MouseDown, AddressOf MyMouseClick
+            RemoveHandler Line3.MouseMove, AddressOf MyMouseMove
+            RemoveHandler Line3.MouseUp, AddressOf MyMouseUp
             AddHandler Line3.MouseDown, AddressOf MyMouseClick
             AddHandler Line3.MouseMove, AddressOf MyMouseMove
             AddHandler Line3.MouseUp, AddressOf MyMouseUp
@@ -208,15 +210,16 @@ Partial Public Class frmLabelPrint
 
     ''' <summary>
     ''' Old zoom 0 is the state that Cancel sets, and in that state nothing is rescaled. Otherwise
-    ''' the current value is forced to 2 so the zoom-out step lands on 1, and controls are divided
-    ''' by 2 from their present size.
+    ''' the zoom is stepped out one level at a time until it reaches 1, rescaling the controls at
+    ''' each step.
     ''' </summary>
     Private Sub setzoomTo1()
         If dblOldZoomValue = 0 Then
             Exit Sub
         End If
-        dblCurrentZoomValue = 2
-        Zoom(False)
+        Do While dblCurrentZoomValue > 1
+            Zoom(False)
+        Loop
 
     End Sub
 

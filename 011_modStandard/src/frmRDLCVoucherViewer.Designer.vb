@@ -27,7 +27,7 @@ Partial Class frmRDLCVoucherViewer
         Me.RV.Dock = System.Windows.Forms.DockStyle.Fill
         Me.RV.Location = New System.Drawing.Point(0, 0)
         Me.RV.Name = "RV"
-        Me.RV.ProcessingMode = Microsoft.Reporting.WinForms.ProcessingMode.Remote
+        Me.RV.ProcessingMode = Microsoft.Reporting.WinForms.ProcessingMode.Local
         Me.RV.Size = New System.Drawing.Size(511, 432)
         Me.RV.TabIndex = 0
         '

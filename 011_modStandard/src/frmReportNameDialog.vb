@@ -179,7 +179,11 @@ Public Class frmReportNameDialog
                 ' A failed report save skips the mapping and returns False.
                 If modtd.prcSaveReportSet(intId, txtReportName.Text, strMenuTag, strInstance, dtSelection) Then
                     blnSave = fnSaveReportSet(intId)
-                    MessageBox.Show(Ml.fnReportNameSavedSuccessfully(), modtd.pbstrConfirmation, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    If blnSave Then
+                        MessageBox.Show(Ml.fnReportNameSavedSuccessfully(), modtd.pbstrConfirmation, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        MessageBox.Show(Ml.fnRecordNotSave(), modtd.pbstrErrorCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End If
                 Else
                     blnSave = False
                     MessageBox.Show(Ml.fnRecordNotSave(), modtd.pbstrErrorCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -209,6 +213,9 @@ Public Class frmReportNameDialog
             End If
 
             dtRs = fnGetReportSetDtl(.Id)
+            If dtRs.Columns.Count = 0 Then
+                Return False
+            End If
             If dtRs.Rows.Count > 0 Then
                 ' The new entry goes at the end of the set. For example, 3 existing rows give
                 ' OrderNo 4, and an empty set gives 1.

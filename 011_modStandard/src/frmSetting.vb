@@ -75,10 +75,11 @@ Public Class frmSetting
     End Sub
 
     Private Sub prcGetForm()
-        ' Text converts implicitly to Integer here.
-        intRotatingAngle = txtRA.Text
-        intWidth = txtW.Text
-        intHeight = txth.Text
+        ' Text is parsed to Integer here; a box that does not parse keeps the previous value.
+        Dim intValue As Integer
+        If Integer.TryParse(txtRA.Text, intValue) Then intRotatingAngle = intValue
+        If Integer.TryParse(txtW.Text, intValue) Then intWidth = intValue
+        If Integer.TryParse(txth.Text, intValue) Then intHeight = intValue
 
     End Sub
 

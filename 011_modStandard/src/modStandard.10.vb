@@ -24,7 +24,7 @@ Partial Public Class modStandard
     Public Function FormatNUM(ByVal A As Double, ByVal D As Integer) As Double
 
         Dim StrNum As String
-        StrNum = CStr(Format(A, fnGetDecFormat(10)))
+        StrNum = CStr(A.ToString(CStr(fnGetDecFormat(10)), System.Globalization.CultureInfo.InvariantCulture))
         Dim StrResult As String
 
         If InStr(StrNum, ".") > 0 Then
@@ -33,7 +33,7 @@ Partial Public Class modStandard
             StrResult = Mid(StrNum, 1, InStr(StrNum, ".") - 1) & Mid(StrNum, InStr(StrNum, "."), D + 1)
         End If
 
-        FormatNUM = CDbl(StrResult)
+        FormatNUM = Double.Parse(StrResult, System.Globalization.CultureInfo.InvariantCulture)
 
     End Function
     Public Function fnGetOpenFileDigForbackup() As String

@@ -92,7 +92,7 @@ Partial Public Class modStandard
             Case 1
                 ' Single digits take their word straight from the table. Zero remainders are
                 ' skipped by every larger case, so Zero appears only when the whole value is 0.
-                strTemp = strfigures(x)
+                strTemp = strfigures(strNum)
             Case 2
                 ' The units word is only added when the tens digit is two or more. Teens are
                 ' replaced below, and a zero unit leaves round tens as just Forty, Fifty and so
@@ -293,7 +293,7 @@ Partial Public Class modStandard
 
         Select Case Len(strNum)
             Case 1
-                strTemp = strfigures(x)
+                strTemp = strfigures(strNum)
             Case 2
                 If Int(Strings.Right(strNum, 1)) > 0 And Strings.Left(strNum, 1) > 1 Then
                     stcNum = Int(Strings.Right(strNum, 1))

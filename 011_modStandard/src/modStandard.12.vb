@@ -42,13 +42,14 @@ Partial Public Class modStandard
         navDt.Columns.Add("NAv_Date", GetType(Long))
         navDt.Columns.Add("Nav_Rate", GetType(Double))
 
+        Try
         Do Until objreader.EndOfStream
             NAvRow = Trim(objreader.ReadLine)
             ' Blank lines and lines ending in "DATE" (any case) are skipped as headers.
             If Len(Trim(NAvRow)) > 0 And (UCase(Microsoft.VisualBasic.Right(Trim(NAvRow), 4)) <> UCase("DATE")) Then
                 Dim strarr() As String
                 strarr = Split(Trim(NAvRow), ";")
-                If UBound(strarr) >= 4 Then
+                If UBound(strarr) >= 7 Then
                     NAv_ScriptCode = strarr(0)
                     ' Val reads only a leading number, so a non-numeric rate gives 0 and the row
                     ' is still added.
@@ -67,8 +68,9 @@ Partial Public Class modStandard
                 End If
             End If
         Loop
-
+        Finally
         objreader.Close()
+        End Try
         Return navDt
     End Function
 
@@ -370,6 +372,7 @@ Partial Public Class modStandard
                 .ShowDialog()
                 .Select()
             End With
+            Return True
         Catch ex As Exception
             prcHandleErrors(ex)
         End Try
@@ -656,7 +659,7 @@ Partial Public Class modStandard
                 If Not AdressDtl.Rows.Count > 0 Then
                     Return signaturestr
                 End If
-                If AdressDtl.Rows(0).Item(0) <> "" Then
+                If Not IsDBNull(AdressDtl.Rows(0).Item(0)) AndAlso AdressDtl.Rows(0).Item(0) <> "" Then
                     signaturestr = signaturestr + IIf(IsDBNull(AdressDtl.Rows(0).Item(0)), "", AdressDtl.Rows(0).Item(0))
                 End If
 
@@ -690,7 +693,7 @@ Partial Public Class modStandard
                     ' The first and last columns are skipped; with six columns, columns 1 to 4 are
                     ' joined, each with a leading space. An error returns whatever had been built.
                     For colcount = 1 To AdressDtl.Columns.Count - 2
-                        If AdressDtl.Rows(0).Item(colcount) <> "" Then
+                        If Not IsDBNull(AdressDtl.Rows(0).Item(colcount)) AndAlso AdressDtl.Rows(0).Item(colcount) <> "" Then
                             signaturestr = signaturestr + " " + IIf(IsDBNull(AdressDtl.Rows(0).Item(colcount)), "", AdressDtl.Rows(0).Item(colcount))
                         End If
                     Next
@@ -725,7 +728,7 @@ Partial Public Class modStandard
                     ' The last column is skipped. Column 1 is both appended as text and used as
                     ' the href of an empty underlined link.
                     For colcount = 0 To dtSignaturebloc.Columns.Count - 2
-                        If dtSignaturebloc.Rows(0).Item(colcount) <> "" Then
+                        If Not IsDBNull(dtSignaturebloc.Rows(0).Item(colcount)) AndAlso dtSignaturebloc.Rows(0).Item(colcount) <> "" Then
                             signaturestr = signaturestr + IIf(IsDBNull(dtSignaturebloc.Rows(0).Item(colcount)), "", dtSignaturebloc.Rows(0).Item(colcount))
                             If colcount = 1 Then
                                 strimagepath = IIf(IsDBNull(dtSignaturebloc.Rows(0).Item(colcount)), "", dtSignaturebloc.Rows(0).Item(colcount))

@@ -79,21 +79,25 @@ Partial Public Class modStandard
     End Enum
 
     ''' <summary>
-    ''' Opens csvFile in a new Excel instance and saves it as .xlsx at excelFile. Failures only
-    ''' reach the console, and excelFile is returned either way.
+    ''' Opens csvFile in a new Excel instance and saves it as .xlsx at excelFile. Failures are
+    ''' written to the console and rethrown; excelFile is returned on success.
     ''' </summary>
     Public Function ConvertCsvToExcel(ByVal csvFile As String, ByVal excelFile As String)
         Dim xlApp As New Excel.Application()
+        Dim xlWorkbooks As Excel.Workbooks = Nothing
         Dim xlWorkbook As Excel.Workbook = Nothing
+        Dim xlSheets As Excel.Sheets = Nothing
         Dim xlWorksheet As Excel.Worksheet = Nothing
         Dim workbookClosed As Boolean = False
         Dim appQuit As Boolean = False
 
         Try
             ' Open the CSV file
-            xlWorkbook = xlApp.Workbooks.Open(csvFile)
+            xlWorkbooks = xlApp.Workbooks
+            xlWorkbook = xlWorkbooks.Open(csvFile)
             ' Excel sheet indexes start at 1, so this is the first sheet.
-            xlWorksheet = xlWorkbook.Sheets(1)
+            xlSheets = xlWorkbook.Sheets
+            xlWorksheet = xlSheets(1)
 
             ' Save as XLSX
             xlWorkbook.SaveAs(excelFile, Global.Excel.XlFileFormat.xlOpenXMLWorkbook, Type.Missing, Type.Missing, Type.Missing, Type.Missing, 1, Type.Missing, Type.Missing, Type.Missing, Type.Missing)
@@ -109,6 +113,7 @@ Partial Public Class modStandard
             Console.WriteLine("Conversion successful: " & excelFile)
         Catch ex As Exception
             Console.WriteLine("Error: " & ex.Message)
+            Throw
         Finally
             ' Release COM objects
             If xlWorkbook IsNot Nothing AndAlso Not workbookClosed Then
@@ -117,10 +122,12 @@ Partial Public Class modStandard
             If xlApp IsNot Nothing AndAlso Not appQuit Then
                 xlApp.Quit()
             End If
-            ' Worksheet, then workbook, then application: children are released before their
-            ' parent.
+            ' Worksheet, sheets, workbook, workbooks, then application: children are released
+            ' before their parent.
             ReleaseObject(xlWorksheet)
+            ReleaseObject(xlSheets)
             ReleaseObject(xlWorkbook)
+            ReleaseObject(xlWorkbooks)
             ReleaseObject(xlApp)
         End Try
         Return excelFile

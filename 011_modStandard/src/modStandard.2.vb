@@ -50,7 +50,7 @@ Partial Public Class modStandard
     End Property
     Public ReadOnly Property Application() As String
         Get
-            Return pbstrPettyCash
+            Return pbstrApplication
         End Get
     End Property
     Public ReadOnly Property Increase() As String
@@ -561,7 +561,7 @@ Partial Public Class modStandard
                             If Not IsDBNull(DGV.Item(intCtr, intCtr2).Value) Then
                                 lBody(intCtr2, intCol) = Format(DGV.Item(intCtr, intCtr2).Value, "dd-MMM-yyyy")
                             Else
-                                DGV.Item(intCtr, intCtr2).Value = ""
+                                lBody(intCtr2, intCol) = Nothing
                             End If
                         ElseIf DGV.Columns(intCtr).ValueType Is GetType(System.Boolean) Then
                             If DGV.Item(intCtr, intCtr2).Value = True Then

@@ -77,7 +77,7 @@ Partial Public Class modStandard
             Return pbintTExpenceID
         ElseIf UCase(strFAType) = UCase(pbStrPIncome) Or UCase(strFAType) = UCase(pbStrShortPIncome) Then
             Return pbintPIncomeID
-        ElseIf UCase(strFAType) = UCase(pbStrPExpence) Or UCase(strFAType) = UCase(pbStrPExpence) Then
+        ElseIf UCase(strFAType) = UCase(pbStrPExpence) Or UCase(strFAType) = UCase(pbStrShortPExpence) Then
             Return pbintPExpenceID
         End If
     End Function
@@ -272,7 +272,7 @@ Partial Public Class modStandard
                         Else 'for elements other than first one and with flagforDot is pointing to last element
 
                             If lastChar = "." Then
-                                strData = strData & UCase(Mid(Trim(sArr(intloop)), 1, 1)) & Mid(Trim(sArr(intloop)), 2)
+                                strData = strData & UCase(Mid(Trim(sArr(intloop)), 1, 1)) & Mid(Trim(sArr(intloop)), 2) & "."
                             Else
                                 strData = strData & UCase(Mid(Trim(sArr(intloop)), 1, 1)) & Mid(Trim(sArr(intloop)), 2) & ". "
                             End If
@@ -320,7 +320,7 @@ Partial Public Class modStandard
                     Dim xlWB As Excel.Workbook
                     xlWB = xlApp.Workbooks.Open(strOutputFileName)
                     xlApp.Visible = True
-                    xlApp.WindowState = xlApp.XlWindowState.xlMaximized
+                    xlApp.WindowState = Global.Excel.XlWindowState.xlMaximized
                     xlWB.Activate()
                     xlWB.PrintPreview()
                 Catch exp As Exception

@@ -29,17 +29,14 @@ End Enum
 #End Region
 
 #Region "Application"
+Public Enum XlWindowState
+    xlMaximized = -4137
+End Enum
+
 ''' <summary>
 ''' One Excel instance; New opens none (no program runs here).
 ''' </summary>
 Public Class Application
-    ''' <summary>
-    ''' Nested so that callers can write xlApp.XlWindowState.xlMaximized.
-    ''' </summary>
-    Public Enum XlWindowState
-        xlMaximized = -4137
-    End Enum
-
     Public ReadOnly Property Workbooks As New Workbooks
     Public Property Visible As Boolean
     Public Property WindowState As XlWindowState

@@ -156,6 +156,7 @@ Partial Public Class modStandard
 
                 MyPrintPreviewDialog.Document = MyPrintDocument
                 MyPrintPreviewDialog.ShowDialog()
+                MyPrintPreviewDialog.Dispose()
             End If
 
 
@@ -550,7 +551,7 @@ Partial Public Class modStandard
 
     ''' <summary>
     ''' At least one cell must be selected, or SelectedCells(0) throws. Every column between the
-    ''' first and last selected cells' columns is checked. For example, selecting cells in columns 2
+    ''' outermost selected cells' columns is checked. For example, selecting cells in columns 2
     ''' and 6 restores columns 3 to 5 if they are marked "Hidden".
     ''' </summary>
     Public Sub ShowColumns(ByVal Dgv As System.Windows.Forms.DataGridView)
@@ -560,6 +561,10 @@ Partial Public Class modStandard
             Dim iColumn2 As Integer = .SelectedCells(Dgv.SelectedCells.Count - 1).ColumnIndex
             Dim ColFrom As Integer = Math.Min(iColumn1, iColumn2)
             Dim ColTo As Integer = Math.Max(iColumn1, iColumn2)
+            For Each cell As DataGridViewCell In .SelectedCells
+                ColFrom = Math.Min(ColFrom, cell.ColumnIndex)
+                ColTo = Math.Max(ColTo, cell.ColumnIndex)
+            Next
             For ColumnIndex = ColFrom To ColTo
                 Dim Column As System.Windows.Forms.DataGridViewColumn = Dgv.Columns(ColumnIndex)
                 If Column.Tag = "Hidden" Then

@@ -218,6 +218,10 @@ Partial Public Class modStandard
             ' hidden columns 3 and 4. Selection order is not sorted, hence Min/Max.
             Min = Math.Min(intStCol, intEndCol)
             Max = Math.Max(intStCol, intEndCol)
+            For i = 0 To .SelectedCells.Count - 1
+                Min = Math.Min(Min, .SelectedCells(i).ColumnIndex)
+                Max = Math.Max(Max, .SelectedCells(i).ColumnIndex)
+            Next
             For i = Min To Max
                 With Dgv.Columns(i)
                     If .Tag = "Hidden" Then
@@ -390,7 +394,7 @@ Partial Public Class modStandard
     Public Function ValidateEmail(ByVal email As String)
         ' Accepts word characters, with '-', '+', '.' or an apostrophe between parts, before the
         ' @. After the @ it needs at least one dotted suffix.
-        Return match(email, "\w+([-+.']\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*")
+        Return match(email, "^\w+([-+.']\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*\z")
     End Function
     Public Function ValidateUrl(ByVal internetUrl As String)
         ' Only http and https are accepted. The optional path allows spaces and the characters
@@ -554,7 +558,6 @@ Partial Public Class modStandard
                                 Help.ShowHelp(instHelp, strAppPath, HelpNavigator.Topic, "ppHelp.chm::/Pages/" & PageName)
                             End If
                         Else
-                            instHelp = New SelviLia.frmMain(pbstrhelpPath & "default.htm")
                             If Tempfilename.ToUpper = "PBHELP.CHM" Then
                                 Help.ShowHelp(instHelp, strAppPath, HelpNavigator.Topic, "pbHelp.chm::/Pages/" & PageName)
                             ElseIf Tempfilename.ToUpper = "PFHELP.CHM" Then
@@ -566,7 +569,7 @@ Partial Public Class modStandard
                             End If
                         End If
                         ' Show runs only when the previous viewer had been disposed. Otherwise the
-                        ' new instance is brought to the front.
+                        ' existing viewer is brought to the front.
                         If closeNow Then
                             instHelp.Show()
                         Else

@@ -15,6 +15,7 @@ Partial Public Class modStandard
                     ByVal strEndRange As String, _
                     ByVal Dgv As DataGridView, _
                     ByVal xlRep As Excel.Application)
+        xlRep = Nothing
         Try
             Dim fls As New Scripting.FileSystemObject
             Dim xlBook As Excel.Workbook
@@ -101,6 +102,15 @@ Partial Public Class modStandard
             End With
 
         Catch ex As Exception
+            If xlRep IsNot Nothing Then
+                Try
+                    xlRep.DisplayAlerts = False
+                    xlRep.Quit()
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlRep)
+                Catch
+                End Try
+                xlRep = Nothing
+            End If
             prcHandleErrors(ex)
         End Try
     End Sub
@@ -157,11 +167,11 @@ Partial Public Class modStandard
         ' When strname is given it takes precedence and intindex is ignored.
         If strname <> "" Then
             For coutrow As Integer = 0 To dtAutoComplete.Rows.Count - 1
-                aryauto(coutrow) = dtAutoComplete.Rows(coutrow).Item(strname)
+                aryauto(coutrow) = dtAutoComplete.Rows(coutrow).Item(strname).ToString()
             Next
         Else
             For coutrow As Integer = 0 To dtAutoComplete.Rows.Count - 1
-                aryauto(coutrow) = dtAutoComplete.Rows(coutrow).Item(intindex)
+                aryauto(coutrow) = dtAutoComplete.Rows(coutrow).Item(intindex).ToString()
             Next
         End If
 
@@ -212,8 +222,8 @@ Partial Public Class modStandard
                     If .Visible = True Then
                         .Width = .Width
                     Else
-                        ' Hidden columns get zero width after fitting, so they take no space.
-                        .Width = 0
+                        ' Hidden columns get the minimum width after fitting; being hidden, they take no space.
+                        .Width = .MinimumWidth
                     End If
                     .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
                 End With
@@ -389,12 +399,10 @@ Partial Public Class modStandard
                     Dim numVal As Double = 0.0
 
                     If dgv.Rows(i).Cells(i2).Value IsNot Nothing Then
-                        ' The Boolean check reads the DataTable column at the same index as the
-                        ' grid column, so it assumes grid columns and table columns share
-                        ' positions. Boolean values are written as YES/NO text rather than
-                        ' TRUE/FALSE.
-                        If colTypes IsNot Nothing AndAlso i2 < colTypes.Columns.Count AndAlso
-                       colTypes.Columns(i2).DataType Is GetType(Boolean) Then
+                        ' The Boolean check reads the DataTable column the grid column is bound to.
+                        ' Boolean values are written as YES/NO text rather than TRUE/FALSE.
+                        If colTypes IsNot Nothing AndAlso colTypes.Columns.Contains(dgv.Columns(i2).DataPropertyName) AndAlso
+                       colTypes.Columns(dgv.Columns(i2).DataPropertyName).DataType Is GetType(Boolean) AndAlso Not IsDBNull(dgv.Rows(i).Cells(i2).Value) Then
                             cellStr = If(CBool(dgv.Rows(i).Cells(i2).Value), "YES", "NO")
                         ElseIf TypeOf dgv.Rows(i).Cells(i2).Value Is DateTime Then
                             Dim dt As DateTime = Convert.ToDateTime(dgv.Rows(i).Cells(i2).Value)

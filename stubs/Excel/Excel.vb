@@ -40,6 +40,7 @@ Public Class Application
     Public ReadOnly Property Workbooks As New Workbooks
     Public Property Visible As Boolean
     Public Property WindowState As XlWindowState
+    Public Property DisplayAlerts As Boolean
 
     Public Sub Quit()
     End Sub

@@ -135,7 +135,7 @@ Partial Public Class modStandard
 
                     If dgv.Rows(lngRowCnt).Cells(lngDatacol).Value IsNot Nothing Then
                         ' Datatype of Boolean Column =Check Box
-                        If dtbl IsNot Nothing AndAlso lngDatacol < dtbl.Columns.Count AndAlso dtbl.Columns(lngDatacol).DataType Is GetType(Boolean) Then
+                        If dtbl IsNot Nothing AndAlso dtbl.Columns.Contains(dgv.Columns(lngDatacol).DataPropertyName) AndAlso dtbl.Columns(dgv.Columns(lngDatacol).DataPropertyName).DataType Is GetType(Boolean) AndAlso Not IsDBNull(dgv.Rows(lngRowCnt).Cells(lngDatacol).Value) Then
                             value = If(CBool(dgv.Rows(lngRowCnt).Cells(lngDatacol).Value), "YES", "NO")
 
                             '' Datatype of DateTime Column =Popup(Calander)
@@ -191,9 +191,9 @@ Partial Public Class modStandard
         Try
             instSendMail = Nothing
             instSendMail = New frmSendMail(Me)
-            ' In server mode the attachment is replaced by its server path, which always ends in
+            ' In server mode a .pdf attachment is replaced by its server path, which always ends in
             ' .pdf.
-            If blnPdfOnServer = True Then
+            If blnPdfOnServer = True AndAlso strAttachment.ToLower.EndsWith(".pdf") Then
                 strAttachment = fngetServerFilePath(strAttachment)
             End If
             With Me.instSendMail

@@ -214,12 +214,12 @@ Partial Public Class modStandard
                             Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
                             Dim formType As Type = f.GetType()
                             ' The value is "pre©part1©part2©part3©post". With fewer than three
-                            ' parts, Exit For ends the whole loop, so later rows are not applied.
+                            ' parts, this row is skipped and later rows are still applied.
                             ' Three or four parts throw on the missing index, and only this row is
                             ' skipped.
                             arrSetting = Split(strValue, "©")
                             If UBound(arrSetting) < 2 Then
-                                Exit For
+                                Continue For
                             End If
                             strPreMethod = CStr(arrSetting(0))
                             If Trim(strPreMethod) <> "" Then
@@ -278,7 +278,7 @@ Partial Public Class modStandard
     ''' </summary>
     Public Function fnGetRecorSetName(ByVal strMenutag As String) As String
         Dim objReportSet As New LibBLPP.clsBLReportSet
-        Dim frmInput As New frmInputDialog("Create new record set", "Record Set", False, "Please Enter valid data")
+        Using frmInput As New frmInputDialog("Create new record set", "Record Set", False, "Please Enter valid data")
         Dim blnValid As Boolean = False
         Dim objMessages As New libMessages.Personalpack.Messages.clsMessages
         Do While Not blnValid
@@ -295,6 +295,7 @@ Partial Public Class modStandard
                 End If
             End With
         Loop
+        End Using
         Return ""
     End Function
 

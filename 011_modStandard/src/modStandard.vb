@@ -382,8 +382,8 @@ Partial Public Class modStandard
         Dim tempStr As String = ""
 
         Select Case a
-            Case EntryType.Activity : tempStr = strMaster
-            Case EntryType.Master : tempStr = strActivity
+            Case EntryType.Activity : tempStr = strActivity
+            Case EntryType.Master : tempStr = strMaster
         End Select
 
         Return tempStr

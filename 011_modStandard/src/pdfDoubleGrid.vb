@@ -251,11 +251,13 @@ Public Class pdfDoubleGrid
 
             doc.Open()
             If Me.DgvOrientation = Orientation.Vertical Then
-                doc.Add(Me.prcaddTable())
+                Dim tblTop As iTextSharp.text.Table = Me.prcaddTable()
+                If tblTop IsNot Nothing Then doc.Add(tblTop)
                 ' An empty chunk goes between the two stacked tables.
                 Dim chkSpace As iTextSharp.text.Chunk = New iTextSharp.text.Chunk("")
                 doc.Add(chkSpace)
-                doc.Add(Me.prcaddTable1())
+                Dim tblBottom As iTextSharp.text.Table = Me.prcaddTable1()
+                If tblBottom IsNot Nothing Then doc.Add(tblBottom)
             Else
                 ' The outer single row splits the page in proportion to each grid's visible column
                 ' width. Example: 400 and 300 give about 57% and 43%.
@@ -270,8 +272,10 @@ Public Class pdfDoubleGrid
                 tdoc.Cellpadding = 0
                 tdoc.Cellspacing = 0
                 tdoc.BorderColor = BorderCol
-                tdoc.InsertTable(Me.prcaddTable(), 0, 0)
-                tdoc.InsertTable(Me.prcaddTable1(), 0, 1)
+                Dim tblLeft As iTextSharp.text.Table = Me.prcaddTable()
+                If tblLeft IsNot Nothing Then tdoc.InsertTable(tblLeft, 0, 0)
+                Dim tblRight As iTextSharp.text.Table = Me.prcaddTable1()
+                If tblRight IsNot Nothing Then tdoc.InsertTable(tblRight, 0, 1)
 
                 doc.Add(tdoc)
             End If
@@ -480,6 +484,8 @@ Public Class pdfDoubleGrid
     ''' data1.Columns is read without a check.
     ''' </summary>
     Private Sub prcsetArrVisiblecol()
+        Me.PageWidth = 0
+        Me.PageWidth1 = 0
         Dim dt As New DataTable
         Dim arrC As DataColumnCollection = dt.Columns
         arrC.Add(New DataColumn("ind", GetType(Long)))
@@ -498,8 +504,8 @@ Public Class pdfDoubleGrid
                     .Item("Ind") = i
                     .Item("DispInd") = Me.data.Columns(i).DisplayIndex
                     .Item("ColName") = Me.data.Columns(i).Name
-                    ' PageWidth is only ever added to and starts at zero on a new instance, so it
-                    ' holds the width sum of every pass made on this object.
+                    ' PageWidth is reset to zero at the start of each pass, so it holds the
+                    ' width sum of this pass only.
                     Me.PageWidth += Me.data.Columns(i).Width
                 End With
                 dt.Rows.Add(r)
@@ -603,10 +609,12 @@ Public Class pdfDoubleGrid
 
             doc.Open()
             If Me.DgvOrientation = Orientation.Vertical Then
-                doc.Add(Me.prcaddTableTgv())
+                Dim tblTop As iTextSharp.text.Table = Me.prcaddTableTgv()
+                If tblTop IsNot Nothing Then doc.Add(tblTop)
                 Dim chkSpace As iTextSharp.text.Chunk = New iTextSharp.text.Chunk("")
                 doc.Add(chkSpace)
-                doc.Add(Me.prcaddTableTgv1())
+                Dim tblBottom As iTextSharp.text.Table = Me.prcaddTableTgv1()
+                If tblBottom IsNot Nothing Then doc.Add(tblBottom)
             Else
                 Dim TheWidths() As Single = New Single(1) {}
                 TheWidths(0) = Me.PageWidth
@@ -618,8 +626,10 @@ Public Class pdfDoubleGrid
                 tdoc.Cellpadding = 0
                 tdoc.Cellspacing = 0
                 tdoc.BorderColor = BorderCol
-                tdoc.InsertTable(Me.prcaddTableTgv(), 0, 0)
-                tdoc.InsertTable(Me.prcaddTableTgv1(), 0, 1)
+                Dim tblLeft As iTextSharp.text.Table = Me.prcaddTableTgv()
+                If tblLeft IsNot Nothing Then tdoc.InsertTable(tblLeft, 0, 0)
+                Dim tblRight As iTextSharp.text.Table = Me.prcaddTableTgv1()
+                If tblRight IsNot Nothing Then tdoc.InsertTable(tblRight, 0, 1)
 
                 doc.Add(tdoc)
             End If
@@ -820,6 +830,8 @@ Public Class pdfDoubleGrid
     ''' Same as prcsetArrVisiblecol, but reads both tree grids through their DataGridView members.
     ''' </summary>
     Private Sub prcsetArrVisiblecolTgv()
+        Me.PageWidth = 0
+        Me.PageWidth1 = 0
         Dim dt As New DataTable
         Dim arrC As DataColumnCollection = dt.Columns
         arrC.Add(New DataColumn("ind", GetType(Long)))

@@ -119,7 +119,7 @@ Public Class pdfTBalanceGrid
         Try
             prcSetUpDocumentTGV()
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -225,10 +225,12 @@ Public Class pdfTBalanceGrid
             ' Vertical stacks the two grids. The empty chunk separates the first table from the
             ' second.
             If DgvOrientation = Orientation.Vertical Then
-                doc.Add(prcaddTableTgv())
+                Dim tbl As iTextSharp.text.Table = prcaddTableTgv()
+                If tbl IsNot Nothing Then doc.Add(tbl)
                 Dim newblank As New Chunk("")
                 doc.Add(newblank)
-                doc.Add(prcaddTableTgv1())
+                tbl = prcaddTableTgv1()
+                If tbl IsNot Nothing Then doc.Add(tbl)
             Else
                 ' Horizontal puts both grids in one row of an outer table. The two cells are sized
                 ' by each grid's total pixel width, so 300 and 250 split the page about 55:45.
@@ -241,8 +243,10 @@ Public Class pdfTBalanceGrid
                 dt.Cellpadding = 0
                 dt.Cellspacing = 0
                 dt.BorderColor = BorderCol
-                dt.InsertTable(prcaddTableTgv(), 0, 0)
-                dt.InsertTable(prcaddTableTgv1(), 0, 1)
+                Dim tbl As iTextSharp.text.Table = prcaddTableTgv()
+                If tbl IsNot Nothing Then dt.InsertTable(tbl, 0, 0)
+                tbl = prcaddTableTgv1()
+                If tbl IsNot Nothing Then dt.InsertTable(tbl, 0, 1)
                 doc.Add(dt)
             End If
             doc.Close()
@@ -250,9 +254,10 @@ Public Class pdfTBalanceGrid
         Catch ex As Exception
             ' Closing an open document releases the output file even when the export stops
             ' partway.
-            If doc.IsOpen() Then
+            If doc IsNot Nothing AndAlso doc.IsOpen() Then
                 doc.Close()
             End If
+            Throw
         End Try
 
     End Sub
@@ -448,6 +453,9 @@ Public Class pdfTBalanceGrid
             .Add(New DataColumn("Dispind", GetType(Long)))
             .Add(New DataColumn("ColName", GetType(String)))
         End With
+
+        PageWidth = 0
+        PageWidth1 = 0
 
         For i = 0 To DataTgv.Columns.Count - 1
             If DataTgv.Columns(i).Visible = True Then

@@ -9,6 +9,8 @@ Public Class ValidatedTextbox1
     Private BlnSpecialcharacter As Boolean
     Private BlnNegative As Boolean
     Private IntCaseCon As String
+    Private IntMaxLimit As Integer
+    Private IntMinLimit As Integer
 
     Dim i As Object, ln As Integer, ar As Object
     Dim msg As String
@@ -65,10 +67,6 @@ Public Class ValidatedTextbox1
         End Set
     End Property
 
-    ''' <summary>
-    ''' CaseConvert, MaxLimit and MinLimit all read and write the single IntCaseCon field, so
-    ''' setting any one of them changes what all three return.
-    ''' </summary>
     Property CaseConvert() As Integer
         Get
             Return CInt(IntCaseCon)
@@ -79,18 +77,18 @@ Public Class ValidatedTextbox1
     End Property
     Property MaxLimit() As Integer
         Get
-            Return CInt(IntCaseCon)
+            Return IntMaxLimit
         End Get
         Set(ByVal Value As Integer)
-            IntCaseCon = CStr(Value)
+            IntMaxLimit = Value
         End Set
     End Property
     Property MinLimit() As Integer
         Get
-            Return CInt(IntCaseCon)
+            Return IntMinLimit
         End Get
         Set(ByVal Value As Integer)
-            IntCaseCon = CStr(Value)
+            IntMinLimit = Value
         End Set
     End Property
 
@@ -127,8 +125,9 @@ Public Class ValidatedTextbox1
                     If UBound(ar) > 0 Then
                         i = Split(TextBox.Text, ".")
                         ' Example: with DecimalPalces = 2 and text "3.14", the part after the
-                        ' period has length 2, so every further key except Enter is refused.
-                        If Len(i(1)) >= IntDecimalplaces Then
+                        ' period has length 2, so every further key except Enter is refused, unless it replaces
+                        ' selected text.
+                        If Len(i(1)) >= IntDecimalplaces And TextBox.SelectionLength = 0 Then
                             If (Not Asc(e.KeyChar) = Keys.Back) And (Not Asc(e.KeyChar) = 13) Then
                                 e.Handled = True
                                 Exit Sub
@@ -186,6 +185,7 @@ Public Class ValidatedTextbox1
     ''' <summary>Keys go to the inner text box; the filter above decides through e.Handled.</summary>
     Private Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox.KeyPress
         OnKeyPress(e)
+        RaiseEvent KeyPress(Me, e)
     End Sub
 #Region " Properties "
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)

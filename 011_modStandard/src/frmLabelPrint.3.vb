@@ -307,7 +307,7 @@ Partial Public Class frmLabelPrint
 
         Select Case unit
             Case units.cm
-                Return dbl * (DpiX / 3)
+                Return dbl * (DpiX / 2.54)
             ' One inch is DpiX pixels, so 3.5 inches at 96 DPI gives 336 pixels. Any other unit is
             ' returned unchanged.
             Case units.Inches

@@ -7,7 +7,7 @@ Public Class clsRdlcVoucherManager
 
     ''' <summary>
     ''' Saves the loaded layout unedited under a new GUID name in the EmailFileLogPath folder. Any
-    ''' failure is swallowed, and exportFilePath keeps its incoming value.
+    ''' failure is passed on to the caller.
     ''' </summary>
     Public Sub prcReadXMLFile(ByVal dtPos As DataTable, ByVal height As Double, ByVal width As Double, _
                              ByVal ImportFilePath As String, ByRef exportFilePath As String)
@@ -30,7 +30,7 @@ Public Class clsRdlcVoucherManager
             xml.Save(exportFilePath)
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     ''' <summary>

@@ -363,8 +363,8 @@ Public Class clsDataGridViewPrinter
     Private Function fnGetImageFile(ByVal strText As String) As String
         If strImgpath = "" OrElse Not IO.Directory.Exists(strImgpath) Then Return ""
         If Not (strText.ToUpper.Contains(".JPG") Or strText.ToUpper.Contains(".JPEG")) Then Return ""
-        Dim arrParts() As String = Split(strText, ".")
-        Dim strFile As String = IO.Path.Combine(strImgpath, Trim(arrParts(0) + "_small." + arrParts(1)))
+        Dim intDot As Integer = strText.LastIndexOf(".")
+        Dim strFile As String = IO.Path.Combine(strImgpath, Trim(strText.Substring(0, intDot) + "_small." + strText.Substring(intDot + 1)))
         Return If(IO.File.Exists(strFile), strFile, "")
     End Function
 

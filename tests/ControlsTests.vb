@@ -141,6 +141,8 @@ Public Class ControlsTests
             Ctl(Of Button)(ob, "BtnRemoveAll").PerformClick()
             Assert.Equal(3, lstTot.Items.Count)
             Assert.Equal(0, Ctl(Of ListBox)(ob, "lstOrderedFields").Items.Count)
+            Ctl(Of Button)(ob, "BtnOk").PerformClick()
+            Assert.Equal("", ob.OrderByClause)
         End Using
     End Sub
 
@@ -319,6 +321,9 @@ Public Class ControlsTests
             cb.BasicQuery = "SELECT * FROM T"
             cb.MakeQuery()
             Assert.Equal("SELECT * FROM T  where (( [Name]  = 'O''Brien') And [City]  Like '%Pune%' )", cb.BuiltQuery)
+            cb.BasicQuery = "SELECT * FROM T WHERE A=1 OR B=2"
+            cb.MakeQuery()
+            Assert.Equal("SELECT * FROM T WHERE ( A=1 OR B=2) AND ((( [Name]  = 'O''Brien') And [City]  Like '%Pune%' ))", cb.BuiltQuery)
             Assert.StartsWith(strSaved, cb.fngetSelectedCriForRepSet())
         End Using
     End Sub
@@ -403,6 +408,16 @@ Public Class ControlsTests
             ur.IsRatePerThousand = True
             ur.RateText = "12500"
             Assert.Equal(37.5D, CDec(ur.AmountText))
+            ' A comma-decimal culture still reads the amount.
+            Dim ciOld As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                ur.IsRatePerThousand = False
+                ur.RateText = "0.835"
+                Assert.Equal(2.51D, CDec(ur.AmountText))
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = ciOld
+            End Try
 
             Ctl(Of Button)(trv, "ButtonBottom").PerformClick()
             Ctl(Of Button)(trv, "ButtonUp").PerformClick()
@@ -421,6 +436,8 @@ Public Class ControlsTests
             Ctl(Of RadioButton)(obl, "OptDesc").Checked = True
             Ctl(Of Button)(obl, "AddButton").PerformClick()
             Assert.Equal("Order by Age Desc , ", Ctl(Of Control)(obl, "OrderRTF").Text)
+            Ctl(Of Button)(obl, "OkButton").PerformClick()
+            Assert.Equal("Order by Age Desc", Ctl(Of Control)(obl, "OrderRTF").Text)
 
             tpc.DataSource = Table("Id,Name", {1, "Standard"}, {2, "Wide"})
             tpc.DisplayMember = "Name" : tpc.ValueMember = "Id"

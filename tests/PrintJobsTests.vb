@@ -141,6 +141,8 @@ Public Class PrintJobsTests
         modtd.MyPrintDocument.Print()
         Assert.Equal(intPages, ppc.GetPreviewPageInfo().Length)
         Assert.Equal(intPages, modtd.inttotpages)
+        ' Grid two prints whole after grid one, so two grids take more pages than one.
+        Assert.True(intPages > fnPreviewPages(modtd, Sub() modtd.prcPrintPreview("Accounts", dgv)))
         Assert.Equal(1, fnPreviewPages(modtd, Sub() modtd.prcJVPrintPreview("Journal", fnJournal())))
         Assert.Equal(1, fnPreviewPages(modtd, Sub() modtd.prcTBALTGVPrintPreview("Trial balance", fnTree(Of AdvancedDataGridView.TreeGridView)(), fnTree(Of AdvancedDataGridView.TreeGridView)(), "AAAPL1234C")))
         ' A tree of 80 rows takes more than the one page of the tree grids above.

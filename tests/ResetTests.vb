@@ -27,13 +27,16 @@ Public Class ResetTests
     End Function
 
     <Fact>
-    Public Sub WrongPasswordIsRefused()
+    Public Sub WrongPasswordIsRefused_TheRightOneWithOkListsTheDatabases()
         Using frmTest As New RESET.frmReset
             frmTest.Show()
             fnControl(Of TextBox)(frmTest, "tbpwd").Text = "wrong"
             Assert.Equal(1, fnCloseModals(Sub() fnControl(Of Button)(frmTest, "btnOK").PerformClick()))
             Assert.True(fnControl(Of Panel)(frmTest, "PnlPwd").Visible)
             Assert.False(fnControl(Of Panel)(frmTest, "PnlUid").Visible)
+            fnControl(Of TextBox)(frmTest, "tbpwd").Text = "reset"
+            fnControl(Of Button)(frmTest, "btnOK").PerformClick()
+            Assert.Equal("PPCompany01", fnControl(Of ComboBox)(frmTest, "cmbDataBase").Text)
         End Using
     End Sub
 

@@ -1,6 +1,6 @@
 #!/bin/bash
 # Starts MariaDB on 127.0.0.1:3306 when it is not running, then (re)creates the company database
-# and the Master database and loads 014_LibDLPP/sql/*.sql in name order into the company database
+# and the Master database and loads LibDLPP/sql/*.sql in name order into the company database
 # (a file may switch with USE Master;).
 set -e
 cd "$(dirname "$0")/.."
@@ -18,7 +18,7 @@ CREATE USER IF NOT EXISTS 'pp'@'127.0.0.1' IDENTIFIED BY 'pp';
 CREATE USER IF NOT EXISTS 'pp'@'localhost' IDENTIFIED BY 'pp';
 GRANT ALL ON *.* TO 'pp'@'127.0.0.1'; GRANT ALL ON *.* TO 'pp'@'localhost';
 SQL
-for f in 014_LibDLPP/sql/*.sql; do
+for f in LibDLPP/sql/*.sql; do
   [ -e "$f" ] || continue
   mysql -uroot "$DB" < "$f" || { echo "failed loading $f"; exit 1; }
 done

@@ -3,8 +3,9 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' The library controls of 001, 003, 004, 005, 008 and 010 (J01, J03-J05, J08-J16, J19), each
-''' hosted on a shown form the way the start's example form hosts them.
+''' The library controls of DGV, AutoCompleteCombo, OrderBuilder, prjctrlToolBarControl, TalvaDor and
+''' SelviLia (J01, J03-J05, J08-J16, J19), each hosted on a shown form the way the start's example
+''' form hosts them.
 ''' </summary>
 Public Class ControlsTests
 

@@ -250,7 +250,7 @@ Public Class MailJobsTests
         End With
         dtPos.Rows.Add("PAID_TO", 96, 48, "Courier New", 0, 4)
         Dim strExport As String = ""
-        Dim strLayout As String = Path.Combine(fnRepoRoot(), "011_modStandard", "src", "Reports", "Cheque.rdlc")
+        Dim strLayout As String = Path.Combine(fnRepoRoot(), "modStandard", "src", "Reports", "Cheque.rdlc")
         Call New modStandard.clsRdlcManager().prcReadXMLFile(dtPos, 3.5, 8, strLayout, strExport, True)
 
         Dim xml As New XmlDocument
@@ -270,8 +270,8 @@ Public Class MailJobsTests
         Assert.Equal(strExport, CType(fnFind(frm, "RV"), Microsoft.Reporting.WinForms.ReportViewer).LocalReport.ReportPath)
         frm.Close()
         Using frmStart As Start.frmStart = fnStart()
-            Directory.CreateDirectory("011_modStandard/src/Reports")
-            File.Copy(strLayout, "011_modStandard/src/Reports/Cheque.rdlc", True)
+            Directory.CreateDirectory("modStandard/src/Reports")
+            File.Copy(strLayout, "modStandard/src/Reports/Cheque.rdlc", True)
             Assert.Empty(fnClick(frmStart, "Screens", "Voucher report"))
             Dim dtChq As DataTable = Application.OpenForms.OfType(Of modStandard.frmRDLCVoucherViewer).Last().PropMyReportDataSource.Value
             Assert.Equal(fnGrid(frmStart).CurrentRow.Cells("Ac_Name").Value, dtChq.Rows(0)("PAID_TO"))

@@ -1,4 +1,4 @@
-' GridViewExtensions replacement: the grid filter component that 009's frmTemplateBuilder places on
+' GridViewExtensions replacement: the grid filter component that TemplateBuilder's frmTemplateBuilder places on
 ' its form, in place of the GridViewExtensions library, which no package registry serves. Given a
 ' DataGridView, it puts a text box under each column header; a row stays visible while every
 ' column's cell text contains the text typed in that column's box (case ignored). Each column's

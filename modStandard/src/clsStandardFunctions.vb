@@ -5,7 +5,7 @@ Public Class clsStandardFunctions
 
     ''' <summary>
     ''' Gives back the mail password as the program stores it. User_MailSetting.User_EmailPassword
-    ''' (014_LibDLPP/sql/20_bl.sql) holds the password as plain text, so it comes back unchanged.
+    ''' (LibDLPP/sql/20_bl.sql) holds the password as plain text, so it comes back unchanged.
     ''' </summary>
     Public Function decryption(ByVal strEncPass As String) As String
         Return strEncPass

@@ -1,7 +1,7 @@
 Namespace Galnelin.DataLayer
 
     ''' <summary>
-    ''' Data layer of the report column templates (009 TemplateBuilder), on the same plumbing as
+    ''' Data layer of the report column templates (TemplateBuilder), on the same plumbing as
     ''' Personalpack.DataLayer.clsDataLayer.
     ''' </summary>
     Public Class clsDataLayer

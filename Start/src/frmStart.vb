@@ -228,7 +228,7 @@ Public Class frmStart
         frmChq.ShowDialog(Me)
         If Not frmChq.WantToSave Then Exit Sub
         Dim strPath As String = ""
-        Call New modStandard.clsRdlcManager().prcReadXMLFile(frmChq.Position, 3.5, 8, "011_modStandard/src/Reports/Cheque.rdlc", strPath, True)
+        Call New modStandard.clsRdlcManager().prcReadXMLFile(frmChq.Position, 3.5, 8, "modStandard/src/Reports/Cheque.rdlc", strPath, True)
         Call New modStandard.frmRDLCViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", fnChequeTable())}.Show(Me)
     End Sub
 
@@ -246,7 +246,7 @@ Public Class frmStart
 
     Private Sub prcVoucherReport()
         Dim strPath As String = ""
-        Call New modStandard.clsRdlcVoucherManager().prcReadXMLFile(Nothing, 3.5, 8, "011_modStandard/src/Reports/Cheque.rdlc", strPath)
+        Call New modStandard.clsRdlcVoucherManager().prcReadXMLFile(Nothing, 3.5, 8, "modStandard/src/Reports/Cheque.rdlc", strPath)
         Call New modStandard.frmRDLCVoucherViewer With {.ReportPath = strPath, .PropMyReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("Cheque", fnChequeTable())}.Show(Me)
     End Sub
 

@@ -1,4 +1,4 @@
--- Reset utility (002 frmReset) through the SQL Server stand-in.
+-- Reset utility (RESET frmReset) through the SQL Server stand-in.
 -- DATA_MASTER lists the company databases; frmReset reads it as <dATABASE>.DBO.DATA_MASTER
 -- (dATABASE = PPCompany01) while connected to Master.
 CREATE TABLE DATA_MASTER (DM_Name VARCHAR(128) NOT NULL PRIMARY KEY);

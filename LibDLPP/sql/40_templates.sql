@@ -1,4 +1,4 @@
--- Report column templates (009 TemplateBuilder through LibDLPP.Galnelin.DataLayer.clsDataLayer).
+-- Report column templates (TemplateBuilder through LibDLPP.Galnelin.DataLayer.clsDataLayer).
 CREATE TABLE TemplateHdr (
   Tmp_RepName VARCHAR(100) NOT NULL,
   Tmp_Name VARCHAR(100) NOT NULL,

@@ -273,7 +273,7 @@ Partial Public Class OrderBuilder
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, _
+    Private Sub BtnUp_Click(ByVal sender As System.Object, _
         ByVal e As System.EventArgs) Handles BtnUp.Click
 
         Dim rwvOrderList As DataRowView

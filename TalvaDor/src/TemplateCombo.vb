@@ -133,7 +133,7 @@ Partial Public Class TemplateCombo
     ''' Both states clear the selection. Enabling never brings back an earlier template, and
     ''' disabling leaves none chosen.
     ''' </summary>
-    Private Sub chkTemp_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTemplate.CheckedChanged
+    Private Sub chkTemplate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTemplate.CheckedChanged
         If chkTemplate.Checked = True Then
             lblTemplate.Enabled = True
             cmbTemplate.Enabled = True

@@ -56,7 +56,7 @@ Partial Public Class frmLabelPrint
         End Try
     End Sub
 
-    Private Sub frmCheque_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmLabelPrint_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
     End Sub
 
@@ -100,7 +100,7 @@ Partial Public Class frmLabelPrint
         End Try
     End Sub
 
-    Private Sub frmCheque_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmLabelPrint_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         MessageBox.Show("Key Data : " & e.KeyCode)
     End Sub
 

@@ -54,7 +54,7 @@ Partial Public Class frmLabelPrint
         prcGet()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZIn.Click
+    Private Sub btnZIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZIn.Click
         Try
             Zoom(True)
         Catch ex As Exception

@@ -61,7 +61,7 @@ Public Class frmRDLCVoucherViewer
     ''' <summary>
     ''' The Handles clause wires this to Load, not the method name.
     ''' </summary>
-    Private Sub frmRDLCViewer_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmRDLCVoucherViewer_Load(sender As Object, e As EventArgs) Handles Me.Load
         Using g As Graphics = Me.CreateGraphics()
             If (g.DpiX > 96) Then
                 ScaleForm(Me)

@@ -341,7 +341,7 @@ Public Class frmSendMail
         Me.Cursor = Cursors.Arrow
     End Sub
 
-    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnCancel.Click
+    Private Sub tsbtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnCancel.Click
         Me.Cursor = Cursors.WaitCursor
         Try
             ml = New libMessages.Personalpack.Messages.clsMessages
@@ -806,7 +806,7 @@ Public Class frmSendMail
             modtd.prcHandleErrors(exp)
         End Try
     End Sub
-    Private Sub btnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnquit.Click
+    Private Sub tsbtnquit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnquit.Click
         Try
             Close()
         Catch exp As Exception
@@ -896,7 +896,7 @@ Public Class frmSendMail
         txtToAdd.Focus()
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertIds.Click
+    Private Sub btnInsertIds_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertIds.Click
         Try
             ' blnset records which Insert button opened the shared address list: True for To
             ' (btnInsert), False for CC (Button1).
@@ -1221,7 +1221,7 @@ Public Class frmSendMail
             modtd.prcHandleErrors(exp)
         End Try
     End Sub
-    Private Sub OutlookToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmOutlook.Click
+    Private Sub tsmOutlook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmOutlook.Click
         Me.Cursor = Cursors.WaitCursor
         Try
             If fnValidateEData(False) Then
@@ -1264,7 +1264,7 @@ Public Class frmSendMail
             modtd.prcHandleErrors(exp)
         End Try
     End Sub
-    Private Sub OutlookExpressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmOutlookExpress.Click
+    Private Sub tsmOutlookExpress_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmOutlookExpress.Click
         Me.Cursor = Cursors.WaitCursor
         Try
             If fnValidateEData(False) Then
@@ -1278,7 +1278,7 @@ Public Class frmSendMail
 
 #End Region
 
-    Private Sub ToolStripSplitButton1_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnmailoutlook.ButtonClick
+    Private Sub tsbtnmailoutlook_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnmailoutlook.ButtonClick
         Me.Cursor = Cursors.WaitCursor
         Try
             If fnValidateEData(False) Then

@@ -136,37 +136,37 @@ Partial Public Class frmLabelPrint
     End Property
     Public Property ChqHeight() As Double
         Get
-            Return intChqHeight
+            Return dblChqHeight
         End Get
         Set(ByVal Value As Double)
 
-            intChqHeight = Value
+            dblChqHeight = Value
         End Set
     End Property
     Public Property ChqWidth() As Double
         Get
-            Return intChqWidth
+            Return dblChqWidth
         End Get
         Set(ByVal Value As Double)
 
-            intChqWidth = Value
+            dblChqWidth = Value
         End Set
     End Property
     Public Property RulerHeight() As Double
         Get
-            Return intRulerHeight
+            Return dblRulerHeight
         End Get
         Set(ByVal Value As Double)
 
-            intRulerHeight = Value
+            dblRulerHeight = Value
         End Set
     End Property
     Public Property RulerWidth() As Double
         Get
-            Return intRulerWidth
+            Return dblRulerWidth
         End Get
         Set(ByVal Value As Double)
-            intRulerWidth = Value
+            dblRulerWidth = Value
         End Set
     End Property
     Public Property SignN() As String
@@ -486,10 +486,10 @@ Partial Public Class frmLabelPrint
             With clsBlDaybook
                 .Bank_Id = intBank_Id
                 .Ac_Name = strACName
-                .ChqWidth = intChqWidth
-                .ChqHeight = intChqHeight
-                .RulerWidth = intRulerWidth
-                .RulerHeight = intRulerHeight
+                .ChqWidth = dblChqWidth
+                .ChqHeight = dblChqHeight
+                .RulerWidth = dblRulerWidth
+                .RulerHeight = dblRulerHeight
                 .SignName = strSignName
                 .SignDesig = strSignDesig
                 .Position = dtPosition

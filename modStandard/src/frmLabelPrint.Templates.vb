@@ -45,8 +45,8 @@ Partial Public Class frmLabelPrint
                     dblLbRTMargin = CDbl(dr("Rt_Masrgin"))
                     dblLbLtMargin = CDbl(dr("Lt_Margin"))
                     dblLbSpace = CDbl(dr("Sapce"))
-                    intChqWidth = CDbl(dr("Width"))
-                    intChqHeight = CDbl(dr("Height"))
+                    dblChqWidth = CDbl(dr("Width"))
+                    dblChqHeight = CDbl(dr("Height"))
                     strLbImportedon = CStr(dr("Imported_On"))
                     strLbPkdOn = CStr(dr("Packed_On"))
                     strLbLine1 = CStr(dr("Line1"))
@@ -62,8 +62,8 @@ Partial Public Class frmLabelPrint
                     ' Each assignment to txtWidth or txtHeight fires its TextChanged handler,
                     ' which rebuilds the label through prcNew. So prcNew runs once with the new
                     ' width and the old height, then again with both new values.
-                    txtWidth.Text = intChqWidth.ToString(Globalization.CultureInfo.InvariantCulture)
-                    txtHeight.Text = intChqHeight.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtWidth.Text = dblChqWidth.ToString(Globalization.CultureInfo.InvariantCulture)
+                    txtHeight.Text = dblChqHeight.ToString(Globalization.CultureInfo.InvariantCulture)
 
                     txtAddress.Text = strLbAddress
                     txtCompany.Text = strLbCompany

@@ -235,13 +235,13 @@ Partial Public Class frmLabelPrint
                 Exit Sub
             End If
             dgvData.DataSource = Position
-            intRulerHeight = RulerHeight
-            intRulerWidth = RulerWidth
+            dblRulerHeight = RulerHeight
+            dblRulerWidth = RulerWidth
             strACName = txtName.Text
             ' Val reads the leading number and ignores the rest, so "12.5cm" gives 12.5 and text
             ' with no leading number gives 0.
-            intChqWidth = Val(txtWidth.Text)
-            intChqHeight = Val(txtHeight.Text)
+            dblChqWidth = Val(txtWidth.Text)
+            dblChqHeight = Val(txtHeight.Text)
             dtPosition = FnGetPostions()
 
             strLbAddress = txtAddress.Text

@@ -61,10 +61,10 @@ Partial Public Class frmLabelPrint
     ''' These four are declared Double, so fractional sizes are kept without rounding even though
     ''' the prefix suggests Integer.
     ''' </summary>
-    Private intChqHeight As Double
-    Private intChqWidth As Double
-    Private intRulerHeight As Double
-    Private intRulerWidth As Double
+    Private dblChqHeight As Double
+    Private dblChqWidth As Double
+    Private dblRulerHeight As Double
+    Private dblRulerWidth As Double
     Private strSignName As String
     Private strSignDesig As String
     Private strLbAddress As String

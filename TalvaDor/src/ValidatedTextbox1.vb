@@ -125,8 +125,8 @@ Public Class ValidatedTextbox1
                     If UBound(ar) > 0 Then
                         i = Split(TextBox.Text, ".")
                         ' Example: with DecimalPalces = 2 and text "3.14", the part after the
-                        ' period has length 2, so every further key except Enter is refused, unless it replaces
-                        ' selected text.
+                        ' period has length 2, so every further key except Enter is refused, unless
+                        ' it replaces selected text.
                         If Len(i(1)) >= IntDecimalplaces And TextBox.SelectionLength = 0 Then
                             If (Not Asc(e.KeyChar) = Keys.Back) And (Not Asc(e.KeyChar) = 13) Then
                                 e.Handled = True

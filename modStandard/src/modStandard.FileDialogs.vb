@@ -24,7 +24,7 @@ Partial Public Class modStandard
     Public Function FormatNUM(ByVal A As Double, ByVal D As Integer) As Double
 
         Dim StrNum As String
-        StrNum = CStr(A.ToString(CStr(fnGetDecFormat(10)), System.Globalization.CultureInfo.InvariantCulture))
+        StrNum = A.ToString(fnGetDecFormat(10), System.Globalization.CultureInfo.InvariantCulture)
         Dim StrResult As String
 
         If InStr(StrNum, ".") > 0 Then

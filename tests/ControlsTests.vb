@@ -267,6 +267,16 @@ Public Class ControlsTests
             tb1.Text = "12.34"
             Assert.False(fnKey1("5"c))                ' third decimal place
             Assert.False(fnKey1("."c))                ' second point
+            tb1.Text = ""
+            Assert.False(fnKey1("/"c))
+            ' Locked, Delete in the inner box is refused, and the box's own KeyDown is raised.
+            vt1.Locked = True
+            Dim intDown As Integer
+            AddHandler vt1.KeyDown, Sub() intDown += 1
+            Dim eDown As New KeyEventArgs(Keys.Delete)
+            Fire(tb1, "OnKeyDown", eDown)
+            Assert.True(eDown.Handled)
+            Assert.Equal(1, intDown)
         End Using
     End Sub
 
@@ -377,9 +387,9 @@ Public Class ControlsTests
             Ctl(Of Button)(rm, "btnAdd").PerformClick()
             Assert.Contains(rm.lblMatName.Text, strModalText)
             Assert.Equal(0, dgv.Rows.Count)
-            ' Each other material picked stays chosen, with one "dec" box, and + adds its line.
+            ' Each other material picked stays chosen, with no "dec" box, and + adds its line.
             For intMat As Integer = 1 To 2
-                Assert.Equal({"dec : 3"}, fnAnswering(Sub() rm.cmbMatName.SelectedIndex = intMat).Where(Function(str) str Like "dec*").ToArray())
+                Assert.Empty(fnAnswering(Sub() rm.cmbMatName.SelectedIndex = intMat).Where(Function(str) str Like "dec*"))
                 Assert.Equal(3, rm.txtWeightDtl.DecimalPalces)
                 Ctl(Of Button)(rm, "btnAdd").PerformClick()
             Next

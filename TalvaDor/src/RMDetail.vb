@@ -380,7 +380,7 @@ Public Class RMDetail
             intDec = 0
             intGrp = 0
         End If
-        MessageBox.Show("dec : " & intDec)
+        Debug.WriteLine("dec : " & intDec)
         txtWeightDtl.DecimalPalces = intDec
         ' Filtering runs before rebinding, so the combos show only the chosen material's group.
         ' Filtering blanks the material too; it is chosen again without re-entering here.

@@ -105,9 +105,9 @@ Public Class ValidatedTextbox1
         ' When not locked, Backspace always passes, even once the decimal limit is reached.
         If Asc(e.KeyChar) = Keys.Back Then Exit Sub
         If BlnNumeric Then
-            ' Character codes 45 to 57 cover the minus sign, the period, the slash and the digits;
-            ' every other key is rejected in numeric mode by the Else below.
-            If (Asc(e.KeyChar) >= 45 And Asc(e.KeyChar) <= Keys.D9) Then
+            ' Character codes 45 to 57 cover the minus sign, the period and the digits, the slash
+            ' (47) left out; every other key is rejected in numeric mode by the Else below.
+            If (Asc(e.KeyChar) >= 45 And Asc(e.KeyChar) <= Keys.D9 And Not Asc(e.KeyChar) = 47) Then
                 e.Handled = False
                 If IntDecimalplaces = 0 And Asc(e.KeyChar) = 46 Then
                     e.Handled = True
@@ -200,8 +200,9 @@ Public Class ValidatedTextbox1
 
     Public Event KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
-    Private Sub ValidatedTextbox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub TextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox.KeyDown
         OnKeyDown(e)
+        RaiseEvent KeyDown(Me, e)
     End Sub
 
 End Class

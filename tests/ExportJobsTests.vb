@@ -112,6 +112,9 @@ Public Class ExportJobsTests
         modtd.ExportPdfReport("Two", "Grids", fnGrid(Of DataGridView)(), dgv2, Orientation.Vertical, strDir & "two.pdf", False)
         Assert.Contains("(Party 3)", fnPdfText(strDir & "two.pdf"))
         Assert.Contains("(Second grid)", fnPdfText(strDir & "two.pdf"))
+        ' A file that can't be written is reported, not taken as written.
+        Dim lstShown As List(Of String) = fnRunModal(Sub() modtd.ExportPdfReport("Two", "Grids", fnGrid(Of DataGridView)(), dgv2, Orientation.Vertical, strDir & "missing/two.pdf", False))
+        Assert.Contains(lstShown, Function(str) str IsNot Nothing AndAlso str.Contains("missing"))
 
         Dim tgv2 As AdvancedDataGridView.TreeGridView = fnGrid(Of AdvancedDataGridView.TreeGridView)()
         CType(tgv2.DataSource, DataTable).Rows.Add("Liabilities side", 7, 1)

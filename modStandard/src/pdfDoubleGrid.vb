@@ -134,7 +134,7 @@ Public Class pdfDoubleGrid
     End Sub
     ''' <summary>
     ''' Entry point. The plain grid pair takes precedence when both kinds are set, and nothing is
-    ''' written when neither is set. Exceptions stop here and are never passed on to the caller.
+    ''' written when neither is set. Exceptions are passed on to the caller.
     ''' </summary>
     Public Sub prcSetUpDocument()
         Try
@@ -145,7 +145,7 @@ Public Class pdfDoubleGrid
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -287,6 +287,7 @@ Public Class pdfDoubleGrid
             If doc.IsOpen = True Then
                 doc.Close()
             End If
+            Throw
         End Try
     End Sub
 
@@ -640,6 +641,7 @@ Public Class pdfDoubleGrid
             If doc.IsOpen = True Then
                 doc.Close()
             End If
+            Throw
         End Try
     End Sub
 

@@ -272,6 +272,19 @@ Public Class PrintJobsTests
             dtItems.Rows.Add("Tea " & i, "120.00", "250 g")
         Next
         Assert.True(fnPreviewPages(modtd, Sub() modtd.prcLabelPrintPreview("Labels", dtItems, ds.Tables(0), ds.Tables(1), 2, False, modtd:=modtd)) > 0)
+        ' Pages 2 to 3 start with page 2's own labels: page 2 ends twice as far into the items as page 1.
+        For i As Integer = 4 To 60
+            dtItems.Rows.Add("Tea " & i, "120.00", "250 g")
+        Next
+        Dim arrEnd(1) As Integer
+        For intFrom As Integer = 1 To 2
+            Dim lp As New modStandard.clsLabelPrinter(dtItems, ds.Tables(0), ds.Tables(1), 2, False, New Printing.PrintDocument, True, True, "", Color.Black, True, True, "", True, StringAlignment.Far, False, modtd) With {.proPrintType = Printing.PrintRange.SomePages, .FromPage = intFrom, .ToPage = 3}
+            Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+                Assert.True(lp.DrawDataGridView(g))
+            End Using
+            arrEnd(intFrom - 1) = lp.ind
+        Next
+        Assert.Equal(2 * arrEnd(0), arrEnd(1))
 
         ' Screens > Label print: the seeded Account layout over the accounts grid, with no error; the
         ' printer's label template, filled as for each label, holds the account's name, city and mobile.

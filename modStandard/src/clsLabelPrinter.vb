@@ -351,8 +351,9 @@ Public Class clsLabelPrinter
                 NextPage = False
             Else
 
-                ' Pages outside the range only advance PageNumber. ind stays where it is, so the
-                ' first page printed starts with the next item not yet drawn.
+                ' Pages outside the range draw nothing, but use up the items they would hold: a full
+                ' row for each row that fits as the drawing loop below places rows, every label the
+                ' template's size. So the first page printed starts with its own items.
                 While fnIsInRange() = False And NextPage = True
                     ' Translate then rotate maps a point (x, y) to (PageWidth - y, x), so (0, 0)
                     ' lands at (PageWidth, 0) and content runs down the right edge. Swapping the
@@ -361,6 +362,8 @@ Public Class clsLabelPrinter
                     g.RotateTransform(90)
                     DrawEmptyHeader(g)
                     g.ResetTransform()
+                    ItemHt = frmStonePrint.GetStonePanel().Height
+                    ind = Math.Min(dtDistBillNoCatNo.Rows.Count, ind + NoOfColinPg * (1 + Math.Max(0, Int((If(blnRotateBy90, PageWidth, PageHeight) - BottomMargin - TopMargin - ItemHt) / (ItemHt + SpaceBetRows)))))
 
                     ' This parses as (PageNumber >= Count) = False, so it means PageNumber <
                     ' Count.

@@ -215,10 +215,9 @@ Partial Public Class modStandard
         ' A negative intDecimalPoint rounds left of the point: 1234 with -1 becomes 123.4, then
         ' 123, then 1230.
         Dim tempNumber As Double = dblTResult * Math.Pow(10, intDecimalPoint)
-        ' Halves round up for positive numbers and toward zero for negative ones. At 2 decimals,
-        ' 2.345 gives 234.5, Floor(235.0) = 235, so 2.35. For -2.345, Floor(-234.0) = -234, so
-        ' -2.34.
-        tempNumber = Math.Sign(tempNumber) * Math.Abs(Math.Floor(tempNumber + 0.5))
+        ' Halves round away from zero on both sides. At 2 decimals, 2.345 gives 234.5,
+        ' Floor(235.0) = 235, so 2.35; -2.345 gives -(Floor(235.0)), so -2.35.
+        tempNumber = Math.Sign(tempNumber) * Math.Floor(Math.Abs(tempNumber) + 0.5)
         Return tempNumber / Math.Pow(10, intDecimalPoint)
     End Function
 

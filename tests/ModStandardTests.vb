@@ -56,9 +56,9 @@ Public Class ModStandardTests
         Assert.Equal(" Two Crore Fifty Lakh ", modtd.GetFigures("25000000"))
         Assert.Equal(" Three Hundred Five ", modtd.GetFigures("305"))
         Assert.Equal(" Fifteen ", modtd.GetDecimalFigures("15"))
+        Assert.Equal(" Twelve Lakh Thirty Four Thousand Five Hundred Sixty Seven ", modtd.GetDecimalFigures("1234567"))
         ' Rounding: halves go away from zero, on either side.
         Assert.Equal({1.3, -1.3}, {modtd.SbyRound(1.25, 1), modtd.SbyRound(-1.25, 1)})
-        Assert.Equal(" Twelve Lakh Thirty Four Thousand Five Hundred Sixty Seven ", modtd.GetDecimalFigures("1234567"))
         Using frm As Start.frmStart = fnStart()
             Assert.Contains(" Twelve Lakh Thirty Four Thousand Five Hundred Sixty Seven rupees and Fifty paise", fnClick(frm, "Screens", "Amount in words"))
         End Using

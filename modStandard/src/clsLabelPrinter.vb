@@ -351,9 +351,9 @@ Public Class clsLabelPrinter
                 NextPage = False
             Else
 
-                ' Pages outside the range draw nothing, but use up the items they would hold: a full
-                ' row for each row that fits as the drawing loop below places rows, every label the
-                ' template's size. So the first page printed starts with its own items.
+                ' Pages outside the range draw nothing, but use up the items they would hold:
+                ' NoOfColinPg for each row that fits, counted as the drawing loop below places rows,
+                ' every label the template's size. So the first page printed starts with its own items.
                 While fnIsInRange() = False And NextPage = True
                     ' Translate then rotate maps a point (x, y) to (PageWidth - y, x), so (0, 0)
                     ' lands at (PageWidth, 0) and content runs down the right edge. Swapping the
